@@ -1,0 +1,78 @@
+Imports CloudsLoginAPI
+Imports System.Net
+
+Public Class EClient
+    Implements IClient
+
+    Sub New(
+            LoginsdbPath As String,
+            Optional Proxy As ProxyConfig = Nothing,
+            Optional TimeOut As TimeSpan = Nothing,
+            Optional CloseConnection As Boolean = False)
+
+        ' These values are stored on Base, not on this instance. ExportClient reads them from
+        ' there, so the most recently built EClient decides the database, proxy and timeout.
+        Base.CLoginAPI = New LoginsClient(LoginsdbPath)
+        Base.m_CloseConnection = CloseConnection
+        ' An omitted TimeOut arrives as TimeSpan.Zero.
+        Base.m_TimeOut = TimeOut
+        Base.m_proxy = Proxy
+
+        ' ServicePointManager settings apply to the whole process and replace the protocol
+        ' list with TLS 1.2 only.
+        Net.ServicePointManager.Expect100Continue = True
+        Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
+    End Sub
+
+
+    ''' <summary>
+    ''' Each read returns a new ExportClient.
+    ''' </summary>
+    Public ReadOnly Property Export As IExport Implements IClient.Export
+        Get
+            Return New ExportClient
+        End Get
+    End Property
+
+    Public ReadOnly Property Providers As IProviders Implements IClient.Providers
+        Get
+            Return New ProvidersClient
+        End Get
+    End Property
+
+End Class
+
+Public Class ExportClient
+    Implements IExport
+
+    Public Async Function ExportTo(Cloud As Enums.CloudEnum, FileToUP As Object, TheUpType As Enums.SentFileType, Filename As String, Optional ReportCls As IProgress(Of ReportStatus) = Nothing, Optional token As Threading.CancellationToken = Nothing) As Task(Of json.JSON_UploadResult) Implements IExport.ExportTo
+        ' Any CloudEnum value not listed falls through and returns Nothing.
+        Select Case Cloud
+            ' VidCloud needs no stored login.
+            Case Enums.CloudEnum.VidCloud
+                Return Await VidCloudCls.VidCloudUpload(FileToUP, TheUpType, Filename)
+
+            Case Enums.CloudEnum.Zacly
+                Dim login = Base.CLoginAPI.GetCustomLoginByID("xaJapDFTkHp3VvqF5ub", Enums.Provider.FromZaclys)
+                Return Await ZaclysCls.ZaclysUpload(FileToUP, TheUpType, Filename, login.Username, login.Password)
+
+            Case Enums.CloudEnum.Woelki
+                Dim login = Base.CLoginAPI.GetCustomLoginByID("riTOxpBO6KeRY3yzZ61", Enums.Provider.FromWoelki)
+                Return Await WoelkliCls.WoelkliUpload(FileToUP, TheUpType, Filename, login.Username, login.Password)
+
+            Case Enums.CloudEnum.yandex
+                ' Only the stored password is passed, used as the service token.
+                Dim login = Base.CLoginAPI.GetCustomLoginByID("szmViD08zGSvWqGC8xU", Enums.Provider.FromYandex)
+                Return Await YandexCls.YandexUpload(FileToUP, TheUpType, Filename, login.PassWord)
+
+            Case Enums.CloudEnum.zoho
+                Dim login = Base.CLoginAPI.GetCustomLoginByID("eP48PFhhqP4JIQmkCe", Enums.Provider.FromZoho)
+                Return Await ZohoCls.ZohoUpload(FileToUP, TheUpType, Filename, login.PassWord)
+
+        End Select
+
+        Return Nothing
+    End Function
+
+
+End Class

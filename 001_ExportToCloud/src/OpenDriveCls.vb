@@ -1,0 +1,6 @@
+''' <summary>
+''' Declares no members, so it sends no requests.
+''' </summary>
+Public Class OpenDriveCls
+
+End Class

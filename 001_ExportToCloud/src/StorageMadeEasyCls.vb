@@ -1,0 +1,65 @@
+Imports System.IO
+Imports System.Net.Http
+Imports System.Net.Http.Formatting
+Imports System.Security.Cryptography
+Imports System.Threading
+''' <summary>
+''' Sends one file to upload.php as a multipart form with the fields fileupload, login, password and
+''' submitme.
+''' </summary>
+Public Class StorageMadeEasyCls
+
+    ''' <summary>
+    ''' Any exception, including cancellation through token, is logged and turned into a Nothing
+    ''' result. Callers must check for Nothing.
+    ''' </summary>
+    Public Shared Async Function StorageMadeEasyUpload(FileToUP As Object, TheUpType As Enums.SentFileType, Filename As String, UserName As String, PassWord As String, Optional ReportCls As IProgress(Of ReportStatus) = Nothing, Optional token As CancellationToken = Nothing) As Task(Of ExportToCloud.json.JSON_UploadResult)
+        Dim TheTempFile As String = Nothing
+        Try
+
+
+            ' DoWork may set TheTempFile. Whatever it sets is deleted in Finally, on both success
+            ' and failure.
+            Dim FileAsString As String = DoWork(FileToUP, TheUpType, TheTempFile)
+            Dim Bytes As Byte() = File.ReadAllBytes(FileAsString)
+            Dim BytesContent As New ByteArrayContent(Bytes)
+            Dim request As New MultipartFormDataContent()
+            request.Add(BytesContent, "fileupload", Filename)
+            Dim ParamList As New List(Of KeyValuePair(Of String, String))()
+            ParamList.Add(New KeyValuePair(Of String, String)("login", UserName))
+            ParamList.Add(New KeyValuePair(Of String, String)("password", PassWord))
+            ParamList.Add(New KeyValuePair(Of String, String)("submitme", "1"))
+            For Each item In ParamList
+                request.Add(New StringContent(item.Value), item.Key)
+            Next
+            Dim Stream As New ProgressableStreamContent(BytesContent, 4090, Sub(sender, e)
+                                                                                ' An unknown total length is reported as 0, so
+                                                                                ' TotalBytes always holds a number.
+                                                                                ReportCls.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
+                                                                            End Sub
+            )
+            request.Add(Stream, "fileupload", Filename)
+
+            Dim HttpHelperCls As New ExportToCloud.HttpHelper
+            Dim strstatus = Await HttpHelperCls.Http.PostAsync(ProgressBarCls.StorageMadeEasyApi & "/upload.php", request, token)
+
+
+            ' The status code is not inspected. Whatever body comes back is read as
+            ' JSON_UploadResult, and a body that cannot be read throws into the Catch.
+            Dim TheResult = Await strstatus.Content.ReadAsAsync(Of json.JSON_UploadResult)()
+
+            Return TheResult
+        Catch ex As Exception
+            MyError.AddError(ex.ToString)
+            Return Nothing
+        Finally
+
+            If TheTempFile IsNot Nothing Then
+                If File.Exists(TheTempFile) = True Then
+                    File.Delete(TheTempFile)
+                End If
+            End If
+
+        End Try
+    End Function
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' ExportTo calls ZaclysUpload with the stored username and password.
+''' </summary>
+Public Class ZaclysCls
+
+End Class

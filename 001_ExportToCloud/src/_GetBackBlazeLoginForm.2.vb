@@ -1,0 +1,27 @@
+Partial Public Class _GetBackBlazeLoginForm
+    Private Async Sub B_ListBuckets_Click(sender As Object, e As EventArgs)
+        ' Both fields are required. The check runs before any request is sent.
+        If Me.T_user.Text = String.Empty OrElse Me.T_pass.Text = String.Empty Then
+            Throw New System.Exception("Insert username/password.")
+        Else
+            Me.B_ShowBuckets.Text = "Please Wait..."
+        End If
+        Dim T = Await ExportToCloud.BackBlazeCls.Get_Token(Me.T_user.Text, Me.T_pass.Text)
+        Me.AccessToken = T.authorizationToken
+        Me.ApiBaseUrl = T.apiUrl
+        Dim Buckets = Await BackBlazeCls.GET_ListBuckets(T.accountId, T.apiUrl, T.authorizationToken)
+        ' The box shows bucket names, while the value is the bucket ID.
+        Me.CoB_Buckets.DisplayMember = "Text"
+        Me.CoB_Buckets.ValueMember = "ID"
+        ' Items are never cleared, so each click appends the buckets again.
+        For Each item In Buckets.BucketsList
+            Dim cmboxitm As New ComboboxItem
+            cmboxitm.Text = item.bucketName
+            cmboxitm.ID = item.bucketId
+            Me.CoB_Buckets.Items.Add(cmboxitm)
+        Next
+        Me.CoB_Buckets.SelectedIndex = 0
+        Me.B_ShowBuckets.Text = "Show Buckets"
+        Me.CoB_Buckets.Enabled = True
+    End Sub
+End Class

@@ -1,0 +1,33 @@
+Imports MediaFire_Explorer.MainForm
+Imports System.Net
+
+Public Class FuncCore
+
+    Public Async Function GetTinyUrl(ByVal Url As String) As Task(Of String)
+
+        Dim TRes As String
+
+        Dim wReq As HttpWebRequest
+
+        ' The whole link is encoded so its own query and ampersands stay inside the url parameter.
+        wReq = WebRequest.Create(String.Format("http://tinyurl.com/api-create.php?url={0}", WebUtility.UrlEncode(Url)))
+        wReq.PreAuthenticate = True
+        wReq.Method = "GET"
+        wReq.ContentType = "application/json"
+
+        Using wResp As HttpWebResponse = Await wReq.GetResponseAsync
+
+            Using rS = New System.IO.StreamReader(wResp.GetResponseStream)
+
+                ' The response body is returned unchanged, without trimming.
+                TRes = Await rS.ReadToEndAsync
+
+                Return TRes
+
+            End Using
+
+        End Using
+
+    End Function
+
+End Class

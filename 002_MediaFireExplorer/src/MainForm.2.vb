@@ -1,0 +1,397 @@
+Imports System.Web
+Imports MediafireSDK
+Imports MediafireSDK.JSON
+Imports WinControls.ListView
+Imports WinControls.ListView.EventArgClasses
+Imports System.Windows.Forms
+Imports LiteDB
+Imports System.Drawing.Drawing2D
+Imports System.Windows.Forms.VisualStyles.VisualStyleElement
+Imports System.IO
+Imports System.Drawing
+Imports PrireLorTech.Themes
+Imports CloudsLoginAPI
+Imports ExportToCloud.Enums
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PublicAllCheckedItemsToolStripMenuItem As ToolStripButton
+    Friend WithEvents MB_UploadCompressedFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TSDDB_ExportTo As ToolStripDropDownButton
+    Friend WithEvents B_About As System.Windows.Forms.ToolStripButton
+    Friend WithEvents MB_SetPublic As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MB_SetPrivate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBoxWithTitle1 As GroupBoxWithTitle
+    Friend WithEvents P_search As System.Windows.Forms.Panel
+    Friend WithEvents GroupBoxWithTitle2 As GroupBoxWithTitle
+    Friend WithEvents PropertyGridEx1 As System.Windows.Forms.PropertyGrid
+
+#Region "Close - Minmize - Move Form Buttons/Functions"
+#End Region
+
+    Private Sub B_close_Click(sender As Object, e As EventArgs) Handles B_close.Click
+        ' Settings are written back before the form closes, so changes made in this session
+        ' persist.
+        LoadSaveDB(DBEnum.Save)
+        Me.Close()
+    End Sub
+    Private Sub B_Minimize_Click(sender As Object, e As EventArgs) Handles B_Minimize.Click
+        Me.WindowState = FormWindowState.Minimized
+    End Sub
+#Region "Connect To LiteDB"
+    Private Sub MainForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+
+        Dim myOtherDragControl As New DragControl With {.TargetControl = P_TITLE, _
+                                                        .MaximiseOnDoubleClick = True}
+        Me.TreeListView1.TurnoffChildrenChecksIfParentChecked = True
+        ' Export targets are listed alphabetically by name. Each item's Tag holds the enum value,
+        ' so a click handler does not need to parse the text.
+        For Each f As CloudEnum In [Enum].GetValues(GetType(CloudEnum)).Cast(Of CloudEnum).OrderBy(Function(el) el.ToString())
+            With TSDDB_ExportTo.DropDownItems
+                .Add(New ToolStripMenuItem With {.Text = f.ToString, .Tag = f, .BackColor = Color.White, .ForeColor = Color.FromArgb(0, 120, 255)})
+            End With
+        Next
+
+        ProgressIndicator1.Start()
+        ' CreateDB must run before the load so that a first start finds a settings row to read.
+        CreateDB()
+        LoadSaveDB(DBEnum.Load)
+        ProgressIndicator1.Stop()
+    End Sub
+    Sub CreateDB()
+        Try
+            ' Each call opens the file and disposes it at the end of the Using block, so the
+            ' database is not held open between calls.
+            Using db = New LiteDatabase(Application.StartupPath + "\Settings\mediafireDB.db")
+                Dim Options = db.GetCollection(Of OptionsTable)("Options")
+                ' A default OptionsTable row is inserted only when the Options collection does not
+                ' exist yet, so later starts keep the saved settings.
+                If Not db.CollectionExists("Options") Then Options.Insert(New OptionsTable)
+            End Using
+        Catch ex As LiteException
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+    Sub LoadSaveDB(ByVal Action As DBEnum)
+        Try
+            Using db = New LiteDatabase(Application.StartupPath + "\Settings\mediafireDB.db")
+                Dim Options = db.GetCollection(Of OptionsTable)("Options")
+                Select Case Action
+                    ' Load replaces opt with the document whose id is 1. If it throws, opt keeps
+                    ' whatever value it had before the call.
+                    Case DBEnum.Load : opt = Options.FindById(1)
+                    Case DBEnum.Save : Options.Update(opt)
+                End Select
+            End Using
+        Catch ex As LiteException
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
+    End Sub
+#End Region
+
+    Private Sub TSB_Opations_Click(sender As Object, e As EventArgs) Handles TSB_Opations.Click
+        Dim f As New _opations()
+        If f.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        End If
+    End Sub
+    Public Shared Async Function Status(Control As Label) As Task
+        Await Task.Yield()
+    End Function
+    Public Shared Property mdfr As IClient
+    Public Property GrandRoot As CustomsItemNode
+    Public Shared Property mf_user As String
+    Public Shared Property mf_pass As String
+    ''' <summary>
+    ''' Shows the same text twice: once as a dialog and once in the status label.
+    ''' </summary>
+    Public Sub ThrowError(ErrorMsg)
+        ProgressIndicator1.Stop()
+        MsgBox(ErrorMsg)
+        Me.L_status.Text = ErrorMsg
+    End Sub
+#Region "Login && Refresh"
+    Private Async Sub B_login_Click(sender As Object, e As EventArgs) Handles B_login.Click
+        Dim aass As Object = sender
+        Dim jhn As Object = e
+
+    End Sub
+    Private Async Sub TSB_refresh_Click(sender As Object, e As EventArgs) Handles TSB_refresh.Click
+        Dim aass As Object = sender
+        Dim jhn As Object = e
+    End Sub
+    ''' <summary>
+    ''' Clears both ChildNodes and Nodes before reloading. With LopBool False the node is left
+    ''' empty.
+    ''' </summary>
+    Public Async Function RefreshAfterTaskFire(ByVal DestinationNode As CustomsItemNode, ByVal LopBool As Boolean) As Task
+
+        DestinationNode.ChildNodes.Clear()
+        DestinationNode.Nodes.Clear()
+        ' Reloads only the first page, up to 200 items. Items beyond that are not shown again
+        ' until more pages are requested.
+        If LopBool Then Await Me.Get_FoldersFiles(DestinationNode, 200, 1)
+    End Function
+    ''' <summary>
+    ''' CopyTo and MoveTo both iterate DestinationNode, so it must not be Nothing for those tasks.
+    ''' </summary>
+    Public Async Function RefreshAfterTaskFire2(ByVal tASK As tSK, Optional ByVal SourceNode As List(Of CustomsItemNode) = Nothing, Optional ByVal DestinationNode As List(Of CustomsItemNode) = Nothing) As Task
+        Select Case tASK
+            Case tSK.CopyTo
+                ' Destinations are reloaded one after another. Each await finishes before the next
+                ' folder is cleared.
+                For Each p As CustomsItemNode In DestinationNode
+
+
+                    p.ChildNodes.Clear()
+                    Dim Parent As TreeListNode = p.Parent
+                    p.Nodes.Clear()
+                    If p IsNot Nothing Then
+                        Await Me.Get_FoldersFiles(p, 200, 1)
+                    End If
+
+                Next
+            Case tSK.MoveTo
+                For Each s As CustomsItemNode In SourceNode
+                    SourceNode.ForEach(Sub(c)
+                                           Dim TSrcParent As TreeListNode = c.NodeParent
+                                           Do Until TSrcParent Is Nothing
+                                               TSrcParent = TSrcParent.Parent
+                                           Loop
+                                       End Sub)
+                Next
+                For Each p As CustomsItemNode In DestinationNode
+
+
+                    p.ChildNodes.Clear()
+                    Dim Parent As TreeListNode = p.Parent
+                    p.Nodes.Clear()
+
+                    If p IsNot Nothing Then
+                        Await Me.Get_FoldersFiles(p, 200, 1)
+
+                    End If
+
+                Next
+        End Select
+    End Function
+#End Region
+#Region "Create Nodes"
+    Friend Async Function Get_FoldersFiles(ByVal RootNode As CustomsItemNode, ByVal _Limit As Integer, ByVal _Page As Integer) As Task
+
+    End Function
+    ''' <summary>
+    ''' The sub-item order (size, date, downloads, views) has to match the column order of the list
+    ''' view.
+    ''' </summary>
+    Public Function MaKeSingleFileNode(ByVal itm As JSON_FileMetadata) As CustomsItemNode
+        Dim fle_nod As New CustomsItemNode
+        With fle_nod
+            .Text = itm.name
+            ._Name = itm.name
+            ._Size_Str = ConvSize(itm.size)
+            ._ID = itm.FileID
+            ._Hash = itm.hash
+            ._CreatedDate = itm.created
+            ._Privacy = itm.privacy
+            ._FileOrFolder = CustomsItemNode.TyPeEnum.File
+            .ImageIndex = 0
+            ._DownloadsCount = itm.downloads
+            ._ViewsCount = itm.views
+            ' A privacy value of 0 marks the item as shared. Any other value is treated as
+            ' private.
+            ._Shared = If(itm.privacy = 0, True, False)
+            ._SharesDirectLink = itm.links.normal_download
+            ._Type = itm.filetype
+            ._MediaType = itm.mimetype
+            ' Keeps _PreviewUrl as an empty string rather than Nothing, so readers do not need a
+            ' null check.
+            If Not String.IsNullOrEmpty(itm.ImgUrl) Then ._PreviewUrl = itm.ImgUrl Else ._PreviewUrl = String.Empty
+        End With
+        ' Shared items are drawn in blue and private ones in black. The same rule is used for
+        ' folders and mixed nodes.
+        fle_nod.ForeColor = If(fle_nod._Shared = True, Color.FromArgb(0, 97, 213), Color.Black)
+        fle_nod.SubItems.Add(fle_nod._Size_Str)
+        fle_nod.SubItems.Add(fle_nod._CreatedDate)
+        fle_nod.SubItems.Add(String.Format("Downloads: {0}", fle_nod._DownloadsCount))
+        fle_nod.SubItems.Add(String.Format("Views: {0}", fle_nod._ViewsCount))
+        Return fle_nod
+    End Function
+    ''' <summary>
+    ''' Folder columns are size, date, sub-folder count and file count. This differs from the file
+    ''' layout after the date column.
+    ''' </summary>
+    Public Function MaKeSingleFolderNode(ByVal itm As JSON_FolderMetadata) As CustomsItemNode
+        Dim fK As New CustomsItemNode
+        With fK
+            .Text = itm.name
+            ._Name = itm.name
+            ._Size_Str = ConvSize(itm.total_size)
+            ._ID = itm.FolderID
+            ._SubFilesCount = itm.total_files
+            ._SubFoldersCount = itm.total_folders
+            ._CreatedDate = itm.created
+            ._Privacy = itm.privacy
+            ._FileOrFolder = CustomsItemNode.TyPeEnum.Directory
+            .ImageIndex = 1
+            ._Shared = If(itm.privacy = 0, True, False)
+        End With
+        fK.ForeColor = If(fK._Shared = True, Color.FromArgb(0, 97, 213), Color.Black)
+        fK.SubItems.Add(fK._Size_Str)
+        fK.SubItems.Add(fK._CreatedDate)
+        fK.SubItems.Add(fK._SubFoldersCount)
+        fK.SubItems.Add(fK._SubFilesCount)
+        Return fK
+    End Function
+    ''' <summary>
+    ''' For a type other than 0 or 1, this returns an empty node with no text and no sub-items.
+    ''' </summary>
+    Public Function MaKeSingleMixedNode(ByVal itm As JSON_FileFolderMetadata) As CustomsItemNode
+        Dim mxedNode As New CustomsItemNode
+        If itm.type = 0 Then '0=Folder
+            With mxedNode
+
+                .Text = itm.foldername
+                ._Name = itm.foldername
+                ._Size_Str = ConvSize(itm.total_size)
+                ._ID = itm.folderkey
+                ._SubFilesCount = itm.total_files
+                ._SubFoldersCount = itm.total_folders
+                ._CreatedDate = itm.created
+                ._Privacy = itm.privacy
+                ._FileOrFolder = CustomsItemNode.TyPeEnum.Directory
+                .ImageIndex = 1
+                ._Shared = If(itm.privacy = 0, True, False)
+            End With
+            mxedNode.ForeColor = If(mxedNode._Shared = True, Color.FromArgb(0, 97, 213), Color.Black)
+            mxedNode.SubItems.Add(mxedNode._Size_Str)
+            mxedNode.SubItems.Add(mxedNode._CreatedDate)
+            mxedNode.SubItems.Add(mxedNode._SubFoldersCount)
+            mxedNode.SubItems.Add(mxedNode._SubFilesCount)
+        End If
+        ' File entries from this listing get only size and date sub-items, with no download count,
+        ' direct link or preview URL.
+        If itm.type = 1 Then '1=File
+            With mxedNode
+                .Text = itm.filename
+                ._Name = itm.filename
+                ._Size_Str = ConvSize(itm.size)
+                ._ID = itm.filekey
+                ._Hash = itm.hash
+                ._CreatedDate = itm.created
+                ._Privacy = itm.privacy
+                ._FileOrFolder = CustomsItemNode.TyPeEnum.File
+                .ImageIndex = 0
+                ' The view count comes from the field named view here, not from views as in the
+                ' file metadata.
+                ._ViewsCount = itm.view
+                ._Shared = If(itm.privacy = 0, True, False)
+                ._Type = itm.filetype
+                ._MediaType = itm.mimetype
+            End With
+            mxedNode.ForeColor = If(mxedNode._Shared = True, Color.FromArgb(0, 97, 213), Color.Black)
+            mxedNode.SubItems.Add(mxedNode._Size_Str)
+            mxedNode.SubItems.Add(mxedNode._CreatedDate)
+        End If
+        Return mxedNode
+    End Function
+    Private Async Sub B_LoadMore_Click(sender As Object, e As EventArgs) Handles B_LoadMore.Click
+        Dim x As Object = sender
+        Dim xE As Object = e
+
+    End Sub
+#End Region
+#Region "File Management"
+    Private Sub TreeListView1_MouseDown(sender As Object, e As MouseEventArgs) Handles TreeListView1.MouseDown
+        Try
+            ' The context menu is attached only on a right click while something is selected. Once
+            ' set, it stays attached for later clicks.
+            If TreeListView1.Nodes.Count > 0 Then
+                If TreeListView1.SelectedItems.Count > 0 Then
+                    If e.Button = Windows.Forms.MouseButtons.Right Then
+                        TreeListView1.SelectedItems.Item(0).Selected = True
+                        ' The header item of the menu takes its text and Tag from the first
+                        ' selected row.
+                        TheSelectedNodeNameToolStripMenuItem.Text = TreeListView1.SelectedItems.Item(0).Text
+                        TheSelectedNodeNameToolStripMenuItem.Tag = TreeListView1.SelectedItems.Item(0).Tag
+                        TreeListView1.ContextMenuStrip = ContextMenuStrip2
+                    End If
+                End If
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+    Private Async Sub TreeListView1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles TreeListView1.MouseDoubleClick
+        Dim x As Object = sender
+        Dim xE As Object = e
+
+    End Sub
+    Private Async Sub MB_CreateNewFolder_Click(sender As Object, e As EventArgs) Handles MB_CreateNewFolder.Click
+        Dim us As Object = sender
+        Dim cr As Object = e
+
+    End Sub
+    Private Async Sub MB_Delete_Click(sender As Object, e As EventArgs) Handles MB_Delete.Click
+        Dim src As Object = sender
+        Dim dex As Object = e
+
+    End Sub
+    Private Async Sub DeleteAllCheckedItems_Click(sender As Object, e As EventArgs) Handles DeleteAllCheckedItems.Click
+        Dim src As Object = sender
+        Dim dex As Object = e
+    End Sub
+
+
+#End Region
+#Region "Drag And Drop in ListView"
+    Private Async Sub MB_Move_Click(sender As Object, e As EventArgs) Handles MB_Move.Click
+        Dim src As Object = sender
+        Dim dex As Object = e
+
+    End Sub
+    Private Async Sub MB_Copy_Click(sender As Object, e As EventArgs) Handles MB_Copy.Click
+        Dim src As Object = sender
+        Dim dex As Object = e
+    End Sub
+    Private Sub TreeListView1_ItemDrop(sender As Object, e As TreeListViewItemDropEventArgs) Handles TreeListView1.ItemDrop
+        Dim xelD = (From fle In e.Item.Cast(Of CustomsItemNode) Select fle).ToList
+        Dim _CIN As CustomsItemNode = e.TargetNode
+        ' A drop onto a file is ignored. Only folders accept dropped items.
+        If _CIN._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Exit Sub
+        ' A new menu is built on every drop and shown at the drop position, offering Copy or Move.
+        Dim coOno As New ColoredContextMenuStrip With {.ShowImageMargin = False, _
+                                                       .ThinklessColor = Color.FromArgb(21, 205, 114), _
+                                                       .TrackingColor = Color.FromArgb(99, 221, 161)}
+        Dim cO As New ToolStripMenuItem With {.Text = "Copy", _
+                                            .BackColor = Color.FromArgb(248, 250, 254), _
+                                            .ForeColor = Color.FromArgb(80, 142, 245)}
+        Dim mV As New ToolStripMenuItem With {.Text = "Move", _
+                                            .BackColor = Color.FromArgb(248, 250, 254), _
+                                            .ForeColor = Color.FromArgb(80, 142, 245)}
+        AddHandler cO.Click, Async Sub(cXc As Object, sasA As EventArgs)
+                             End Sub
+        AddHandler mV.Click, Async Sub(cXc As Object, sa As EventArgs)
+                             End Sub
+        coOno.Items.Add(cO)
+        coOno.Items.Add(mV)
+        coOno.Show(Me.TreeListView1, e.MousePosition)
+
+    End Sub
+#End Region
+#Region "DownLoad Shared Links (Direct Link) With Internet Download Manager"
+
+#End Region
+    Private Async Sub CopyAllCheckedItems_Click(sender As Object, e As EventArgs) Handles CopyAllCheckedItems.Click
+        Dim us As Object = sender
+        Dim cr As Object = e
+
+    End Sub
+    Private Async Sub MoveAllCheckedItems_Click(sender As Object, e As EventArgs) Handles MoveAllCheckedItems.Click
+        Dim us As Object = sender
+        Dim cr As Object = e
+
+    End Sub
+End Class

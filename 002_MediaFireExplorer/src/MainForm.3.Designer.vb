@@ -1,0 +1,57 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TSB_tasks As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents L_FileCount As System.Windows.Forms.Label
+    Friend WithEvents L_FoldersCount As System.Windows.Forms.Label
+    Friend WithEvents B_close As CloseBtn
+    Friend WithEvents T_SearchKeyword As TextboxButton
+    Friend WithEvents TreeComboBox1 As TreeComboBox
+    Friend WithEvents MB_RecycleBinList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CBox_type As FlatComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Num_StartPage As RoundedNumericUpDown
+    Friend WithEvents Num_ResultsLimit As RoundedNumericUpDown
+    Friend WithEvents MB_DirectLink As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MB_OneTimeDownloadLink As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SendToToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MB_Dropbox As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents B_SendToIDM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MB_PCloud As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MB_ListPublicUrls As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MB_Fembed As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents B_SendToMirrored As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MB_CheckIfExists As ToolStripMenuItem
+    Friend WithEvents MB_CheckifFileExists As ToolStripMenuItem
+    Friend WithEvents MB_CheckifFolderExists As ToolStripMenuItem
+    Friend WithEvents L_UsageResult As ToolStripButton
+    Friend WithEvents TSB_Log As ToolStripButton
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents MB_Update As ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents B_UploadBasket As ToolStripButton
+    Friend WithEvents TSB_RecycleBin As ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents B_LoadMore As ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents ToolStrip_Checked As ToolStrip
+    Friend WithEvents DeleteAllCheckedItems As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents DirectLinkOfAllCheckedItemsToolStripMenuItem As ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+    Friend WithEvents ExportCheckedItemsToolStripMenuItem1 As ToolStripDropDownButton
+    Friend WithEvents ExcelToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents TxtToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents CrumbEX1 As ToolStripCrumbEX
+    Friend WithEvents CopyAllCheckedItems As ToolStripButton
+    Friend WithEvents ToolStripSeparator15 As ToolStripSeparator
+    Friend WithEvents MoveAllCheckedItems As ToolStripButton
+    Friend WithEvents ToolStripSeparator16 As ToolStripSeparator
+    Friend WithEvents ShareAllCheckedItemsToolStripMenuItem As ToolStripButton
+    Friend WithEvents ToolStripSeparator17 As ToolStripSeparator
+    Friend WithEvents PrivateAllCheckedItemsToolStripMenuItem As ToolStripButton
+End Class

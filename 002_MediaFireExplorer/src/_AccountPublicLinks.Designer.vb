@@ -1,0 +1,437 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class _AccountPublicLinks
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(_AccountPublicLinks))
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Me.L_apptitle = New System.Windows.Forms.Label()
+        Me.P_t = New System.Windows.Forms.Panel()
+        Me.P_TITLE = New System.Windows.Forms.Panel()
+        Me.CloseBtn1 = New MediaFire_Explorer.CloseBtn()
+        Me.L_status = New System.Windows.Forms.Label()
+        Me.ProgressIndicator1 = New ISM.ProgressIndicator()
+        Me.P_d = New System.Windows.Forms.Panel()
+        Me.P_u = New System.Windows.Forms.Panel()
+        Me.P_r = New System.Windows.Forms.Panel()
+        Me.P_l = New System.Windows.Forms.Panel()
+        Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
+        Me.B_LinksCount = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.B_ExportToExecl = New System.Windows.Forms.ToolStripButton()
+        Me.B_ExportToTxt = New System.Windows.Forms.ToolStripButton()
+        Me.B_loadMore = New System.Windows.Forms.ToolStripButton()
+        Me.B_Un_PublicShare = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
+        Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+        Me.Col_Name = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_sIZE = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_Type = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_Url = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Col_UnPublic = New System.Windows.Forms.DataGridViewImageColumn()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.DataGridViewImageColumn1 = New System.Windows.Forms.DataGridViewImageColumn()
+        Me.VistaTreeView1 = New DeQmaTechThemeBase.TreeView.VistaTreeView()
+        Me.FolderContextMenuStrip1 = New MediaFire_Explorer.ColoredContextMenuStrip()
+        Me.BCM_CopyLink = New System.Windows.Forms.ToolStripMenuItem()
+        Me.P_TITLE.SuspendLayout()
+        Me.ToolStrip1.SuspendLayout()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.FolderContextMenuStrip1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'L_apptitle
+        '
+        Me.L_apptitle.AutoSize = True
+        Me.L_apptitle.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.L_apptitle.ForeColor = System.Drawing.Color.FromArgb(CType(CType(33, Byte), Integer), CType(CType(150, Byte), Integer), CType(CType(243, Byte), Integer))
+        Me.L_apptitle.Location = New System.Drawing.Point(26, 4)
+        Me.L_apptitle.Name = "L_apptitle"
+        Me.L_apptitle.Size = New System.Drawing.Size(92, 19)
+        Me.L_apptitle.TabIndex = 2
+        Me.L_apptitle.Text = "Public Links"
+        '
+        'P_t
+        '
+        Me.P_t.BackColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        Me.P_t.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.P_t.Location = New System.Drawing.Point(0, 26)
+        Me.P_t.Name = "P_t"
+        Me.P_t.Size = New System.Drawing.Size(726, 1)
+        Me.P_t.TabIndex = 12
+        '
+        'P_TITLE
+        '
+        Me.P_TITLE.BackColor = System.Drawing.Color.White
+        Me.P_TITLE.Controls.Add(Me.CloseBtn1)
+        Me.P_TITLE.Controls.Add(Me.L_status)
+        Me.P_TITLE.Controls.Add(Me.ProgressIndicator1)
+        Me.P_TITLE.Controls.Add(Me.L_apptitle)
+        Me.P_TITLE.Controls.Add(Me.P_t)
+        Me.P_TITLE.Dock = System.Windows.Forms.DockStyle.Top
+        Me.P_TITLE.Location = New System.Drawing.Point(2, 2)
+        Me.P_TITLE.Name = "P_TITLE"
+        Me.P_TITLE.Size = New System.Drawing.Size(726, 27)
+        Me.P_TITLE.TabIndex = 93
+        '
+        'CloseBtn1
+        '
+        Me.CloseBtn1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.CloseBtn1.BackColor = System.Drawing.Color.White
+        Me.CloseBtn1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Center
+        Me.CloseBtn1.Cursor = System.Windows.Forms.Cursors.Hand
+        Me.CloseBtn1.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.CloseBtn1.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(215, Byte), Integer), CType(CType(231, Byte), Integer), CType(CType(253, Byte), Integer))
+        Me.CloseBtn1.FlatAppearance.BorderSize = 0
+        Me.CloseBtn1.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(207, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(15, Byte), Integer))
+        Me.CloseBtn1.FlatAppearance.MouseOverBackColor = System.Drawing.Color.FromArgb(CType(CType(231, Byte), Integer), CType(CType(76, Byte), Integer), CType(CType(60, Byte), Integer))
+        Me.CloseBtn1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.CloseBtn1.Image = CType(resources.GetObject("CloseBtn1.Image"), System.Drawing.Image)
+        Me.CloseBtn1.Location = New System.Drawing.Point(676, 0)
+        Me.CloseBtn1.MaximumSize = New System.Drawing.Size(52, 26)
+        Me.CloseBtn1.MinimumSize = New System.Drawing.Size(52, 26)
+        Me.CloseBtn1.Name = "CloseBtn1"
+        Me.CloseBtn1.Size = New System.Drawing.Size(52, 26)
+        Me.CloseBtn1.TabIndex = 18
+        Me.CloseBtn1.TabStop = False
+        Me.CloseBtn1.UseVisualStyleBackColor = False
+        '
+        'L_status
+        '
+        Me.L_status.AutoSize = True
+        Me.L_status.ForeColor = System.Drawing.Color.FromArgb(CType(CType(21, Byte), Integer), CType(CType(205, Byte), Integer), CType(CType(114, Byte), Integer))
+        Me.L_status.Location = New System.Drawing.Point(113, 11)
+        Me.L_status.Name = "L_status"
+        Me.L_status.Size = New System.Drawing.Size(15, 13)
+        Me.L_status.TabIndex = 17
+        Me.L_status.Text = "--"
+        '
+        'ProgressIndicator1
+        '
+        Me.ProgressIndicator1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(21, Byte), Integer), CType(CType(205, Byte), Integer), CType(CType(114, Byte), Integer))
+        Me.ProgressIndicator1.CircleColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        Me.ProgressIndicator1.Dock = System.Windows.Forms.DockStyle.Left
+        Me.ProgressIndicator1.Location = New System.Drawing.Point(0, 0)
+        Me.ProgressIndicator1.Name = "ProgressIndicator1"
+        Me.ProgressIndicator1.Percentage = 0!
+        Me.ProgressIndicator1.Size = New System.Drawing.Size(26, 26)
+        Me.ProgressIndicator1.TabIndex = 16
+        Me.ProgressIndicator1.Text = "ProgressIndicator1"
+        '
+        'P_d
+        '
+        Me.P_d.BackColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        Me.P_d.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.P_d.Location = New System.Drawing.Point(2, 343)
+        Me.P_d.Name = "P_d"
+        Me.P_d.Size = New System.Drawing.Size(726, 2)
+        Me.P_d.TabIndex = 92
+        '
+        'P_u
+        '
+        Me.P_u.BackColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        Me.P_u.Dock = System.Windows.Forms.DockStyle.Top
+        Me.P_u.Location = New System.Drawing.Point(2, 0)
+        Me.P_u.Name = "P_u"
+        Me.P_u.Size = New System.Drawing.Size(726, 2)
+        Me.P_u.TabIndex = 91
+        '
+        'P_r
+        '
+        Me.P_r.BackColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        Me.P_r.Dock = System.Windows.Forms.DockStyle.Right
+        Me.P_r.Location = New System.Drawing.Point(728, 0)
+        Me.P_r.Name = "P_r"
+        Me.P_r.Size = New System.Drawing.Size(2, 345)
+        Me.P_r.TabIndex = 90
+        '
+        'P_l
+        '
+        Me.P_l.BackColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        Me.P_l.Dock = System.Windows.Forms.DockStyle.Left
+        Me.P_l.Location = New System.Drawing.Point(0, 0)
+        Me.P_l.Name = "P_l"
+        Me.P_l.Size = New System.Drawing.Size(2, 345)
+        Me.P_l.TabIndex = 89
+        '
+        'ToolStrip1
+        '
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.B_LinksCount, Me.ToolStripSeparator1, Me.ToolStripSeparator2, Me.B_ExportToExecl, Me.B_ExportToTxt, Me.B_loadMore, Me.B_Un_PublicShare, Me.ToolStripSeparator3, Me.ToolStripSeparator4})
+        Me.ToolStrip1.Location = New System.Drawing.Point(2, 29)
+        Me.ToolStrip1.Name = "ToolStrip1"
+        Me.ToolStrip1.Size = New System.Drawing.Size(726, 25)
+        Me.ToolStrip1.TabIndex = 94
+        Me.ToolStrip1.Text = "ToolStrip1"
+        '
+        'B_LinksCount
+        '
+        Me.B_LinksCount.Enabled = False
+        Me.B_LinksCount.ForeColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        Me.B_LinksCount.Image = My.Resources.Resources._link_16
+        Me.B_LinksCount.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_LinksCount.Name = "B_LinksCount"
+        Me.B_LinksCount.Size = New System.Drawing.Size(33, 22)
+        Me.B_LinksCount.Text = "0"
+        Me.B_LinksCount.ToolTipText = "Links Count"
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 25)
+        '
+        'ToolStripSeparator2
+        '
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
+        Me.ToolStripSeparator2.Size = New System.Drawing.Size(6, 25)
+        '
+        'B_ExportToExecl
+        '
+        Me.B_ExportToExecl.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.B_ExportToExecl.Image = My.Resources.Resources.excel_16
+        Me.B_ExportToExecl.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_ExportToExecl.Name = "B_ExportToExecl"
+        Me.B_ExportToExecl.Size = New System.Drawing.Size(23, 22)
+        Me.B_ExportToExecl.Text = "export to execl"
+        '
+        'B_ExportToTxt
+        '
+        Me.B_ExportToTxt.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.B_ExportToTxt.Image = My.Resources.Resources.txt_16
+        Me.B_ExportToTxt.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_ExportToTxt.Name = "B_ExportToTxt"
+        Me.B_ExportToTxt.Size = New System.Drawing.Size(23, 22)
+        Me.B_ExportToTxt.Text = "export to txt"
+        '
+        'B_loadMore
+        '
+        Me.B_loadMore.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.B_loadMore.Enabled = False
+        Me.B_loadMore.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(97, Byte), Integer), CType(CType(213, Byte), Integer))
+        Me.B_loadMore.Image = My.Resources.Resources.doubledown_16
+        Me.B_loadMore.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_loadMore.Name = "B_loadMore"
+        Me.B_loadMore.Size = New System.Drawing.Size(119, 22)
+        Me.B_loadMore.Text = "Continue loading"
+        '
+        'B_Un_PublicShare
+        '
+        Me.B_Un_PublicShare.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
+        Me.B_Un_PublicShare.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(120, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.B_Un_PublicShare.Image = My.Resources.Resources.deletebin_16
+        Me.B_Un_PublicShare.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.B_Un_PublicShare.Name = "B_Un_PublicShare"
+        Me.B_Un_PublicShare.Size = New System.Drawing.Size(75, 22)
+        Me.B_Un_PublicShare.Text = "UnPublic"
+        '
+        'ToolStripSeparator3
+        '
+        Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
+        Me.ToolStripSeparator3.Size = New System.Drawing.Size(6, 25)
+        '
+        'ToolStripSeparator4
+        '
+        Me.ToolStripSeparator4.Name = "ToolStripSeparator4"
+        Me.ToolStripSeparator4.Size = New System.Drawing.Size(6, 25)
+        '
+        'DataGridView1
+        '
+        Me.DataGridView1.AllowUserToAddRows = False
+        Me.DataGridView1.AllowUserToDeleteRows = False
+        Me.DataGridView1.BackgroundColor = System.Drawing.Color.FromArgb(CType(CType(248, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(254, Byte), Integer))
+        Me.DataGridView1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.DataGridView1.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.Sunken
+        DataGridViewCellStyle1.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleCenter
+        DataGridViewCellStyle1.BackColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(252, Byte), Integer))
+        DataGridViewCellStyle1.Font = New System.Drawing.Font("Tahoma", 8.0!)
+        DataGridViewCellStyle1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        DataGridViewCellStyle1.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle1.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle1.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.DataGridView1.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle1
+        Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Col_Name, Me.Col_sIZE, Me.Col_Type, Me.Col_Url, Me.Col_UnPublic})
+        Me.DataGridView1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DataGridView1.EnableHeadersVisualStyles = False
+        Me.DataGridView1.GridColor = System.Drawing.Color.FromArgb(CType(CType(191, Byte), Integer), CType(CType(216, Byte), Integer), CType(CType(252, Byte), Integer))
+        Me.DataGridView1.Location = New System.Drawing.Point(191, 54)
+        Me.DataGridView1.MultiSelect = False
+        Me.DataGridView1.Name = "DataGridView1"
+        Me.DataGridView1.RowHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.None
+        Me.DataGridView1.RowHeadersVisible = False
+        Me.DataGridView1.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        Me.DataGridView1.Size = New System.Drawing.Size(537, 289)
+        Me.DataGridView1.TabIndex = 95
+        '
+        'Col_Name
+        '
+        Me.Col_Name.HeaderText = "Name"
+        Me.Col_Name.Name = "Col_Name"
+        Me.Col_Name.ReadOnly = True
+        Me.Col_Name.Width = 140
+        '
+        'Col_sIZE
+        '
+        DataGridViewCellStyle2.ForeColor = System.Drawing.Color.Gray
+        Me.Col_sIZE.DefaultCellStyle = DataGridViewCellStyle2
+        Me.Col_sIZE.HeaderText = "Size"
+        Me.Col_sIZE.Name = "Col_sIZE"
+        Me.Col_sIZE.Width = 70
+        '
+        'Col_Type
+        '
+        Me.Col_Type.HeaderText = "Type"
+        Me.Col_Type.Name = "Col_Type"
+        Me.Col_Type.ReadOnly = True
+        Me.Col_Type.Width = 90
+        '
+        'Col_Url
+        '
+        Me.Col_Url.HeaderText = "Url"
+        Me.Col_Url.Name = "Col_Url"
+        Me.Col_Url.Width = 200
+        '
+        'Col_UnPublic
+        '
+        Me.Col_UnPublic.HeaderText = "X"
+        Me.Col_UnPublic.Image = My.Resources.Resources.deletelink_16
+        Me.Col_UnPublic.Name = "Col_UnPublic"
+        Me.Col_UnPublic.ReadOnly = True
+        Me.Col_UnPublic.ToolTipText = "UnPublic"
+        Me.Col_UnPublic.Width = 20
+        '
+        'ImageList1
+        '
+        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
+        Me.ImageList1.Images.SetKeyName(0, "folder16.png")
+        '
+        'DataGridViewImageColumn1
+        '
+        Me.DataGridViewImageColumn1.HeaderText = "UnPublic"
+        Me.DataGridViewImageColumn1.Image = My.Resources.Resources.deletelink_16
+        Me.DataGridViewImageColumn1.ImageLayout = System.Windows.Forms.DataGridViewImageCellLayout.Zoom
+        Me.DataGridViewImageColumn1.Name = "DataGridViewImageColumn1"
+        Me.DataGridViewImageColumn1.ReadOnly = True
+        Me.DataGridViewImageColumn1.ToolTipText = "UnPublic"
+        Me.DataGridViewImageColumn1.Width = 20
+        '
+        'VistaTreeView1
+        '
+        Me.VistaTreeView1.BackColor = System.Drawing.Color.White
+        Me.VistaTreeView1.Dock = System.Windows.Forms.DockStyle.Left
+        Me.VistaTreeView1.FontColorHotTracking = System.Drawing.Color.Orange
+        Me.VistaTreeView1.FontColorSelected = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(97, Byte), Integer), CType(CType(213, Byte), Integer))
+        Me.VistaTreeView1.FontHotTracking = New System.Drawing.Font("Tahoma", 8.0!)
+        Me.VistaTreeView1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(97, Byte), Integer), CType(CType(213, Byte), Integer))
+        Me.VistaTreeView1.ImageIndex = 0
+        Me.VistaTreeView1.ImageList = Me.ImageList1
+        Me.VistaTreeView1.Location = New System.Drawing.Point(2, 54)
+        Me.VistaTreeView1.Name = "VistaTreeView1"
+        Me.VistaTreeView1.NodeBaseColor = System.Drawing.Color.FromArgb(CType(CType(248, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(254, Byte), Integer))
+        Me.VistaTreeView1.NodeColor = System.Drawing.Color.FromArgb(CType(CType(248, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(254, Byte), Integer))
+        Me.VistaTreeView1.SelectedImageIndex = 0
+        Me.VistaTreeView1.Size = New System.Drawing.Size(189, 289)
+        Me.VistaTreeView1.TabIndex = 96
+        '
+        'FolderContextMenuStrip1
+        '
+        Me.FolderContextMenuStrip1.EdgeRound = False
+        Me.FolderContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BCM_CopyLink})
+        Me.FolderContextMenuStrip1.Name = "MBContextMenuStrip"
+        Me.FolderContextMenuStrip1.ShowImageMargin = False
+        Me.FolderContextMenuStrip1.Size = New System.Drawing.Size(128, 48)
+        Me.FolderContextMenuStrip1.ThinklessColor = System.Drawing.Color.Empty
+        Me.FolderContextMenuStrip1.TrackingColor = System.Drawing.Color.Empty
+        '
+        'BCM_CopyLink
+        '
+        Me.BCM_CopyLink.BackColor = System.Drawing.Color.White
+        Me.BCM_CopyLink.ForeColor = System.Drawing.Color.FromArgb(CType(CType(80, Byte), Integer), CType(CType(142, Byte), Integer), CType(CType(245, Byte), Integer))
+        Me.BCM_CopyLink.Name = "BCM_CopyLink"
+        Me.BCM_CopyLink.Size = New System.Drawing.Size(127, 22)
+        Me.BCM_CopyLink.Text = "Copy Link"
+        '
+        '_AccountPublicLinks
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(730, 345)
+        Me.Controls.Add(Me.DataGridView1)
+        Me.Controls.Add(Me.VistaTreeView1)
+        Me.Controls.Add(Me.ToolStrip1)
+        Me.Controls.Add(Me.P_TITLE)
+        Me.Controls.Add(Me.P_d)
+        Me.Controls.Add(Me.P_u)
+        Me.Controls.Add(Me.P_r)
+        Me.Controls.Add(Me.P_l)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Name = "_AccountPublicLinks"
+        Me.ShowIcon = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "_GetAccountSharedLinks"
+        Me.P_TITLE.ResumeLayout(False)
+        Me.P_TITLE.PerformLayout()
+        Me.ToolStrip1.ResumeLayout(False)
+        Me.ToolStrip1.PerformLayout()
+        CType(Me.DataGridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FolderContextMenuStrip1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents L_apptitle As System.Windows.Forms.Label
+    Friend WithEvents P_t As System.Windows.Forms.Panel
+    Friend WithEvents P_TITLE As System.Windows.Forms.Panel
+    Friend WithEvents P_d As System.Windows.Forms.Panel
+    Friend WithEvents P_u As System.Windows.Forms.Panel
+    Friend WithEvents P_r As System.Windows.Forms.Panel
+    Friend WithEvents P_l As System.Windows.Forms.Panel
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents B_ExportToExecl As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents ProgressIndicator1 As ISM.ProgressIndicator
+    Friend WithEvents L_status As System.Windows.Forms.Label
+    Friend WithEvents B_ExportToTxt As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CloseBtn1 As MediaFire_Explorer.CloseBtn
+    Friend WithEvents B_loadMore As System.Windows.Forms.ToolStripButton
+    Friend WithEvents B_LinksCount As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DataGridViewImageColumn1 As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents B_Un_PublicShare As System.Windows.Forms.ToolStripButton
+    Friend WithEvents VistaTreeView1 As DeQmaTechThemeBase.TreeView.VistaTreeView
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Col_Name As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Col_sIZE As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Col_Type As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Col_Url As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Col_UnPublic As System.Windows.Forms.DataGridViewImageColumn
+    Friend WithEvents FolderContextMenuStrip1 As MediaFire_Explorer.ColoredContextMenuStrip
+    Friend WithEvents BCM_CopyLink As ToolStripMenuItem
+End Class

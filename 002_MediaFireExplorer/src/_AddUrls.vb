@@ -1,0 +1,61 @@
+Imports System.Net.Http
+Public Class _AddUrls
+    Dim http As HttpClient
+    Dim MY_URL As String
+
+    Private Async Sub _AddUrls_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    End Sub
+
+    Private Shared Async Function POST_Create_ShortLink(longUrl As String) As Task(Of String)
+        ' EscapeDataString keeps any ? or & inside the long URL from breaking the query string.
+        Dim pageUrl As String = $"https://api-ssl.bitly.com/v3/shorten?access_token=YOUR_BITLY_ACCESS_TOKEN&longUrl={Uri.EscapeDataString(longUrl)}"
+        Using client = New HttpClient()
+            Using resp As HttpResponseMessage = Await client.GetAsync(pageUrl)
+                Dim JsonResponse = Await resp.Content.ReadAsStringAsync
+                Dim objtext = Newtonsoft.Json.JsonConvert.DeserializeObject(Of JSONbitly)(JsonResponse)
+                Return objtext.Data.Url
+            End Using
+        End Using
+    End Function
+
+    Private Async Sub _AddUrls_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+        If CB_Shorten.Checked Then
+            For Lines As Integer = 0 To T_UrlsLines.Lines.Count - 1
+                ' Lines are re-read each pass so replacements already written back are kept.
+                Dim a = T_UrlsLines.Lines
+                ' Empty lines stay as they are and send no request.
+                If String.IsNullOrEmpty(a(Lines)) Then Continue For
+                a(Lines) = Await POST_Create_ShortLink(a(Lines))
+                T_UrlsLines.Lines = a
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' These classes mirror the response's "data" object and its "url" field. Newtonsoft matches
+    ''' the names case-insensitively by default.
+    ''' </summary>
+    Public Class JSONbitly
+        Public Property Data() As Result
+            Get
+                Return m_Data
+            End Get
+            Set(value As Result)
+                m_Data = Value
+            End Set
+        End Property
+        Private m_Data As Result
+    End Class
+
+    Public Class Result
+        Public Property Url() As String
+            Get
+                Return m_Url
+            End Get
+            Set(value As String)
+                m_Url = Value
+            End Set
+        End Property
+        Private m_Url As String
+    End Class
+End Class
