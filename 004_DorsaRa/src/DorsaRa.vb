@@ -81,12 +81,12 @@ Public Class GetToken
             Dim PostDataEncoded = New FormUrlEncodedContent(PostDataStr)
 
             Using HttpClienRequest = New HttpClient(Client)
-                Dim Response = HttpClienRequest.PostAsync("https://www.uploadmagnet.com/php/login.php", PostDataEncoded).Result
+                Dim Response = HttpClienRequest.PostAsync(SiteBase & "/php/login.php", PostDataEncoded).Result
                 UserInfoResponse = Await Response.Content.ReadAsStringAsync
             End Using
 
             'Get Cookies
-            Dim Cookies = CookieContainer.GetCookies(New Uri("https://www.uploadmagnet.com"))
+            Dim Cookies = CookieContainer.GetCookies(New Uri(SiteBase))
             Dim SessID = (From X As Cookie In Cookies.Cast(Of Cookie) Where X.Name = "sess_id" Select X.Value).FirstOrDefault
 
             'Get User Hash
