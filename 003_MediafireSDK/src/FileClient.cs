@@ -179,7 +179,7 @@ namespace MediafireSDK
             // token. It is fetched before any progress is reported, so a failure here throws
             // directly without a Finished report.
             AccountClient aclnt = new AccountClient();
-            JSON_NoResponse r_ = await aclnt.GetActionToken(ActionTypeEnum.upload);
+            JSON_GetActionToken r_ = await aclnt.GetActionToken(ActionTypeEnum.upload);
             string Action_Token = r_.response.action_token;
             // The action token is sent as session_token. mtime is the current UTC time in the
             // local culture's default string format.
@@ -350,11 +350,7 @@ namespace MediafireSDK
                     using (HttpResponseMessage ResPonse = await localHttpClient.SendAsync(HtpReqMessage, System.Net.Http.HttpCompletionOption.ResponseContentRead, token).ConfigureAwait(continueOnCapturedContext: false))
                     {
                         token.ThrowIfCancellationRequested();
-                        if (ResPonse.IsSuccessStatusCode)
-                        {
-                            ReportCls.Report(new ReportStatus { Finished = true, TextStatus = "[" + FileName + "] Downloaded successfully." });
-                        }
-                        else
+                        if (!ResPonse.IsSuccessStatusCode)
                         {
                             ReportCls.Report(new ReportStatus { Finished = true, TextStatus = $"Error code: {ResPonse.StatusCode}" });
                         }
@@ -369,6 +365,7 @@ namespace MediafireSDK
                         {
                             stream_.CopyTo(fileStream);
                         }
+                        ReportCls.Report(new ReportStatus { Finished = true, TextStatus = "[" + FileName + "] Downloaded successfully." });
                     }
                 }
             }

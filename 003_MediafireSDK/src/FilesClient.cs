@@ -128,11 +128,7 @@ namespace MediafireSDK
                     using (HttpResponseMessage ResPonse = await localHttpClient.SendAsync(HtpReqMessage, System.Net.Http.HttpCompletionOption.ResponseContentRead, token).ConfigureAwait(continueOnCapturedContext: false))
                     {
                         token.ThrowIfCancellationRequested();
-                        if (ResPonse.IsSuccessStatusCode)
-                        {
-                            ReportCls.Report(new ReportStatus { Finished = true, TextStatus = "[" + ZipFileName + "] Downloaded successfully." });
-                        }
-                        else
+                        if (!ResPonse.IsSuccessStatusCode)
                         {
                             ReportCls.Report(new ReportStatus { Finished = true, TextStatus = $"Error code: {ResPonse.StatusCode}" });
                         }
@@ -144,6 +140,7 @@ namespace MediafireSDK
                         {
                             stream_.CopyTo(fileStream);
                         }
+                        ReportCls.Report(new ReportStatus { Finished = true, TextStatus = "[" + ZipFileName + "] Downloaded successfully." });
                     }
                 }
             }

@@ -12,8 +12,8 @@ using System.Threading.Tasks;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using MediafireSDK.JSON;
-using static Utilitiez;
-using static Basic;
+using static MediafireSDK.Utilitiez;
+using static MediafireSDK.Basic;
 
 namespace MediafireSDK
 {
@@ -261,7 +261,9 @@ namespace MediafireSDK
             string result = await response.Content.ReadAsStringAsync();
             if (!Success(response)) throw ShowError(result);
 
-            return JsonConvert.DeserializeObject<JSON_CheckIfFolderExist>(result, JSONhandler).response.Exists;
+            JSON_CheckIfFolderExist_Response found = JsonConvert.DeserializeObject<JSON_CheckIfFolderExist>(result, JSONhandler).response;
+            found.FolderNameToCheck = Foldername;
+            return found.Exists;
         }
         #endregion Folder Exists by Name
 
@@ -350,7 +352,7 @@ namespace MediafireSDK
                     }
                     else if (TheUpType.Equals(UploadTypes.String))
                     {
-                        streamContent = new StringContent(File.ReadAllText(FileToUP.ToString()));
+                        streamContent = new StringContent(FileToUP.ToString());
                     }
 
                     streamContent.Headers.ContentType = new MediaTypeHeaderValue("application/octet-stream");
@@ -449,7 +451,7 @@ namespace MediafireSDK
 
                     // Large uploads go straight to the upload host as an absolute URI with the
                     // parameters added as a query string, rather than through pUri.
-                    HttpRequestMessage HtpReqMessage = new HttpRequestMessage(HttpMethod.Post, new Uri("https://ul.mediafireuserupload.com/api/upload/simple.php" + AsQueryString(parameters)));
+                    HttpRequestMessage HtpReqMessage = new HttpRequestMessage(HttpMethod.Post, new Uri(UploadBase + "/upload/simple.php" + AsQueryString(parameters)));
                     MultipartFormDataContent MultipartsformData = new MultipartFormDataContent();
 
                     HttpContent streamContent = null;
@@ -467,7 +469,7 @@ namespace MediafireSDK
                     }
                     else if (TheUpType.Equals(UploadTypes.String))
                     {
-                        streamContent = new StringContent(File.ReadAllText(FileToUP.ToString()));
+                        streamContent = new StringContent(FileToUP.ToString());
                     }
 
                     // The form field must be named "file", and the file name goes into its content
@@ -554,12 +556,15 @@ namespace MediafireSDK
                     else if (TheUpType.Equals(UploadTypes.Stream)) { FSize = ((Stream)FileToUP).Length.ToString(); }
                     else if (TheUpType.Equals(UploadTypes.BytesArry)) { FSize = ((byte[])FileToUP).Length.ToString(); }
 
-                    // The hash is computed by reading the path in FileToUP, and that stream is
-                    // closed before the upload opens its own stream on the file.
+                    // The hash is computed over the source as sent: a path's file (closed before the
+                    // upload opens its own stream), a stream (rewound after), the bytes or the text.
                     using (SHA256 hhs = SHA256.Create())
-                    using (FileStream fileStream = File.OpenRead(FileToUP.ToString()))
                     {
+                        Stream fileStream = TheUpType.Equals(UploadTypes.Stream) ? (Stream)FileToUP : TheUpType.Equals(UploadTypes.FilePath) ? File.OpenRead(FileToUP.ToString())
+                            : new MemoryStream(TheUpType.Equals(UploadTypes.BytesArry) ? (byte[])FileToUP : System.Text.Encoding.UTF8.GetBytes(FileToUP.ToString()));
+                        long start = fileStream.Position;
                         var sha = Convert.ToBase64String(hhs.ComputeHash(fileStream));
+                        if (TheUpType.Equals(UploadTypes.Stream)) fileStream.Position = start; else fileStream.Dispose();
                         localHttpClient.DefaultRequestHeaders.Add("x-filehash", sha);
                         localHttpClient.DefaultRequestHeaders.Add("x-unit-hash", sha);
                     }
@@ -571,7 +576,7 @@ namespace MediafireSDK
 
                     // The resumable endpoint on the upload host receives the same query parameters
                     // as the simple one.
-                    HttpRequestMessage HtpReqMessage = new HttpRequestMessage(HttpMethod.Post, new Uri("https://ul.mediafireuserupload.com/api/upload/resumable.php" + AsQueryString(parameters)));
+                    HttpRequestMessage HtpReqMessage = new HttpRequestMessage(HttpMethod.Post, new Uri(UploadBase + "/upload/resumable.php" + AsQueryString(parameters)));
                     MultipartFormDataContent MultipartsformData = new MultipartFormDataContent();
 
                     HttpContent streamContent = null;
@@ -589,7 +594,7 @@ namespace MediafireSDK
                     }
                     else if (TheUpType.Equals(UploadTypes.String))
                     {
-                        streamContent = new StringContent(File.ReadAllText(FileToUP.ToString()));
+                        streamContent = new StringContent(FileToUP.ToString());
                     }
 
                     MultipartsformData.Add(streamContent, "file", Filename);

@@ -1,5 +1,5 @@
 using MediafireSDK.JSON;
-using MediafireSDK.Utilitiez;
+using static MediafireSDK.Utilitiez;
 using System;
 using System.Threading;
 using System.Threading.Tasks;
@@ -46,7 +46,7 @@ namespace MediafireSDK
         /// The folder IDs are handed to the Files client as they are, so the zip covers every
         /// stored folder in one archive.
         /// </summary>
-        public async Task DownloadAsZip(string ZipSaveDir, string ZipFileName, IProgress<Utilitiez.ReportStatus> ReportCls = null, CancellationToken token = default(CancellationToken))
+        public async Task DownloadAsZip(string ZipSaveDir, string ZipFileName, IProgress<ReportStatus> ReportCls = null, CancellationToken token = default(CancellationToken))
         {
             MClient clint = new MClient(Basic.authToken, Basic.Email, Basic.Password, Basic.ConnectionSetting);
             await clint.Data.Files(FoldersID).DownloadAsZip(ZipSaveDir, ZipFileName, ReportCls, token);

@@ -2,7 +2,7 @@ using MediafireSDK.JSON;
 using System;
 using System.Threading;
 using System.Threading.Tasks;
-using Utilitiez;
+using static MediafireSDK.Utilitiez;
 
 namespace MediafireSDK
 {

@@ -1,6 +1,6 @@
 using MediafireSDK.JSON;
 using System.Threading.Tasks;
-using Utilitiez;
+using static MediafireSDK.Utilitiez;
 
 namespace MediafireSDK
 {

@@ -2,7 +2,7 @@ using MediafireSDK.JSON;
 using System;
 using System.Collections.Generic;
 using System.Threading.Tasks;
-using Utilitiez;
+using static MediafireSDK.Utilitiez;
 
 namespace MediafireSDK
 {

@@ -1,5 +1,5 @@
 using MediafireSDK.JSON;
-using MediafireSDK.Utilitiez;
+using static MediafireSDK.Utilitiez;
 using Newtonsoft.Json;
 using System;
 using System.IO.Compression;
@@ -38,13 +38,15 @@ namespace MediafireSDK
                 m_CloseConnection = Settings.CloseConnection ?? true;
                 m_TimeOut = Settings.TimeOut ?? TimeSpan.FromMinutes(60);
             }
-            if (!string.IsNullOrEmpty(SessionToken))
+            if (!string.IsNullOrEmpty(SessionToken) && (renewLoop == null || renewLoop.IsCompleted))
             {
-                // Not awaited: the loop runs in the background for the life of the process,
-                // renewing every 9 minutes, and each new MClient starts another loop.
-                RenewTokenInLOOP(TimeSpan.FromMinutes(9));
+                // Not awaited: one loop runs in the background for the life of the process,
+                // renewing the shared token every 9 minutes.
+                renewLoop = RenewTokenInLOOP(TimeSpan.FromMinutes(9));
             }
         }
+
+        static Task renewLoop;
 
         async public Task<bool> RenewTokenInLOOP(TimeSpan interval)
         {

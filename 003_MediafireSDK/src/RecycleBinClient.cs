@@ -1,5 +1,5 @@
 using MediafireSDK.JSON;
-using MediafireSDK.Utilitiez;
+using static MediafireSDK.Utilitiez;
 using Newtonsoft.Json;
 using System.Net.Http;
 using System.Threading.Tasks;

@@ -1,5 +1,5 @@
 using MediafireSDK.JSON;
-using MediafireSDK.Utilitiez;
+using static MediafireSDK.Utilitiez;
 using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 using System.Linq;
@@ -14,7 +14,7 @@ namespace MediafireSDK
         /// The root is addressed by an empty folder_key in the calls below, so no ID is exposed
         /// here.
         /// </summary>
-        public string RootID => null;
+        public string RootID => string.Empty;
 
         public async Task<JSON_SearchRoot> Search(string SearchKeyword, FilesFilterEnum? Filter = null, SortEnum Sort = SortEnum.asc, int Limit = 1000, int Offset = 1)
         {
