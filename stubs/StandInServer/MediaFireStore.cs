@@ -88,46 +88,15 @@ namespace StandInServer
         }
     }
 
-    /// <summary>Writes a zip archive with stored (uncompressed) entries.</summary>
+    /// <summary>Writes a zip archive of the given entries.</summary>
     static class MfZip
     {
-        static readonly uint[] table = Enumerable.Range(0, 256).Select(n =>
-        {
-            uint c = (uint)n;
-            for (int k = 0; k < 8; k++) c = (c & 1) != 0 ? 0xEDB88320 ^ (c >> 1) : c >> 1;
-            return c;
-        }).ToArray();
-
-        static uint Crc(byte[] data)
-        {
-            uint c = 0xFFFFFFFF;
-            foreach (byte b in data) c = table[(c ^ b) & 0xFF] ^ (c >> 8);
-            return c ^ 0xFFFFFFFF;
-        }
-
         public static byte[] Write(IEnumerable<KeyValuePair<string, byte[]>> entries)
         {
             var ms = new MemoryStream();
-            var w = new BinaryWriter(ms);
-            var central = new MemoryStream();
-            var cw = new BinaryWriter(central);
-            int count = 0;
-            foreach (var e in entries)
-            {
-                byte[] name = Encoding.UTF8.GetBytes(e.Key);
-                uint crc = Crc(e.Value), offset = (uint)ms.Position;
-                w.Write(0x04034b50u); w.Write((ushort)20); w.Write((ushort)0x0800); w.Write((ushort)0); w.Write(0x50210000u);
-                w.Write(crc); w.Write((uint)e.Value.Length); w.Write((uint)e.Value.Length); w.Write((ushort)name.Length); w.Write((ushort)0);
-                w.Write(name); w.Write(e.Value);
-                cw.Write(0x02014b50u); cw.Write((ushort)20); cw.Write((ushort)20); cw.Write((ushort)0x0800); cw.Write((ushort)0); cw.Write(0x50210000u);
-                cw.Write(crc); cw.Write((uint)e.Value.Length); cw.Write((uint)e.Value.Length); cw.Write((ushort)name.Length);
-                cw.Write((ushort)0); cw.Write((ushort)0); cw.Write((ushort)0); cw.Write((ushort)0); cw.Write(0u); cw.Write(offset); cw.Write(name);
-                count++;
-            }
-            uint start = (uint)ms.Position;
-            w.Write(central.ToArray());
-            w.Write(0x06054b50u); w.Write((ushort)0); w.Write((ushort)0); w.Write((ushort)count); w.Write((ushort)count);
-            w.Write((uint)central.Length); w.Write(start); w.Write((ushort)0);
+            using (var zip = new System.IO.Compression.ZipArchive(ms, System.IO.Compression.ZipArchiveMode.Create, true))
+                foreach (var e in entries)
+                    using (var s = zip.CreateEntry(e.Key).Open()) s.Write(e.Value, 0, e.Value.Length);
             return ms.ToArray();
         }
     }
