@@ -35,7 +35,7 @@ Public Class DataGridViewLogRow
 
             Case LoggingTable.LoggingEnum.Copy
                 Return My.Resources.log_copy_16
-            Case LoggingTable.LoggingEnum.Create_Folder
+            Case LoggingTable.LoggingEnum.Create
                 Return My.Resources.folder_16
             Case LoggingTable.LoggingEnum.Delete
                 Return My.Resources.log_delete_16
@@ -45,7 +45,7 @@ Public Class DataGridViewLogRow
                 Return My.Resources.log_move_16
             Case LoggingTable.LoggingEnum.Rename
                 Return My.Resources.log_rename_16
-            Case LoggingTable.LoggingEnum.SendEmail
+            Case LoggingTable.LoggingEnum.Send
                 Return My.Resources.log_send_16
             Case LoggingTable.LoggingEnum.Share
                 Return My.Resources.log_share_16

@@ -1,7 +1,7 @@
 Imports MediaFire_Explorer.MainForm
 Imports System.Net
 
-Public Class FuncCore
+Partial Public Class FuncCore
 
     Public Async Function GetTinyUrl(ByVal Url As String) As Task(Of String)
 

@@ -61,6 +61,8 @@ Partial Public Class MainForm
         ProgressIndicator1.Stop()
     End Sub
     Sub CreateDB()
+        ' A first start has no Settings folder yet; the databases are created inside it.
+        IO.Directory.CreateDirectory(Application.StartupPath + "\Settings")
         Try
             ' Each call opens the file and disposes it at the end of the Using block, so the
             ' database is not held open between calls.
@@ -123,12 +125,11 @@ Partial Public Class MainForm
         Dim jhn As Object = e
     End Sub
     ''' <summary>
-    ''' Clears both ChildNodes and Nodes before reloading. With LopBool False the node is left
+    ''' Clears the node's children before reloading. With LopBool False the node is left
     ''' empty.
     ''' </summary>
-    Public Async Function RefreshAfterTaskFire(ByVal DestinationNode As CustomsItemNode, ByVal LopBool As Boolean) As Task
+    Public Async Function RefreshAfterTaskFire(ByVal DestinationNode As CustomsItemNode, Optional ByVal LopBool As Boolean = True) As Task
 
-        DestinationNode.ChildNodes.Clear()
         DestinationNode.Nodes.Clear()
         ' Reloads only the first page, up to 200 items. Items beyond that are not shown again
         ' until more pages are requested.
@@ -139,13 +140,12 @@ Partial Public Class MainForm
     ''' </summary>
     Public Async Function RefreshAfterTaskFire2(ByVal tASK As tSK, Optional ByVal SourceNode As List(Of CustomsItemNode) = Nothing, Optional ByVal DestinationNode As List(Of CustomsItemNode) = Nothing) As Task
         Select Case tASK
-            Case tSK.CopyTo
+            Case tSK.COPY
                 ' Destinations are reloaded one after another. Each await finishes before the next
                 ' folder is cleared.
                 For Each p As CustomsItemNode In DestinationNode
 
 
-                    p.ChildNodes.Clear()
                     Dim Parent As TreeListNode = p.Parent
                     p.Nodes.Clear()
                     If p IsNot Nothing Then
@@ -153,10 +153,10 @@ Partial Public Class MainForm
                     End If
 
                 Next
-            Case tSK.MoveTo
+            Case tSK.MOVE
                 For Each s As CustomsItemNode In SourceNode
                     SourceNode.ForEach(Sub(c)
-                                           Dim TSrcParent As TreeListNode = c.NodeParent
+                                           Dim TSrcParent As TreeListNode = c.Parent
                                            Do Until TSrcParent Is Nothing
                                                TSrcParent = TSrcParent.Parent
                                            Loop
@@ -165,7 +165,6 @@ Partial Public Class MainForm
                 For Each p As CustomsItemNode In DestinationNode
 
 
-                    p.ChildNodes.Clear()
                     Dim Parent As TreeListNode = p.Parent
                     p.Nodes.Clear()
 
@@ -245,6 +244,8 @@ Partial Public Class MainForm
         fK.SubItems.Add(fK._SubFilesCount)
         Return fK
     End Function
+' Builds a node from a mixed folder/file entry (JSON_FileFolderMetadata), a type no SDK file holds; nothing calls it.
+#If False Then
     ''' <summary>
     ''' For a type other than 0 or 1, this returns an empty node with no text and no sub-items.
     ''' </summary>
@@ -297,6 +298,7 @@ Partial Public Class MainForm
         End If
         Return mxedNode
     End Function
+#End If
     Private Async Sub B_LoadMore_Click(sender As Object, e As EventArgs) Handles B_LoadMore.Click
         Dim x As Object = sender
         Dim xE As Object = e

@@ -19,42 +19,25 @@ Partial Public Class MainForm
 
 
     Private Async Sub MB_Rename_Click(sender As Object, e As EventArgs) Handles MB_Rename.Click
-#Disable Warning BC42016
+        If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-#Enable Warning BC42016
-        Dim Old_name = _Node.Text
-
-        Dim New_Name = InputBoxEx.Show(Me, TreeListView1.SelectedItems(0).Text,
-                                       "Rename to", "Rename", SystemIcons.Shield, False)
-
-        ' Nothing means the input box was cancelled. An unchanged name needs no request.
-        If New_Name Is Nothing OrElse ((New_Name) = (Old_name)) Then Return
-
-        Dim mdf = _Node.ApplyActionRename
-
-        ' OrElse short-circuits here. The awaited duplicate check runs only after the
-        ' 255-character limit and the special-character check pass. A True from any check ends the
-        ' rename without sending a request.
-        If New_Name.Length > 255 OrElse mdf.SpecialCharacterCheck(New_Name, _Node._FileOrFolder) _
-         OrElse Await mdf.DuplicationChecker(New_Name, _Node) OrElse mdf.ExtensionCheck(New_Name, _Node) Then Return
-
-        Dim b = Await mdf.Rename(New_Name, _Node)
-        If b Then
-            If Not File.Exists(_Node.ThumbName) Then
-                Dim res = Await mdf.GetThumbnail(_Node.ThumbName, _Node, True)
-            End If
-
-            If _Node.ThumbName IsNot Nothing AndAlso File.Exists(_Node.ThumbName) Then
-                ' String.Replace swaps every occurrence of the old name anywhere in the path,
-                ' including in folder parts.
-                Dim New_ThumbName = _Node.ThumbName.Replace(Old_name, New_Name)
-                IO.File.Move(_Node.ThumbName, New_ThumbName)
-            End If
-
-            ' The node's thumbnail path is reset to <_ID>.jpg under _ThumbsPath, which does not
-            ' depend on the name or on where the file was moved above.
-            _Node.ThumbName = IO.Path.Combine(_ThumbsPath, _Node._ID & ".jpg")
-        End If
+        Dim IsFile = _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File
+        Using RN As New _Rename
+            RN.T_Ext.Text = If(IsFile, Path.GetExtension(_Node._Name), String.Empty)
+            RN.T_FileName.Text = If(IsFile, Path.GetFileNameWithoutExtension(_Node._Name), _Node._Name)
+            If RN.ShowDialog() <> DialogResult.OK Then Return
+            ' Nothing to send when the name is unchanged.
+            Dim New_Name = RN.T_FileName.Text & RN.T_Ext.Text
+            If String.IsNullOrEmpty(RN.T_FileName.Text) OrElse New_Name = _Node._Name Then Return
+            Try
+                If IsFile Then Await mdfr.Data.File(_Node._ID).Rename(New_Name) Else Await mdfr.Data.Folder(_Node._ID).Rename(New_Name)
+                _Node.Text = New_Name
+                _Node._Name = New_Name
+                FuncCore.Logging(LoggingTable.LoggingEnum.Rename, New_Name)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
+        End Using
     End Sub
 
 
@@ -62,112 +45,57 @@ Partial Public Class MainForm
 
     Private Async Sub MB_Download_Click(sender As Object, e As EventArgs) Handles MB_Download.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
-
-        Dim _Node As CustomsItemNode
-        If Me.WindowState = FormWindowState.Minimized Then Me.WindowState = FormWindowState.Normal
-        Me.Activate()
-        ' The main form stays hidden during the dialog and the awaited download, and is restored
-        ' and activated afterwards.
-        Me.Hide()
-        Using dd As New _Download
-            If dd.ShowDialog(Me) = DialogResult.OK Then
-                _Node = TreeListView1.SelectedItems(0)
-                Dim mdf = _Node.ApplyActionDownload
-
-                Dim result = Await mdf.download(_Node, dd._SelectedSavePath)
-                ' Item2 is the saved local path. Nothing more happens unless that file exists.
-                If File.Exists(result.Item2) Then
-                    Dim CopyBool As CopyBoolParams = result.Item3
-                    If CopyBool.Extract Then
-
-                        MainStatus = MainStatusTXT & " - Extracting : " & Path.GetFileNameWithoutExtension(result.Item2)
-                        ' The downloaded archive is deleted only when both Extract and
-                        ' DeleteAsExtract are set.
-                        If CopyBool.DeleteAsExtract Then IO.File.Delete(result.Item2)
-                    End If
-                End If
-
-            End If
+        Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
+        If _Node._FileOrFolder <> CustomsItemNode.TyPeEnum.File Then Return
+        Using dd As New FolderBrowserDialog
+            If dd.ShowDialog(Me) <> DialogResult.OK Then Return
+            Try
+                P_Down_Progress.Visible = True
+                Await mdfr.Data.File(_Node._ID).DownloadLarge(dd.SelectedPath, _Node._Name, UPprog_ReportCls)
+                FuncCore.Logging(LoggingTable.LoggingEnum.Download, _Node._Name)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
         End Using
-        Me.Show()
-        If Me.WindowState = FormWindowState.Minimized Then Me.WindowState = FormWindowState.Normal
-        Me.Activate()
     End Sub
 
 
     Private Async Sub MB_UploadFile_Click(sender As Object, e As EventArgs) Handles MB_UploadFile.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim selectednode As CustomsItemNode = TreeListView1.SelectedItems(0)
-        ' This returns when the node's Text is Nothing; the double negative reads as "Text Is
-        ' Nothing".
-        If Not selectednode.Text IsNot Nothing Then Return
-
-
-        Try
-            Dim uploadFolderAdapter As UploadParams
-
-            Using _Fileopen = New VistaOpenFileDialog()
-
-
-                With _Fileopen
-                    .Multiselect = True
-                    ' A Return inside Using still disposes the dialog.
-                    If .ShowDialog() <> DialogResult.OK Then Return
-                    Dim _CopyBool As CopyBoolParams
-#Disable Warning BC42016
-                    Dim [each] = .FileNames
-#Enable Warning BC42016
-                    Dim UploadedNodes As List(Of MediaFire_File) = Nothing
-                    Dim AlreadyExistedInUploadFile As New List(Of String)
-                    Dim FailedFiles As New List(Of String)
-
-                    Using dq = New _ExtractAndUpload()
-
-                        If dq.ShowDialog() <> DialogResult.OK Then Return
-
-                        _CopyBool = dq._Copy_Bool
-
-                        uploadFolderAdapter = New UploadParams([each], _CopyBool)
-
-                        Dim task1 = Await selectednode.ApplyActionUpload.UploadSingleOrMultiFiles_Advance(uploadFolderAdapter)
-
-                        UploadedNodes = task1.Item1
-                        AlreadyExistedInUploadFile = task1.Item2
-                        FailedFiles = task1.Item3
-
-                    End Using
-
-
-                End With
-            End Using
-
-            If uploadFolderAdapter.Files_Location Is Nothing OrElse uploadFolderAdapter.Files_Location.Length = 0 Then Return
-            ' Local deletion is considered only when the options dialog set DeleteAfterUploading.
-            If uploadFolderAdapter._CopyBool Is Nothing OrElse Not uploadFolderAdapter._CopyBool.DeleteAfterUploading Then Return
-
-            ' Local source files are deleted all or nothing: only when every path in
-            ' Files_Location ends with "Uploaded" is the whole array deleted, so one path without
-            ' that suffix keeps every file in place.
-            Dim Existsfiles As String() =
-                 uploadFolderAdapter.Files_Location.Where(Function(vas) vas.EndsWith("Uploaded")).ToArray
-            If (uploadFolderAdapter.Files_Location.Count = Existsfiles.Count) Then FuncCore.Delete(Existsfiles)
-
-        Catch
-        End Try
+        If selectednode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Return
+        Using _Fileopen = New VistaOpenFileDialog()
+            _Fileopen.Multiselect = True
+            If _Fileopen.ShowDialog() <> DialogResult.OK Then Return
+            Await UploadFiles(_Fileopen.FileNames, selectednode)
+        End Using
     End Sub
 
+    ''' <summary>
+    ''' Uploads each local file into the folder of the node, then reloads that folder.
+    ''' </summary>
+    Friend Async Function UploadFiles(FilePaths As String(), ToNode As CustomsItemNode) As Task
+        ProgressIndicator1.Start()
+        P_Up_Progress.Visible = True
+        Try
+            For Each f In FilePaths
+                Await mdfr.Data.Folder(ToNode._ID).UploadLarge(f, UploadTypes.FilePath, Path.GetFileName(f), IfAlreadyExist.keep, UPprog_ReportCls)
+                FuncCore.Logging(LoggingTable.LoggingEnum.Upload, f)
+            Next
+            Await RefreshAfterTaskFire(ToNode, True)
+        Catch ex As MediafireException
+            ThrowError(ex.Message)
+        End Try
+        ProgressIndicator1.Stop()
+    End Function
+
     Private Async Sub MB_UploadFolder_Click(sender As Object, e As EventArgs) Handles MB_UploadFolder.Click
-
+        If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim selectednode As CustomsItemNode = TreeListView1.SelectedItems(0)
-        If Not selectednode.Text IsNot Nothing Then Return
-
-
-#Disable Warning BC42016
+        If selectednode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Return
         Using dq = New FolderBrowserDialog()
-
             dq.ShowNewFolderButton = True
-            If dq.ShowDialog(New WindowWrapper(Me.Handle)) <> DialogResult.OK Then Return
-
+            If dq.ShowDialog(Me) <> DialogResult.OK Then Return
             Await POST_UploadFolder(dq.SelectedPath, (selectednode)._ID)
         End Using
     End Sub
@@ -175,112 +103,40 @@ Partial Public Class MainForm
 #Enable Warning BC42016
 
     Friend Async Function POST_UploadFolder(FolderLocalPath As String, UploadToFolderID As String) As Task
-
-        ' The target is looked up by ID, so a node no longer in the tree ends the call quietly.
-        Dim selectednode = TreeListView1.NodeByID(UploadToFolderID)
-
-        If selectednode Is Nothing Then Return
-
-#Disable Warning BC42016
-
         Dim root As New DirectoryInfo(FolderLocalPath)
-
-        If root Is Nothing OrElse Not root.Exists Then Return
-#Enable Warning BC42016
-
-        ' This counts files in all subfolders. An empty tree returns without contacting the
-        ' service.
-        Dim _FilesInFolder() = IO.Directory.GetFiles(root.FullName, "*", SearchOption.AllDirectories)
-
-        If _FilesInFolder.Length = 0 Then Return
-
-
-        ' FilesCheck is turned off for folder uploads.
-        Dim _CopyBool As New CopyBoolParams With {.FilesCheck = False}
-        Dim uploadFolderAdapter = New UploadParams(root.FullName, _CopyBool)
-
-        Dim AlreadyExists As New List(Of MediaFire_File)
-        Dim AddedSuccessfully As New List(Of MediaFire_File)
-        Dim FailedFiles As New List(Of String)
-
-#Disable Warning BC42016
-        Dim objParent3 = selectednode.ApplyActionUpload
-
-#Enable Warning BC42016
-
-        Dim customTask = objParent3.UploadFolder_Advance(uploadFolderAdapter)
-
-
-        Await customTask
-
-        ' The task has already completed here, so Result does not block.
-        Dim res = customTask.Result
-
-
-        If res.Item1.Count > 0 Then
-            ' Only the parent folder of the last item in the result is refreshed. Other folders
-            ' reached by a nested upload keep their current listing until they are refreshed.
-            Dim lastItemModify = res.Item1(res.Item1.Count - 1)
-            Dim _LastParent As CustomsItemNode = objParent3.GetFolderContent_byPath(lastItemModify.Parent)
-
-            'refresh the parent folder of uploaded file
-            RefreshAfterTaskFire(_LastParent)
-        End If
+        If Not root.Exists Then Return
+        Try
+            ' The local folder is created under the target, then its files and sub-folders go into it.
+            Dim created = Await mdfr.Data.Folder(UploadToFolderID).Create(root.Name, True)
+            Dim NewID = created.response.FolderID
+            For Each f In root.GetFiles()
+                Await mdfr.Data.Folder(NewID).UploadLarge(f.FullName, UploadTypes.FilePath, f.Name, IfAlreadyExist.keep, UPprog_ReportCls)
+            Next
+            For Each d In root.GetDirectories()
+                Await POST_UploadFolder(d.FullName, NewID)
+            Next
+        Catch ex As MediafireException
+            ThrowError(ex.Message)
+        End Try
     End Function
 
     Private Async Sub MB_UploadCompressedFile_Click(sender As Object, e As EventArgs) Handles MB_UploadCompressedFile.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim selectednode As CustomsItemNode = TreeListView1.SelectedItems(0)
-        If Not selectednode.Text IsNot Nothing Then Return
-
-
-        Try
-            Dim uploadFolderAdapter As UploadParams
-
-            Using _Fileopen = New VistaOpenFileDialog()
-
-
-                With _Fileopen
-                    .Multiselect = True
-                    If .ShowDialog() <> DialogResult.OK Then Return
-                    Dim _CopyBool As CopyBoolParams
-#Disable Warning BC42016
-                    Dim [each] = .FileNames
-#Enable Warning BC42016
-                    Dim UploadedNodes As List(Of MediaFire_File) = Nothing
-                    Dim AlreadyExistedInUploadFile As New List(Of String)
-                    Dim FailedFiles As New List(Of String)
-
-                    Using dq = New _ExtractAndUpload()
-
-                        If dq.ShowDialog() <> DialogResult.OK Then Return
-
-                        _CopyBool = dq._Copy_Bool
-
-                        uploadFolderAdapter = New UploadParams([each], _CopyBool)
-
-                        Dim task1 = Await selectednode.ApplyActionUpload.UploadSingleOrMultiFiles_Advance(uploadFolderAdapter)
-
-                        UploadedNodes = task1.Item1
-                        AlreadyExistedInUploadFile = task1.Item2
-                        FailedFiles = task1.Item3
-
-                    End Using
-
-
-                End With
-            End Using
-
-            If uploadFolderAdapter.Files_Location Is Nothing OrElse uploadFolderAdapter.Files_Location.Length = 0 Then Return
-            If uploadFolderAdapter._CopyBool Is Nothing OrElse Not uploadFolderAdapter._CopyBool.DeleteAfterUploading Then Return
-
-            Dim Existsfiles As String() =
-                 uploadFolderAdapter.Files_Location.Where(Function(vas) vas.EndsWith("Uploaded")).ToArray
-            If (uploadFolderAdapter.Files_Location.Count = Existsfiles.Count) Then FuncCore.Delete(Existsfiles)
-
-        Catch
-        End Try
-
+        If selectednode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Return
+        Using ACF As New _AddCompressedFile
+            If ACF.ShowDialog() <> DialogResult.OK Then Return
+            ProgressIndicator1.Start()
+            Try
+                For Each itm In ACF.ExtractedStreams
+                    Await mdfr.Data.Folder(selectednode._ID).Upload(itm.ByteArr, UploadTypes.BytesArry, itm.ByteArrName, IfAlreadyExist.keep, UPprog_ReportCls)
+                Next
+                Await RefreshAfterTaskFire(selectednode, True)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
+            ProgressIndicator1.Stop()
+        End Using
     End Sub
 
     Private Async Sub MB_UploadUrl_Click(sender As Object, e As EventArgs) Handles MB_UploadUrl.Click
@@ -289,7 +145,7 @@ Partial Public Class MainForm
         Dim selectednode As CustomsItemNode = TreeListView1.SelectedItems(0)
         If Not selectednode.Text IsNot Nothing Then Return
 
-        Using M As New _UploadUrl
+        Using M As New _AddUrls
             If M.ShowDialog() = DialogResult.OK Then
 
 
@@ -309,99 +165,37 @@ Partial Public Class MainForm
     End Sub
 
     Private Async Sub TreeListViewOnDragDrop(sender As Object, e As DragEventArgs) Handles TreeListView1.DragDrop
-
-
-        ' Drops show no options dialog, so a default CopyBoolParams decides the deletion check
-        ' below.
-        Dim _CopyBool As New CopyBoolParams
-        ' The drop target is the currently selected node, not the node under the cursor.
+        If TreeListView1.SelectedItems.Count = 0 OrElse Not e.Data.GetDataPresent(DataFormats.FileDrop) Then Return
         Dim selectednode As CustomsItemNode = TreeListView1.SelectedItems(0)
-        If Not selectednode.Text IsNot Nothing Then Return
-
-
-        Dim uploadFolderAdapter As UploadParams
-
-        Dim [each] = (CType(e.Data.GetData(DataFormats.FileDrop), String()))
-        Dim UploadedNodes As List(Of MediaFire_File)
-        Dim AlreadyExistedInUploadFile As New List(Of String)
-        Dim FailedFiles As New List(Of String)
-
-        ProgressIndicator1.Start()
-
-        uploadFolderAdapter = New UploadParams([each], _CopyBool)
-
-#Disable Warning BC42016
-        Dim task1 = Await selectednode.ApplyActionUpload.UploadSingleOrMultiFiles_Advance(uploadFolderAdapter)
-#Enable Warning BC42016
-        UploadedNodes = task1.Item1
-        AlreadyExistedInUploadFile = task1.Item2
-        FailedFiles = task1.Item3
-
-        ProgressIndicator1.Stop()
-        If uploadFolderAdapter.Files_Location Is Nothing OrElse uploadFolderAdapter.Files_Location.Length = 0 Then Return
-        If uploadFolderAdapter._CopyBool Is Nothing OrElse Not uploadFolderAdapter._CopyBool.DeleteAfterUploading Then Return
-
-        Dim Existsfiles As String() =
-              uploadFolderAdapter.Files_Location.Where(Function(vas) vas.EndsWith("Uploaded")).ToArray
-
-        If (uploadFolderAdapter.Files_Location.Count = Existsfiles.Count) Then FuncCore.Delete(Existsfiles)
-
+        If selectednode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Return
+        Await UploadFiles(CType(e.Data.GetData(DataFormats.FileDrop), String()), selectednode)
     End Sub
 
 
     Private Async Sub MB_Update_Click(sender As Object, e As EventArgs) Handles MB_Update.Click
+        If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-
-        ' For folders this button deletes after a confirmation. Files go through Update_File
-        ' instead.
-        If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.Directory Then
-
-            Dim _Result = MessageBox.Show(Me, "Are you sure you want Delete '" &
-                                          _Node.Text & "' Folder", "Warning Message", MessageBoxButtons.YesNo)
-
-            If _Result = DialogResult.No Then Return
-
-            Dim mediafireCore = _Node.ApplyActionDelete
-            ' The parent is taken before the delete, so the refresh does not depend on the removed
-            ' node.
-            Dim ParentNode = _Node.getParentFolder
-            Dim a = Await mediafireCore.Delete_Folder(_Node)
-
-            RefreshAfterTaskFire(ParentNode)
-
-        Else
-
-            ' A file whose recorded local fileName no longer exists is skipped. A node with no
-            ' fileName still goes through.
-            If _Node.fileName IsNot Nothing AndAlso Not File.Exists(_Node.fileName) Then Return
-            Dim mediafireCore = _Node.ApplyActionDelete
-            Dim ParentNode = _Node.getParentFolder
-            Dim a = Await mediafireCore.Update_File(_Node)
-
-            RefreshAfterTaskFire(ParentNode)
-
-        End If
-
+        ' Only a file's content can be replaced.
+        If _Node._FileOrFolder <> CustomsItemNode.TyPeEnum.File Then Return
+        Using _Fileopen As New OpenFileDialog
+            If _Fileopen.ShowDialog() <> DialogResult.OK Then Return
+            Try
+                Await mdfr.Data.File(_Node._ID).Update(_Fileopen.FileName, UploadTypes.FilePath, _Node._Name, UPprog_ReportCls)
+                Await RefreshAfterTaskFire(CType(_Node.Parent, CustomsItemNode), True)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
+        End Using
     End Sub
 
     Private Sub MB_CheckChildNodes_Click(sender As Object, e As EventArgs) Handles MB_CheckChildNodes.Click
-
+        If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-
-        If Not _Node._CheckedChildNodes Then
-
-            _Node.CheckChildrenNodes = True
-            _Node._CheckedChildNodes = True
-
-
-        Else
-
-
-            _Node.CheckChildrenNodes = False
-            _Node._CheckedChildNodes = False
-
-        End If
-
+        ' Toggles the checks of the direct children.
+        _Node._CheckedChildNodes = Not _Node._CheckedChildNodes
+        For Each n As WinControls.ListView.TreeListNode In _Node.Nodes
+            n.Checked = _Node._CheckedChildNodes
+        Next
     End Sub
 
     Private Sub MB_Refresh_Click(sender As Object, e As EventArgs) Handles MB_Refresh.Click
@@ -416,203 +210,103 @@ Partial Public Class MainForm
     End Sub
 
     Private Async Sub MB_OneTimeDownloadLink_Click(sender As Object, e As EventArgs) Handles MB_OneTimeDownloadLink.Click
+        If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-        Dim fdst = _Node.ApplyActionLinks
         If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then
-
-            Dim sharedLink = Await fdst.Links_OneTimeLink(_Node)
-
-            If sharedLink.Item1 = MediafireClientMessagez.Failure_Empty_content Then Return
-            ' Each returned link goes on its own line of the clipboard text.
-            Dim Clipboardtext As String = String.Join(Environment.NewLine, sharedLink.Item3)
-
-
-            L_status.Text = sharedLink.Item2
-
-            FuncCore.Logging(LoggingTable.LoggingEnum.Share, L_status.Text)
-
-            Clipboard.SetText(Clipboardtext)
-
+            Try
+                Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.one_time)
+                Dim Clipboardtext As String = links.response.links(0).one_time.download
+                L_status.Text = Clipboardtext
+                FuncCore.Logging(LoggingTable.LoggingEnum.Share, L_status.Text)
+                Clipboard.SetText(Clipboardtext)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
         End If
-
-
     End Sub
 
 
     Private Async Sub MB_DirectLink_Click(sender As Object, e As EventArgs) Handles MB_DirectLink.Click
+        If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-        Dim fdst = _Node.ApplyActionLinks
         If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then
-
-            Dim sharedLink = Await fdst.Links_DirectDownload(_Node)
-            If sharedLink.Item1 = MediafireClientMessagez.Failure_Empty_content Then Return
-            Dim Clipboardtext As String = String.Join(Environment.NewLine, sharedLink.Item3)
-
-
-            L_status.Text = sharedLink.Item2
-
-            FuncCore.Logging(LoggingTable.LoggingEnum.Share, L_status.Text)
-
-            Clipboard.SetText(Clipboardtext)
-
+            Try
+                Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
+                Dim Clipboardtext As String = links.response.links(0).direct_download
+                L_status.Text = Clipboardtext
+                FuncCore.Logging(LoggingTable.LoggingEnum.Share, L_status.Text)
+                Clipboard.SetText(Clipboardtext)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
         End If
     End Sub
 
 
     Private Async Sub DirectLinkOfAllCheckedItemsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DirectLinkOfAllCheckedItemsToolStripMenuItem.Click
-
-
-        Dim mydata = TreeListView1.CheckedItems
-        If mydata.Count = 0 Then Return
-
+        Dim _List = GetCheckedNodes().Where(Function(n) n._FileOrFolder = CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToList
+        If _List.Count = 0 Then Return
         ProgressIndicator1.Start()
-
-        Dim _ItemNode As CustomsItemNode
-        Dim _List As New List(Of CustomsItemNode)
-
-        For Each nod In mydata
-            _ItemNode = CType(nod, CustomsItemNode)
-
-            ' Checked folders are dropped and only files get links. Here the links go to the
-            ' status line and the log, not the clipboard.
-            If _ItemNode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then _List.Add(_ItemNode)
-
-        Next
-
-
-        Dim fdst = TreeListView1.RootNode.ApplyActionLinks
-
-
-        Dim sharedLink = Await fdst.Links_DirectDownload(_List)
-
-
-        If sharedLink.Item1 = MediafireClientMessagez.Failure_Empty_content Then Return
-        Dim Clipboardtext As String = String.Join(Environment.NewLine, sharedLink.Item3)
-
-
-        L_status.Text = sharedLink.Item2
-
-        FuncCore.Logging(LoggingTable.LoggingEnum.Share, L_status.Text)
-
-
+        Try
+            Dim links = Await mdfr.Share.GetFilesLinks(_List, LinkTypeEnum.direct_download)
+            Dim Clipboardtext As String = String.Join(Environment.NewLine, links.response.links.Select(Function(l) l.direct_download))
+            L_status.Text = $"<{_List.Count}> direct links copied"
+            FuncCore.Logging(LoggingTable.LoggingEnum.Share, Clipboardtext)
+            Clipboard.SetText(Clipboardtext)
+        Catch ex As MediafireException
+            ThrowError(ex.Message)
+        End Try
         ProgressIndicator1.Stop()
     End Sub
 
     Private Async Sub MB_SetPublic_Click(sender As Object, e As EventArgs) Handles MB_SetPublic.Click
+        If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _node As CustomsItemNode = TreeListView1.SelectedItems(0)
-        Dim mdf = _node.ApplyActionPrivacy
-        ' CBool maps a zero enum value to False and any other value to True. This call passes the
-        ' negation of that for Public.
-        Dim result = Await mdf.Set_Privacy_Node(_node, Not CBool(PrivacyEnum.Public))
-
-        If result Then _node.FileViewChanged()
-
+        Await SetPrivacy({_node}.ToList, PrivacyEnum.public)
     End Sub
 
     Private Async Sub PublicAllCheckedItemsToolStripMenuItem_Click(sender As Object, e As EventArgs) _
         Handles PublicAllCheckedItemsToolStripMenuItem.Click
-
-        Dim mydata = TreeListView1.CheckedItems
-        If mydata.Count = 0 Then Return
-
-        ProgressIndicator1.Start()
-
-        Dim _ItemNode As CustomsItemNode
-        Dim _List As New List(Of CustomsItemNode)
-
-        For Each nod In mydata
-            _ItemNode = CType(nod, CustomsItemNode)
-
-            If _ItemNode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then _List.Add(_ItemNode)
-
-        Next
-
-        Dim FilesObtainedFromFolders As CustomNodeCollection =
-            TreeListView1.RootNode.GetFilesBySearch(_List)
-
-        ' AddRange does not remove duplicates, so an item found both in the checked list and by
-        ' GetFilesBySearch appears twice.
-        _List.AddRange(FilesObtainedFromFolders)
-
-
-        ' Only items whose CheckFileViewState is neither -1 nor 1 are kept. The state is computed
-        ' twice for each item.
-        Dim _FileList = _List _
-            .Where(Function(vas) Not vas.Commons().CheckFileViewState(Not CBool(PrivacyEnum.Public)) = -1 AndAlso
-                                Not vas.Commons().CheckFileViewState(Not CBool(PrivacyEnum.Public)) = 1) _
-            .ToList
-
-        If _FileList Is Nothing OrElse _FileList.Count = 0 Then Return
-
-#Disable Warning BC42016
-        Dim vcx = _FileList(0).ApplyActionPrivacy
-#Enable Warning BC42016
-
-
-        ' One action object, taken from the first file, applies the change to the whole list.
-        Dim iResult = Await vcx.Set_Privacy_Node(_FileList, CBool(PrivacyEnum.Public))
-        TreeListView1.UpdateItems()
-
-
-        L_status.Text = iResult.StatusMessage
-
-        ProgressIndicator1.Stop()
+        Await SetPrivacy(GetCheckedNodes(), PrivacyEnum.public)
     End Sub
 
     Private Async Sub MB_SetPrivate_Click(sender As Object, e As EventArgs) Handles MB_SetPrivate.Click
-
         If TreeListView1.SelectedItems.Count = 0 Then Return
-
         Dim _node As CustomsItemNode = TreeListView1.SelectedItems(0)
-        Dim mdf = _node.ApplyActionPrivacy
-        Dim result = Await mdf.Set_Privacy_Node(_node, Not CBool(PrivacyEnum.Private))
-
-        If result Then _node.FileViewChanged()
-
+        Await SetPrivacy({_node}.ToList, PrivacyEnum.private)
     End Sub
 
     Private Async Sub PrivateAllCheckedItemsToolStripMenuItem_Click(sender As Object, e As EventArgs) _
        Handles PrivateAllCheckedItemsToolStripMenuItem.Click
-
-        Dim mydata = TreeListView1.CheckedItems
-        If mydata.Count = 0 Then Return
-
-        ProgressIndicator1.Start()
-
-        Dim _ItemNode As CustomsItemNode
-        Dim _List As New List(Of CustomsItemNode)
-
-        For Each nod In mydata
-            _ItemNode = CType(nod, CustomsItemNode)
-
-            If _ItemNode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then _List.Add(_ItemNode)
-
-        Next
-
-        Dim FilesObtainedFromFolders As CustomNodeCollection =
-            TreeListView1.RootNode.GetFilesBySearch(_List)
-
-        _List.AddRange(FilesObtainedFromFolders)
-
-
-        Dim _FileList = _List _
-            .Where(Function(vas) Not vas.Commons().CheckFileViewState(Not CBool(PrivacyEnum.Private)) = -1 AndAlso
-                                Not vas.Commons().CheckFileViewState(Not CBool(PrivacyEnum.Private)) = 1) _
-            .ToList
-
-        If _FileList Is Nothing OrElse _FileList.Count = 0 Then Return
-
-#Disable Warning BC42016
-        Dim vcx = _FileList(0).ApplyActionPrivacy
-#Enable Warning BC42016
-        Dim iResult = Await vcx.Set_Privacy_Node(_FileList, CBool(PrivacyEnum.Private))
-
-        TreeListView1.UpdateItems()
-
-        L_status.Text = iResult.StatusMessage
-
-        ProgressIndicator1.Stop()
+        Await SetPrivacy(GetCheckedNodes(), PrivacyEnum.private)
     End Sub
+
+    ''' <summary>
+    ''' The checked rows of the tree as nodes.
+    ''' </summary>
+    Friend Function GetCheckedNodes() As List(Of CustomsItemNode)
+        Return TreeListView1.CheckedItems.Cast(Of Object)().Select(Function(nod) CType(nod, CustomsItemNode)).ToList()
+    End Function
+
+    ''' <summary>
+    ''' Changes the privacy of each node, one request per item, and recolours it.
+    ''' </summary>
+    Friend Async Function SetPrivacy(Nodes As List(Of CustomsItemNode), Privacy As PrivacyEnum) As Task
+        If Nodes.Count = 0 Then Return
+        ProgressIndicator1.Start()
+        Try
+            For Each n In Nodes
+                If n._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Await mdfr.Share.ChangeFilePrivacy(n._ID, Privacy) Else Await mdfr.Share.ChangeFolderPrivacy(n._ID, Privacy)
+                n._Privacy = Privacy
+                n._Shared = Privacy = PrivacyEnum.public
+                n.ForeColor = If(n._Shared, Color.FromArgb(0, 97, 213), Color.Black)
+            Next
+            L_status.Text = String.Format("<{0}> Items {1}", Nodes.Count, If(Privacy = PrivacyEnum.public, "Shared", "UnShared"))
+        Catch ex As MediafireException
+            L_status.Text = ex.Message
+        End Try
+        ProgressIndicator1.Stop()
+    End Function
 
 
     Private Sub ShareAllCheckedItemsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShareAllCheckedItemsToolStripMenuItem.Click
@@ -633,7 +327,7 @@ Partial Public Class MainForm
             Using _AddUrls As New _AddUrls
                 With _AddUrls
                     .CB_Shorten.Visible = True
-                    .L_apptitle.Text = "Public Url"
+                    .Text = "Public Url"
                     .T_UrlsLines.Lines = Share_Links.ToArray
                 End With
 
@@ -655,94 +349,61 @@ Partial Public Class MainForm
 
     Private Async Sub B_SendToIDM_Click(sender As Object, e As EventArgs) Handles B_SendToIDM.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
-
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-        ' Only files with a non-empty hash are sent; folders are ignored.
         If _Node._FileOrFolder <> CustomsItemNode.TyPeEnum.Directory AndAlso
             Not String.IsNullOrEmpty(_Node._Hash) Then
-            Dim dwordarray = Await _Node.Commons().GetDirectLink(_Node._ID, SecureKeyEncoder)
-
-
-            Dim strinMF As String = Nothing
-            If dwordarray.Item3 IsNot Nothing AndAlso dwordarray.Item3.Count > 0 Then strinMF = dwordarray.Item3(0)
-            ' An empty link removes the node from the tree view and stops; nothing is sent.
-            If String.IsNullOrEmpty(strinMF) Then TreeListView1.Nodes.removeItem(_Node) : Return
-            strinMF.ExportToIDM(_Node)
-
+            ProgressIndicator1.Start()
+            Try
+                Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
+                Dim strinMF As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(strinMF) Then Return
+                Dim IDMDC As New IDManLib.CIDMLinkTransmitter
+                IDMDC.SendLinkToIDM(sUrl:=strinMF, sReferer:=Nothing, sCookies:=Nothing, sPostData:=Nothing, sUsername:=Nothing,
+                                    sPassword:=Nothing, sLocalPath:=ReadOnlySettings.opt.IDMoutput, sLocalFileName:=_Node._Name, lFilesize:=0)
+            Catch ex As Exception
+                ThrowError(ex.Message)
+            End Try
+            ProgressIndicator1.Stop()
         End If
-
     End Sub
 
 
     Private Async Sub MB_Dropbox_Click(sender As Object, e As EventArgs) Handles MB_Dropbox.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-
         If _Node._FileOrFolder <> CustomsItemNode.TyPeEnum.Directory AndAlso
             Not String.IsNullOrEmpty(_Node._Hash) Then
             ProgressIndicator1.Start()
-            Dim dwordarray = Await _Node.Commons().GetDirectLink(_Node._ID, SecureKeyEncoder)
-
-
-            Dim strinMF As String = Nothing
-            If dwordarray.Item3 IsNot Nothing AndAlso dwordarray.Item3.Count > 0 Then strinMF = dwordarray.Item3(0)
-
-            If String.IsNullOrEmpty(strinMF) Then TreeListView1.Nodes.removeItem(_Node) : Return
-
-            If CloudsLoginAPI._Instance IsNot Nothing AndAlso CloudsLoginAPI._Instance.DropBox_Loggedin Then
-
-                ' A logged-in account gets the link with its parameters removed and a path of "/"
-                ' plus the node text, for example "/video.mp4". The fallback client below gets the
-                ' full link.
-                Dim getFullUrl = strinMF.removeParametres
-                Dim Path = "/" & _Node.Text
-                Await CloudsLoginAPI._Instance.DropBox_Save(getFullUrl, Path)
-
-            Else
-                Await ExpClnt.DropBox_Save(strinMF, "/" & _Node.Text)
-            End If
-
-            MainStatus = "Dropbox : Save from mediafire(URL) Done"
-
+            Try
+                Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
+                Dim strinMF As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(strinMF) Then Return
+                Dim res = Await ExpClnt.Providers.DropboxUpload(strinMF, SentFileType.Url, _Node._Name)
+                L_status.Text = If(res.Success, "Dropbox : Save from mediafire(URL) Done", "Dropbox : failed")
+            Catch ex As Exception
+                ThrowError(ex.Message)
+            End Try
             ProgressIndicator1.Stop()
-
         End If
-
     End Sub
 
 
     Private Async Sub MB_PCloud_Click(sender As Object, e As EventArgs) Handles MB_PCloud.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-
         If _Node._FileOrFolder <> CustomsItemNode.TyPeEnum.Directory AndAlso
             Not String.IsNullOrEmpty(_Node._Hash) Then
             ProgressIndicator1.Start()
-            Dim dwordarray = Await _Node.Commons().GetDirectLink(_Node._ID, SecureKeyEncoder)
-
-
-            Dim strinMF As String = Nothing
-            If dwordarray.Item3 IsNot Nothing AndAlso dwordarray.Item3.Count > 0 Then strinMF = dwordarray.Item3(0)
-
-            If String.IsNullOrEmpty(strinMF) Then TreeListView1.Nodes.removeItem(_Node) : Return
-
-            If CloudsLoginAPI._Instance IsNot Nothing AndAlso CloudsLoginAPI._Instance.Pcloud_loggedin Then
-
-                Dim getFullUrl = strinMF.removeParametres
-                Dim Path = "/" & _Node.Text
-                Await CloudsLoginAPI._Instance.Pcloud_Save(getFullUrl, Path)
-
-            Else
-
-                ' The status is set and the progress indicator stopped only when the fallback save
-                ' returns True.
-                If Await ExpClnt.pCloud_Save(strinMF, _Node.Text) Then
-
-                    MainStatus = "PCloud : Save from mediafire(URL) Done"
-
-                    ProgressIndicator1.Stop()
-                End If
-            End If
+            Try
+                Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
+                Dim strinMF As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(strinMF) Then Return
+                Dim res = Await ExpClnt.Providers.pCloudUpload(strinMF, SentFileType.Url, _Node._Name)
+                L_status.Text = If(res.Success, "PCloud : Save from mediafire(URL) Done", "PCloud : failed")
+            Catch ex As Exception
+                ThrowError(ex.Message)
+            End Try
+            ProgressIndicator1.Stop()
         End If
     End Sub
 
@@ -750,75 +411,39 @@ Partial Public Class MainForm
     Private Async Sub MB_Fembed_Click(sender As Object, e As EventArgs) Handles MB_Fembed.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-
         If _Node._FileOrFolder <> CustomsItemNode.TyPeEnum.Directory AndAlso
             Not String.IsNullOrEmpty(_Node._Hash) Then
             ProgressIndicator1.Start()
-            Dim dwordarray = Await _Node.Commons().GetDirectLink(_Node._ID, SecureKeyEncoder)
-
-
-            Dim strinMF As String = Nothing
-            If dwordarray.Item3 IsNot Nothing AndAlso dwordarray.Item3.Count > 0 Then strinMF = dwordarray.Item3(0)
-
-            If String.IsNullOrEmpty(strinMF) Then TreeListView1.Nodes.removeItem(_Node) : Return
-
-            LightBoxItm.CallUID = "SEND TO FEMBED"
-            LightBoxItm.StartNode = _Node
-
-            If CloudsLoginAPI._Instance IsNot Nothing AndAlso CloudsLoginAPI._Instance.Fembed_loggedin Then
-
-                Dim getFullUrl = strinMF.removeParametres
-                Dim Path = "/" & _Node.Text
-                Await CloudsLoginAPI._Instance.Fembed_Save(getFullUrl, Path)
-
-
-                Dim sep As ExportToCloud.EClient = Nothing
-                Await sep.Fembed_ListFilesUnderLightBox(LightBoxItm, CircularNumirci.Current)
-
-
-            Else
-
-                Await ExpClnt.Fembed_Save(strinMF)
-
-            End If
-
-            MainStatus = "Fembed : Save from mediafire(URL) Done"
-
+            Try
+                Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
+                Dim strinMF As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(strinMF) Then Return
+                Dim res = Await ExpClnt.Providers.FembedUpload(strinMF, SentFileType.Url, _Node._Name)
+                L_status.Text = If(res.Success, "Fembed : Save from mediafire(URL) Done", "Fembed : failed")
+            Catch ex As Exception
+                ThrowError(ex.Message)
+            End Try
             ProgressIndicator1.Stop()
-
         End If
-
-
     End Sub
 
     Private Async Sub B_SendToMirrored_Click(sender As Object, e As EventArgs) Handles B_SendToMirrored.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-
         If _Node._FileOrFolder <> CustomsItemNode.TyPeEnum.Directory AndAlso
             Not String.IsNullOrEmpty(_Node._Hash) Then
             ProgressIndicator1.Start()
-            Dim dwordarray = Await _Node.Commons().GetDirectLink(_Node._ID, SecureKeyEncoder)
-
-
-            Dim strinMF As String = Nothing
-            If dwordarray.Item3 IsNot Nothing AndAlso dwordarray.Item3.Count > 0 Then strinMF = dwordarray.Item3(0)
-            If String.IsNullOrEmpty(strinMF) Then TreeListView1.Nodes.removeItem(_Node) : Return
-
-            ' Mirrored receives the unescaped Item1, while the other targets use the first link of
-            ' Item3.
-            Dim res As JObject = Await ExpClnt.Mirrored_AddRemote(Uri.UnescapeDataString(dwordarray.Item1))
-
-            If res IsNot Nothing AndAlso res.Item("ticket") IsNot Nothing Then
-
-                MainStatus = "mirrored : Save from mediafire(URL) Done"
-                ' A listing by ticket starts only when no entry in InProcess has a "LastList" key.
-                Dim getChk = CloudsLoginAPI.MirRoredMe.InProcess.Where(Function(cmn) cmn.ContainsKey("LastList"))
-                If getChk Is Nothing OrElse getChk.Count = 0 Then Await CloudsLoginAPI.MirRoredMe.ListUploadStatus_bytickets(CType(res.Item("ticket"), JArray))
-            End If
-
+            Try
+                Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
+                Dim strinMF As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(strinMF) Then Return
+                Dim res = Await ExpClnt.Providers.MirroredUpload(strinMF, SentFileType.Url, _Node._Name)
+                L_status.Text = If(res.Success, "mirrored : Save from mediafire(URL) Done", "mirrored : failed")
+            Catch ex As Exception
+                ThrowError(ex.Message)
+            End Try
+            ProgressIndicator1.Stop()
         End If
-
     End Sub
 
     ''' <summary>
@@ -849,11 +474,8 @@ Partial Public Class MainForm
 #End Region
 
     Private Async Sub MB_Properties_Click(sender As Object, e As EventArgs) Handles MB_Properties.Click
-
-        Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-        Dim _Node_Commons = _Node.Commons()
+        If TreeListView1.SelectedItems.Count = 0 Then Return
         Properties()
-
     End Sub
 
     Public Sub Properties()
@@ -899,53 +521,36 @@ Partial Public Class MainForm
 
     Private Async Sub MB_CheckifFileExists_Click(sender As Object, e As EventArgs) Handles MB_CheckifFileExists.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
-
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-
-#Disable Warning BC42016
-        Dim tast = _Node.ApplyActionFileComparison
-#Enable Warning BC42016
-
         Using M As New OpenFileDialog
-
             If M.ShowDialog() <> DialogResult.OK Then Return
             ProgressIndicator1.Start()
-
-            Dim result = Await tast.FilecomparisonCheck(M.FileName)
-
-            L_status.Text = result.Item2
-
+            Try
+                Dim result = Await mdfr.Data.Folder(_Node._ID).GetFileMetadataByFilename(Path.GetFileName(M.FileName), True)
+                result.response.FileNameToGet = Path.GetFileName(M.FileName)
+                L_status.Text = If(result.FileMetaData IsNot Nothing, "File exists: ", "File does not exist: ") & Path.GetFileName(M.FileName)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
             ProgressIndicator1.Stop()
-
         End Using
-
-
     End Sub
 
 
     Private Async Sub MB_CheckifFolderExists_Click(sender As Object, e As EventArgs) Handles MB_CheckifFolderExists.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
-
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
-
-#Disable Warning BC42016
-        Dim fatast = _Node.ApplyActionFileComparison
-#Enable Warning BC42016
-
         Using M As New FolderBrowserDialog
-
-            If M.ShowDialog(New WindowWrapper(Me.Handle)) <> DialogResult.OK Then Return
+            If M.ShowDialog(Me) <> DialogResult.OK Then Return
             ProgressIndicator1.Start()
-
-            Dim result = Await fatast.FolderComparisonCheck(M.SelectedPath)
-
-            L_status.Text = result.Item2
-
+            Try
+                Dim name = Path.GetFileName(M.SelectedPath)
+                L_status.Text = If(Await mdfr.Data.Folder(_Node._ID).Exists(name), "Folder exists: ", "Folder does not exist: ") & name
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
             ProgressIndicator1.Stop()
-
         End Using
-
-
     End Sub
 
 
@@ -974,9 +579,7 @@ Partial Public Class MainForm
                 ' direct link, one-time link, share link, size, ID, created date and hash.
                 ' LoadFromArrays starts at A1.
                 Dim content = testing. _
-                    Select(Function(vas1) New String() {vas1.FullPath, (vas1._link),
-                                                              (vas1._Directlink),
-                                                              (vas1._OneTimeDownloadLink),
+                    Select(Function(vas1) New String() {vas1.FullPath,
                                                               (vas1._SharesDirectLink), (vas1._Size_Str), (vas1._ID), (vas1._CreatedDate), (vas1._Hash)}).ToList
 
 
@@ -1121,24 +724,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Async Sub T_SearchKeyword_BTNButtonClicked(sender As Object, e As System.EventArgs) Handles T_SearchKeyword.BTNButtonClicked
-        ' While FuncCore.IsSearchMode is set, a click starts no further search.
-        If FuncCore.IsSearchMode Then Return
-
-        ProgressIndicator1.Start()
-        Dim _Search = TreeListView1.RootNode.Search_Files(LightBoxItm, T_SearchKeyword.Text,
-                                                           CallEnumCallUID.SEARCH,
-                                                           CType(FilesFilterEnum.AllFiles_Folders_CaseSensitive, utilitiez.FilesFilterEnum), 200)
-
-        ' Redraw is suspended while the awaited search fills the list, and resumes after the
-        ' status text is set.
-        TreeListView1.BeginUpdate()
-#Disable Warning BC42016
-        Dim fg = Await _Search
-#Enable Warning BC42016
-        L_status.Text = fg
-        TreeListView1.EndUpdate()
-
-        ProgressIndicator1.Stop()
+        TreeListView1.Nodes.Clear()
+        Await searchFILEs()
     End Sub
 
 
@@ -1163,28 +750,19 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub TreeComboBox1_DropDown(sender As Object, e As EventArgs) Handles TreeComboBox1.DropDown
-        ' The combo copy is rebuilt only when at least one top-level node has a local fileName
-        ' that exists. The first copied node is then selected.
-        If (From _Node As CustomsItemNode In TreeListView1.Nodes _
-        Where Not _Node.Text Is Nothing AndAlso (File.Exists(_Node.fileName)) Select _Node).Count > 0 Then
-
+        ' The scope picker is filled from the folders already in the tree.
+        If TreeListView1.Nodes.Count > 0 Then
             TreeComboBox1.Nodes.Clear()
             Search.CopyTreeNodes(TreeListView1, TreeComboBox1)
             TreeComboBox1.SelectedNode = TreeComboBox1.Nodes(0)
-
         End If
-
-
     End Sub
 
 
     ''*************************************** Usage count********************************************
 
     Private Async Sub L_UsageResult_Click(sender As Object, e As EventArgs) Handles L_UsageResult.Click
-#Disable Warning BC42016
-        Dim jn = Await GetUsage()
-#Enable Warning BC42016
-
+        TSMI_AccountSummary_Click(sender, e)
     End Sub
 
 

@@ -33,6 +33,8 @@ Partial Public Class MainForm
         End Using
     End Sub
 
+' Another version's drag-drop export (ProcessDragDrop*): calls members no file holds and nothing calls it; left out of the build.
+#If False Then
 #Region "Export"
 
     Private Async Sub ProcessDragDrop_Chk(Tnod As CustomsItemNode)
@@ -223,6 +225,7 @@ Partial Public Class MainForm
     End Sub
 
 #End Region
+#End If
 
     ''' <summary>
     ''' Paging state: which root is being filled, whether files or folders are being paged, and the
@@ -244,6 +247,8 @@ Partial Public Class MainForm
         End Enum
     End Class
 
+' Repeats of FileProperty/FolderProperty in MainForm.3.vb: left out of the build (one copy builds).
+#If False Then
     ''' <summary>
     ''' Size and CreatedDate are kept as text, so no unit or date parsing happens here. Only the two
     ''' counters are numeric.
@@ -277,5 +282,6 @@ Partial Public Class MainForm
         Public Property SubFoldersCounter As Integer
         Public Property SubFilesCounter As Integer
     End Class
+#End If
 
 End Class

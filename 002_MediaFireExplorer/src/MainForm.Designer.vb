@@ -43,8 +43,8 @@ Partial Class MainForm
         Me.TreeComboBox1 = New TreeComboBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.CBox_type = New MediaFire_Explorer.FlatComboBox()
-        Me.Num_StartPage = New PrireLorTechThemeBase.NumericUpDown.RoundedNumericUpDown()
-        Me.Num_ResultsLimit = New PrireLorTechThemeBase.NumericUpDown.RoundedNumericUpDown()
+        Me.Num_StartPage = New RoundedNumericUpDown()
+        Me.Num_ResultsLimit = New RoundedNumericUpDown()
         Me.UPProgressBar1 = New GoogleMDProgressBar()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
@@ -75,11 +75,11 @@ Partial Class MainForm
         Me.Panel2 = New System.Windows.Forms.Panel()
         Me.P_menu = New System.Windows.Forms.Panel()
         Me.P_Up_Progress = New System.Windows.Forms.Panel()
-        Me.ISProgressPar_Upload = New PrireLorTechThemeBase.ProgressBar.SegmentProgressBar()
+        Me.ISProgressPar_Upload = New SegmentProgressBar()
         Me.lbl_UploadStatus = New System.Windows.Forms.Label()
         Me.B_cancelUpload = New System.Windows.Forms.Button()
         Me.P_Down_Progress = New System.Windows.Forms.Panel()
-        Me.ISProgressPar_Download = New PrireLorTechThemeBase.ProgressBar.SegmentProgressBar()
+        Me.ISProgressPar_Download = New SegmentProgressBar()
         Me.lbl_DownloadStatus = New System.Windows.Forms.Label()
         Me.B_cancelDownlod = New System.Windows.Forms.Button()
         Me.ToolStrip_MainMenu = New System.Windows.Forms.ToolStrip()
@@ -483,7 +483,6 @@ Partial Class MainForm
         '
         'PropertyGridEx1
         '
-        Me.PropertyGridEx1.DisabledItemForeColor = System.Drawing.Color.FromArgb(CType(CType(127, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(97, Byte), Integer), CType(CType(213, Byte), Integer))
         Me.PropertyGridEx1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PropertyGridEx1.HelpVisible = False
         Me.PropertyGridEx1.ImeMode = System.Windows.Forms.ImeMode.NoControl
@@ -493,7 +492,6 @@ Partial Class MainForm
         Me.PropertyGridEx1.Size = New System.Drawing.Size(197, 281)
         Me.PropertyGridEx1.TabIndex = 97
         Me.PropertyGridEx1.ToolbarVisible = False
-        Me.PropertyGridEx1.ViewBorderColor = System.Drawing.Color.FromArgb(CType(CType(248, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(254, Byte), Integer))
         Me.PropertyGridEx1.ViewForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(97, Byte), Integer), CType(CType(213, Byte), Integer))
         '
         'GroupBoxWithTitle1

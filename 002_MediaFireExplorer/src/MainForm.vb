@@ -1,7 +1,6 @@
 Imports MediafireSDK
 Imports MediafireSDK.JSON
 Imports MediafireSDK.Utilitiez
-Imports DevComponents.AdvTree
 
 Partial Public Class MainForm
     Inherits Form
@@ -34,16 +33,18 @@ Partial Public Class MainForm
                 End With
 
                 ReadOnlySettings.CLoginAPI.Update.MediaFire(mf_Login.LoginNode)
-                TreeviewFilesAdv1.Nodes.Add(DataRoot)
-                TreeviewFilesAdv1.Nodes.Add(New RecycleBinTreeNode(False))
-                TreeviewFilesAdv1.Nodes.Add(New PublicUrlsTreeNode())
+                ' The account's root folder (empty key) heads the tree; its content loads below it.
+                GrandRoot = New CustomsItemNode With {.Text = use.response.user_info.display_name, ._Name = "Root", ._ID = String.Empty, ._FileOrFolder = CustomsItemNode.TyPeEnum.Root, .ImageIndex = 1}
+                TreeListView1.Nodes.Clear()
+                TreeListView1.Nodes.Add(GrandRoot)
+                Await Get_FoldersFiles(GrandRoot, ReadOnlySettings.opt.LimitResults, 1)
                 TSB_refresh.Enabled = True
                 ToolStrip_Checked.Enabled = True
                 P_search.Enabled = True
                 L_UsageResult.Enabled = True
                 ' Dragging in the tree moves folders, so it is on exactly when the
                 ' upload-by-drag-drop option is off.
-                TreeviewFilesAdv1.DragDropEnabled = Not ReadOnlySettings.opt.UploadingFilesByDragDrop
+                TreeListView1.AllowDefaultDragDrop = Not ReadOnlySettings.opt.UploadingFilesByDragDrop
                 Status(L_status)
                 SreachPreparing()
                 ProgressIndicator1.Stop()
@@ -61,14 +62,14 @@ Partial Public Class MainForm
     ''' Kind.
     ''' </summary>
     Private Async Sub DeleteCheckedItems(sender As Object, e As EventArgs)
-        Dim checkedNodes = FuncTN.GetAllCheckedNodes(DataRoot).Select(Function(n) n).ToList()
+        Dim checkedNodes = GetCheckedNodes()
         If checkedNodes.Count.Equals(0) Then Exit Sub
         If MessageBox.Show(String.Format("Are you sure about deleting [{0}] item/s. ?", checkedNodes.Count), "Deleting", MessageBoxButtons.YesNo) = DialogResult.Yes Then
             ProgressIndicator1.Start()
             Try
-                ' Every node whose Kind is not Dir goes into the file list.
-                Dim folderIds = checkedNodes.Where(Function(n) n.Kind = FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
-                Dim fileIds = checkedNodes.Where(Function(n) n.Kind <> FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
+                ' Every node that is not a file (a folder or the root) goes into the folder list.
+                Dim folderIds = checkedNodes.Where(Function(n) n._FileOrFolder <> CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
+                Dim fileIds = checkedNodes.Where(Function(n) n._FileOrFolder = CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
                 ' Each call is skipped when its list is empty. Folders go first, so if that call
                 ' throws, no files are trashed.
                 If folderIds.Count > 0 Then
@@ -82,7 +83,7 @@ Partial Public Class MainForm
                 L_status.Text = String.Format("<{0}> Items Deleted", folderIds.Count + fileIds.Count)
                 ' Nodes are removed locally only after both calls return. If either throws, every
                 ' checked node stays in the tree.
-                checkedNodes.ForEach(Sub(n) n.Remove())
+                checkedNodes.ForEach(Sub(n) n.Parent.Nodes.Remove(n))
             Catch ex As MediafireException
                 MsgBox(ex.Message)
             End Try
@@ -91,15 +92,15 @@ Partial Public Class MainForm
     End Sub
 
     Private Async Sub CopyCheckedItems(sender As Object, e As EventArgs)
-        Dim checkedNodes = FuncTN.GetAllCheckedNodes(DataRoot).Select(Function(n) n).ToList()
+        Dim checkedNodes = GetCheckedNodes()
         If checkedNodes.Count.Equals(0) Then Exit Sub
         Using foldersDialog As New _Folders()
             foldersDialog.L_apptitle.Text = "Copy"
             If foldersDialog.ShowDialog() = DialogResult.OK Then
                 ' The same destination ID is used for both the folder call and the file call.
-                Dim targetId = foldersDialog.TheSelectedID
-                Dim folderIds = checkedNodes.Where(Function(n) n.Kind = FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
-                Dim fileIds = checkedNodes.Where(Function(n) n.Kind <> FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
+                Dim targetId = foldersDialog.TheSelectedNode
+                Dim folderIds = checkedNodes.Where(Function(n) n._FileOrFolder <> CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
+                Dim fileIds = checkedNodes.Where(Function(n) n._FileOrFolder = CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
                 Try
                     If folderIds.Count > 0 Then
                         Await mdfr.Data.Folders(folderIds).Copy(targetId)
@@ -108,9 +109,8 @@ Partial Public Class MainForm
                         Await mdfr.Data.Files(fileIds).Copy(targetId)
                     End If
                     L_status.Text = String.Format("<{0}> Items Copied", folderIds.Count + fileIds.Count)
-                    ' The tree is reloaded by re-running the root node's double-click, not by
-                    ' editing nodes in place.
-                    DataRoot.InvokeDoubleClick()
+                    ' The tree is reloaded from the root, not by editing nodes in place.
+                    Await RefreshAfterTaskFire(GrandRoot, True)
                 Catch ex As MediafireException
                     MsgBox(ex.Message)
                 End Try
@@ -119,14 +119,14 @@ Partial Public Class MainForm
     End Sub
 
     Private Async Sub MoveCheckedItems(sender As Object, e As EventArgs)
-        Dim checkedNodes = FuncTN.GetAllCheckedNodes(DataRoot).Select(Function(n) n).ToList()
+        Dim checkedNodes = GetCheckedNodes()
         If checkedNodes.Count.Equals(0) Then Exit Sub
         Using foldersDialog As New _Folders()
             foldersDialog.L_apptitle.Text = "Move"
             If foldersDialog.ShowDialog() = DialogResult.OK Then
-                Dim targetId = foldersDialog.TheSelectedID
-                Dim folderIds = checkedNodes.Where(Function(n) n.Kind = FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
-                Dim fileIds = checkedNodes.Where(Function(n) n.Kind <> FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
+                Dim targetId = foldersDialog.TheSelectedNode
+                Dim folderIds = checkedNodes.Where(Function(n) n._FileOrFolder <> CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
+                Dim fileIds = checkedNodes.Where(Function(n) n._FileOrFolder = CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
                 Try
                     If folderIds.Count > 0 Then
                         Await mdfr.Data.Folders(folderIds).Move(targetId)
@@ -137,7 +137,7 @@ Partial Public Class MainForm
                     L_status.Text = String.Format("<{0}> Items Moved", folderIds.Count + fileIds.Count)
                     ' The view is rebuilt from the server, so moved nodes appear under their new
                     ' parent only after this reload.
-                    DataRoot.InvokeDoubleClick()
+                    Await RefreshAfterTaskFire(GrandRoot, True)
                 Catch ex As MediafireException
                     MsgBox(ex.Message)
                 End Try
@@ -146,63 +146,65 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' A drop is accepted only onto an ItemTreeNode of Kind Dir, and only after the user confirms.
-    ''' Every other case sets e.Cancel.
+    ''' A drop is accepted only onto a folder node, and only after the user confirms.
+    ''' Every other case sets Cancel, and the result is False.
     ''' </summary>
-    Private Async Sub TreeviewFilesAdv1_BeforeNodeDrop(sender As Object, e As TreeDragDropEventArgs)
-        If TypeOf e.NewParentNode Is ItemTreeNode Then
-            If DirectCast(e.NewParentNode, ItemTreeNode).Kind = FuncCore.KindEnum.Dir Then
-                If MessageBox.Show(String.Format("Are you sure about moving [{0}] to [{1}] ?", e.Node.Text, e.NewParentNode.Text), "Moving", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+    Friend Async Function TreeListView1_BeforeNodeDrop(Node As CustomsItemNode, NewParentNode As CustomsItemNode) As Task(Of Boolean)
+        Dim Cancel As Boolean
+        If NewParentNode IsNot Nothing Then
+            If NewParentNode._FileOrFolder <> CustomsItemNode.TyPeEnum.File Then
+                If MessageBox.Show(String.Format("Are you sure about moving [{0}] to [{1}] ?", Node.Text, NewParentNode.Text), "Moving", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                     ProgressIndicator1.Start()
                     Try
                         ' The root node itself is never moved.
-                        If e.Node IsNot DataRoot Then
-                            Await mdfr.Data.File(CStr(FuncTN.GetID(e.Node))).Move(CStr(FuncTN.GetID(e.NewParentNode)))
-                            L_status.Text = String.Format("<{0}> Moved to: <{1}>", e.Node.Text, e.NewParentNode.Text)
-                            DataRoot.InvokeDoubleClick()
+                        If Node IsNot GrandRoot Then
+                            Await mdfr.Data.File(Node._ID).Move(NewParentNode._ID)
+                            L_status.Text = String.Format("<{0}> Moved to: <{1}>", Node.Text, NewParentNode.Text)
+                            Await RefreshAfterTaskFire(GrandRoot, True)
                         Else
-                            e.Cancel = True
+                            Cancel = True
                         End If
                     Catch ex As MediafireException
                         ThrowError(ex.Message)
-                        e.Cancel = True
+                        Cancel = True
                     End Try
                     ProgressIndicator1.Stop()
                 Else
-                    e.Cancel = True
+                    Cancel = True
                 End If
             Else
-                e.Cancel = True
+                Cancel = True
             End If
         Else
-            e.Cancel = True
+            Cancel = True
         End If
-    End Sub
+        Return Not Cancel
+    End Function
 
     ''' <summary>
     ''' There is no early exit when nothing is checked. With an empty selection no request is sent
     ''' and the status reads "&lt;0&gt; Items Shared".
     ''' </summary>
     Private Async Sub ShareCheckedItems(sender As Object, e As EventArgs)
-        Dim checkedNodes = FuncTN.GetAllCheckedNodes(DataRoot).Select(Function(n) n).ToList()
+        Dim checkedNodes = GetCheckedNodes()
         ProgressIndicator1.Start()
         Try
-            Dim folderIds = checkedNodes.Where(Function(n) n.Kind = FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
-            Dim fileIds = checkedNodes.Where(Function(n) n.Kind <> FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
+            Dim folderIds = checkedNodes.Where(Function(n) n._FileOrFolder <> CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
+            Dim fileIds = checkedNodes.Where(Function(n) n._FileOrFolder = CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
             If folderIds.Count > 0 Then
                 ' Privacy changes one item per request. An exception ends the loop, and the items
                 ' already processed stay public.
                 For Each folderId In folderIds
-                    Dim folderResult = Await mdfr.Share.ChangeFolderPrivacy(folderId, PrivacyEnum.Public)
+                    Dim folderResult = Await mdfr.Share.ChangeFolderPrivacy(folderId, PrivacyEnum.public)
                 Next
             End If
             If fileIds.Count > 0 Then
                 For Each fileId In fileIds
-                    Dim fileResult = Await mdfr.Share.ChangeFilePrivacy(fileId, PrivacyEnum.Public)
+                    Dim fileResult = Await mdfr.Share.ChangeFilePrivacy(fileId, PrivacyEnum.public)
                 Next
             End If
             L_status.Text = String.Format("<{0}> Items Shared", folderIds.Count + fileIds.Count)
-            DataRoot.InvokeDoubleClick()
+            Await RefreshAfterTaskFire(GrandRoot, True)
         Catch ex As MediafireException
             ' Errors go to the status label, not to a dialog.
             L_status.Text = ex.Message
@@ -211,25 +213,25 @@ Partial Public Class MainForm
     End Sub
 
     Private Async Sub UnshareCheckedItems(sender As Object, e As EventArgs)
-        Dim checkedNodes = FuncTN.GetAllCheckedNodes(DataRoot).Select(Function(n) n).ToList()
+        Dim checkedNodes = GetCheckedNodes()
         ProgressIndicator1.Start()
         Try
-            Dim folderIds = checkedNodes.Where(Function(n) n.Kind = FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
-            Dim fileIds = checkedNodes.Where(Function(n) n.Kind <> FuncCore.KindEnum.Dir).Select(Function(n) CStr(FuncTN.GetID(n))).ToArray()
+            Dim folderIds = checkedNodes.Where(Function(n) n._FileOrFolder <> CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
+            Dim fileIds = checkedNodes.Where(Function(n) n._FileOrFolder = CustomsItemNode.TyPeEnum.File).Select(Function(n) n._ID).ToArray()
             If folderIds.Count > 0 Then
                 ' Same per-item loop as sharing. An exception leaves earlier items already
                 ' private.
                 For Each folderId In folderIds
-                    Dim folderResult = Await mdfr.Share.ChangeFolderPrivacy(folderId, PrivacyEnum.Private)
+                    Dim folderResult = Await mdfr.Share.ChangeFolderPrivacy(folderId, PrivacyEnum.private)
                 Next
             End If
             If fileIds.Count > 0 Then
                 For Each fileId In fileIds
-                    Dim fileResult = Await mdfr.Share.ChangeFilePrivacy(fileId, PrivacyEnum.Private)
+                    Dim fileResult = Await mdfr.Share.ChangeFilePrivacy(fileId, PrivacyEnum.private)
                 Next
             End If
             L_status.Text = String.Format("<{0}> Items UnShared", folderIds.Count + fileIds.Count)
-            DataRoot.InvokeDoubleClick()
+            Await RefreshAfterTaskFire(GrandRoot, True)
         Catch ex As MediafireException
             L_status.Text = ex.Message
         End Try
@@ -241,13 +243,13 @@ Partial Public Class MainForm
         If e.KeyCode = Keys.Enter AndAlso Not String.IsNullOrEmpty(T_SearchKeyword.Text) Then
             ' Clearing first makes the results replace the folder view. If the search throws, the
             ' tree stays empty.
-            TreeviewFilesAdv1.Nodes.Clear()
+            TreeListView1.Nodes.Clear()
             Await searchFILEs()
         End If
     End Sub
 
     Private Async Sub SearchButton_Click(sender As Object, e As EventArgs)
-        TreeviewFilesAdv1.Nodes.Clear()
+        TreeListView1.Nodes.Clear()
         Await searchFILEs()
     End Sub
 
@@ -256,13 +258,13 @@ Partial Public Class MainForm
         Try
             ' SelectedIndex is cast straight to FilesFilterEnum, so the combo box items must be in
             ' enum order. The limit and page come from the numeric controls as whole numbers.
-            Dim result = Await mdfr.Data.Root().Search(T_SearchKeyword.Text, CType(CBox_type.SelectedIndex, FilesFilterEnum), SortEnum.Name, Decimal.ToInt32(Num_ResultsLimit.Value), Decimal.ToInt32(Num_StartPage.Value))
+            Dim result = Await mdfr.Data.Root().Search(T_SearchKeyword.Text, CType(CBox_type.SelectedIndex, FilesFilterEnum), SortEnum.asc, Decimal.ToInt32(Num_ResultsLimit.Value), Decimal.ToInt32(Num_StartPage.Value))
             ' Folders are listed before files.
             For Each fld In result.response.FoldersList
-                TreeviewFilesAdv1.Nodes.Add(New ItemTreeNode(fld, False))
+                TreeListView1.Nodes.Add(MaKeSingleFolderNode(fld))
             Next
             For Each fil In result.response.FilesList
-                TreeviewFilesAdv1.Nodes.Add(New ItemTreeNode(fil))
+                TreeListView1.Nodes.Add(MaKeSingleFileNode(fil))
             Next
         Catch ex As MediafireException
             ThrowError(ex.Message)

@@ -1,4 +1,4 @@
-Module ReadOnlySettings
+Partial Module ReadOnlySettings
     ''' <summary>
     ''' Callers can read the transfer thread count here, but the property has no setter.
     ''' </summary>

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' This file adds no behaviour. The form is defined by its designer part.
 ''' </summary>
-Public Class _About
+Partial Public Class _About
 
 End Class

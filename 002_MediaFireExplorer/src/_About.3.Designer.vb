@@ -324,4 +324,5 @@ Partial Class _About
     Friend WithEvents GoogleMDProgressBar1 As GoogleMDProgressBar
     Friend WithEvents L_GetLatestVersion As LinkLabel
     Friend WithEvents L_Bug As Label
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -1,7 +1,6 @@
-Imports ifs = MediaFire_Explorer.InternetFileStreamer
 Imports MediafireSDK
 
-Public Class _AccountPublicLinks
+Partial Public Class _AccountPublicLinks
 
     Private Sub _AccountPublicLinks_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Dragging the title panel moves the form. Double-clicking it does not maximise.
@@ -33,20 +32,20 @@ Public Class _AccountPublicLinks
     Private Async Function GetFolders(Node As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode) As Task
         ' This call lists folders only. A node's files are loaded by GetFiles when the node
         ' expands.
-        Dim x = Await MainForm.mdfr.Share.ListAllPublicFilesFolders(MediafireSDK.utilitiez.FilesFoldersEnum.Folders, Node._ID, MediafireSDK.utilitiez.FilesOrderByEnum.NAME, MediafireSDK.utilitiez.SortEnum.ASC, 1000)
-        Dim i As MediafireSDK.JSON.Folder
+        Dim x = Await MainForm.mdfr.Share.ListPublicFolders(Node._ID, MediafireSDK.utilitiez.FilesOrderByEnum.NAME, MediafireSDK.utilitiez.SortEnum.ASC, 1000)
+        Dim i As MediafireSDK.JSON.JSON_FolderMetadata
         For Each i In x.response.folder_content.FoldersList
             Dim co_node As New DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode
-            co_node.Text = i.ParsedName
-            co_node._ID = i.folderkey
+            co_node.Text = i.name
+            co_node._ID = i.FolderID
             Node.Nodes.Add(co_node)
             co_node.ImageIndex = 0
         Next
     End Function
 
     Private Async Function GetFiles(Node As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode) As Task
-        Dim x = Await MainForm.mdfr.Share.ListAllPublicFilesFolders(MediafireSDK.utilitiez.FilesFoldersEnum.Files, Node._ID, MediafireSDK.utilitiez.FilesOrderByEnum.NAME, MediafireSDK.utilitiez.SortEnum.ASC, 1000)
-        Dim i As MediafireSDK.JSON.File
+        Dim x = Await MainForm.mdfr.Share.ListPublicFiles(Node._ID, MediafireSDK.utilitiez.FilesOrderByEnum.NAME, MediafireSDK.utilitiez.SortEnum.ASC, 1000)
+        Dim i As MediafireSDK.JSON.JSON_FileMetadata
         For Each i In x.response.folder_content.FilesList
             Dim Col = New DataGridViewShareRowEX(i)
             DataGridView1.Rows.Add(Col)

@@ -324,7 +324,7 @@ Partial Class _AccountPublicLinks
         '
         'ImageList1
         '
-        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.Images.Add(Global.MediaFire_Explorer.My.Resources.Resources.folder16)
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "folder16.png")
         '

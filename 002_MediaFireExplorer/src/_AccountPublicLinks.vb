@@ -98,18 +98,12 @@ Public Class _AccountPublicLinks
         ' Every grid row must be a DataGridViewShareRowEX, because the loop variable's type forces
         ' a cast that throws on any other row type.
         For Each R0W As DataGridViewShareRowEX In DataGridView1.Rows
-            MainForm.mdfr.Share.ChangeFilePrivacy(R0W._ID, PrivacyEnum.unlock)
+            MainForm.mdfr.Share.ChangeFilePrivacy(R0W._ID, PrivacyEnum.private)
         Next
         ProgressIndicator1.Stop()
     End Sub
-    Private Async Sub VistaTreeView1_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles VistaTreeView1.AfterSelect
-    End Sub
     Private Async Sub VistaTreeView1_NodeMouseDoubleClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles VistaTreeView1.NodeMouseDoubleClick
     End Sub
-    Public Async Function GetFolders(TargetNode As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode) As Task
-    End Function
-    Public Async Function GetFiles(TargetNode As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode) As Task
-    End Function
     ''' <summary>
     ''' Builds a tree node for a folder. The trailing text shows folders/files, so 3 subfolders and
     ''' 12 files show "3/12".

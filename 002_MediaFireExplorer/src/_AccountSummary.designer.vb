@@ -22,13 +22,14 @@ Partial Class _AccountSummary
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(_AccountSummary))
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.GroupPanel1 = New DevComponents.DotNetBar.Controls.GroupPanel()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.ListViewEmbeddedControls1 = New PrireLorListView.ListViewEmbeddedControls()
-        Me.Cheader0 = CType(New System.Windows.Forms.ColumnHeader(Me.components),System.Windows.Forms.ColumnHeader)
-        Me.Cheader1 = CType(New System.Windows.Forms.ColumnHeader(Me.components),System.Windows.Forms.ColumnHeader)
+        Me.Cheader0 = New System.Windows.Forms.ColumnHeader()
+        Me.Cheader1 = New System.Windows.Forms.ColumnHeader()
         Me.GroupPanel1.SuspendLayout
         Me.GroupBox1.SuspendLayout
         Me.SuspendLayout
@@ -100,6 +101,7 @@ Partial Class _AccountSummary
         Me.ListViewEmbeddedControls1.BackColor = System.Drawing.Color.Black
         Me.ListViewEmbeddedControls1.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.ListViewEmbeddedControls1.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.Cheader0, Me.Cheader1})
+        Me.ListViewEmbeddedControls1.Items.AddRange(New System.Windows.Forms.ListViewItem() {New System.Windows.Forms.ListViewItem(New String() {"First name", ""}), New System.Windows.Forms.ListViewItem(New String() {"Last name", ""}), New System.Windows.Forms.ListViewItem(New String() {"Email", ""}), New System.Windows.Forms.ListViewItem(New String() {"Storage", ""}), New System.Windows.Forms.ListViewItem(New String() {"Bandwidth used", ""}), New System.Windows.Forms.ListViewItem(New String() {"Streaming bandwidth", ""}), New System.Windows.Forms.ListViewItem(New String() {"One-time keys", ""}), New System.Windows.Forms.ListViewItem(New String() {"Total files", ""}), New System.Windows.Forms.ListViewItem(New String() {"Total folders", ""}), New System.Windows.Forms.ListViewItem(New String() {"Storage bonus", ""})})
         Me.ListViewEmbeddedControls1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ListViewEmbeddedControls1.FullRowSelect = true
         Me.ListViewEmbeddedControls1.GridLines = true

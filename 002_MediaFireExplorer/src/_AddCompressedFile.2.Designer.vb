@@ -278,4 +278,6 @@ Partial Class _AddCompressedFile
     Friend WithEvents ContainerColumnHeader3 As WinControls.ListView.ContainerColumnHeader
     Friend WithEvents ContainerColumnHeader8 As WinControls.ListView.ContainerColumnHeader
     Friend WithEvents ContainerColumnHeader2 As WinControls.ListView.ContainerColumnHeader
+    Friend WithEvents TreeListView1 As WinControls.ListView.TreeListView
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -7,7 +7,7 @@ Partial Public Class _AddCompressedFile
     ''' Each pick adds a new "Home" root. TreeListView1 is never cleared here, so earlier archives
     ''' stay listed beside it.
     ''' </summary>
-    Private Async Sub B_ViewArchiveFile_Click(sender As Object, e As EventArgs)
+    Private Async Sub B_ViewArchiveFile_Click(sender As Object, e As EventArgs) Handles B_ViewArchiveFile.BTNButtonClicked
         Dim var_Dialog As New DeQma.FileFolderDialogs.VistaOpenFileDialog
         var_Dialog.Filter = "Archive Files|*.zip;*.rar;*.7z;*.tar;"
         var_Dialog.Multiselect = False

@@ -61,7 +61,7 @@ Public Class _AddCompressedFile
             ._CreatedDate = itm.LastWriteTime
             ._ModifiedDate = itm.LastAccessTime
 
-            ._FileOrFolder = If(itm.IsDirectory, CustomsZipNode.TyPeEnum.Folder, CustomsZipNode.TyPeEnum.File)
+            ._FileOrFolder = If(itm.IsDirectory, CustomsZipNode.TyPeEnum.Directory, CustomsZipNode.TyPeEnum.File)
             ._MNode = itm
         End With
         ' Subitems fill the columns after Name in order: Size, then CreatedDate.

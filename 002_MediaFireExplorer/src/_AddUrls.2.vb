@@ -25,22 +25,4 @@ Partial Public Class _AddUrls
             Next
         End If
     End Sub
-    Private Shared Async Function POST_Create_ShortLink(va_Url As String) As Task(Of String)
-        ' The long URL is escaped as a query value, so its own ? and & don't split the request.
-        Dim requestUrl As String = String.Format("https://api-ssl.bitly.com/v3/shorten?access_token=YOUR_BITLY_ACCESS_TOKEN&longUrl={0}", Uri.EscapeDataString(va_Url))
-        Using PostHttp = New HttpClient
-            Using resp As HttpResponseMessage = Await PostHttp.GetAsync(requestUrl)
-                Using content As HttpContent = resp.Content()
-
-                    Dim resptext As String
-                    Dim text = Await content.ReadAsStringAsync
-                    resptext = text
-                    Dim re = JsonConvert.DeserializeObject(Of JSONbitly)(resptext)
-                    Return re.Data.Url
-
-                End Using
-            End Using
-        End Using
-
-    End Function
 End Class

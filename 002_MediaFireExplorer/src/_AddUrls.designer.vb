@@ -22,6 +22,7 @@ Partial Class _AddUrls
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(_AddUrls))
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.CB_Shorten = New System.Windows.Forms.CheckBox()

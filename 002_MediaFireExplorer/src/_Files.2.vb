@@ -1,6 +1,6 @@
 Imports System.Runtime.CompilerServices
 Imports MediafireSDK
-Public Class _Files
+Partial Public Class _Files
 
     Private Async Sub LoadRootItems()
         Try

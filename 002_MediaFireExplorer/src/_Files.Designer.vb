@@ -258,4 +258,5 @@ Partial Class _Files
     Friend WithEvents TSCBox_Types As ToolStripComboBox
     Friend WithEvents LoadMoreButton1 As ToolStripButton
     Friend WithEvents B_Start As ToolStripButton
+    Public WithEvents TreeviewFilesAdv1 As DevComponents.AdvTree.AdvTree
 End Class

@@ -8,13 +8,13 @@ Public Class _Files
     Private Sub _Files_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         TSCBox_Types.Items.AddRange(
            (From x As FilesFilterEnum In [Enum].GetValues(GetType(FilesFilterEnum))
-            Select  x.ToString()).ToArray
+            Select s = x.ToString()).ToArray
             )
         ' The enum value doubles as the list index, so enum values must run 0, 1, 2 without gaps.
         TSCBox_Types.SelectedIndex = ToGet
     End Sub
     Private Async Sub B_Start_Click(sender As Object, e As EventArgs) Handles B_Start.Click
-        Await Files.ListFilesAsync(TreeviewFilesAdv1, LoadMoreButton1)
+        LoadRootItems()
     End Sub
     Private Sub LoadMoreButton1_Click(sender As Object, e As EventArgs) Handles LoadMoreButton1.Click
     End Sub

@@ -1,4 +1,3 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class _Folders
     Inherits System.Windows.Forms.Form
 End Class

@@ -2,7 +2,7 @@ Imports MediafireSDK
 Partial Public Class _Move
     Inherits System.Windows.Forms.Form
 
-    Private Async Sub _Move_Load(sender As Object, e As EventArgs)
+    Private Async Sub _Move_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim dragControl As New DragControl
         dragControl.TargetControl = Me.P_TITLE
@@ -60,7 +60,7 @@ Partial Public Class _Move
 
     Public Async Function Get_Folders(ByVal boDe As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode, ByVal peBool As Boolean) As Task
         Try
-            Dim nodeList = Await MainForm.mdfr.Data.List(boDe.Tag, Nothing, Nothing, Nothing, Nothing, MediafireSDK.utilitiez.FoldersOrderByEnum.name, MediafireSDK.utilitiez.SortEnum.asc, 1000, 1)
+            Dim nodeList = Await MainForm.mdfr.Data.Folder(boDe.Tag).ListFolders(Nothing, MediafireSDK.utilitiez.FoldersOrderByEnum.name, MediafireSDK.utilitiez.SortEnum.asc, 1000, 1)
 
             For Each f In nodeList.response.folder_content.FoldersList
                 Dim nod = MaKeSingleNode(f)

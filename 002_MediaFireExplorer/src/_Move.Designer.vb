@@ -39,7 +39,7 @@ Partial Class _Move
         Me.Togle_CopyMove = New DeQmaTechThemeBase.Toggle.ascSwitch()
         Me.ProgressIndicator1 = New MediaFire_Explorer.TransparentIndicator()
         Me.VistaTreeView1 = New DeQmaTechThemeBase.TreeView.VistaTreeView()
-        Me.GroupBoxWithTitle1 = New DeQmaTechThemeBase.GroupBoxWithTitle()
+        Me.GroupBoxWithTitle1 = New GroupBoxWithTitle()
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
         Me.Col_Path = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Col_NewNam = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -348,20 +348,20 @@ Partial Class _Move
 
     End Sub
 
-    Friend WithEvents B_Start As Button
+    Friend WithEvents B_Start As System.Windows.Forms.Button
     Friend WithEvents Label1 As Label
     Friend WithEvents L_apptitle As Label
-    Friend WithEvents P_t As Panel
-    Friend WithEvents P_TITLE As Panel
-    Friend WithEvents P_d As Panel
-    Friend WithEvents P_u As Panel
-    Friend WithEvents P_r As Panel
-    Friend WithEvents P_l As Panel
+    Friend WithEvents P_t As System.Windows.Forms.Panel
+    Friend WithEvents P_TITLE As System.Windows.Forms.Panel
+    Friend WithEvents P_d As System.Windows.Forms.Panel
+    Friend WithEvents P_u As System.Windows.Forms.Panel
+    Friend WithEvents P_r As System.Windows.Forms.Panel
+    Friend WithEvents P_l As System.Windows.Forms.Panel
     Friend WithEvents GroupBoxWithTitle1 As GroupBoxWithTitle
     Friend WithEvents VistaTreeView1 As DeQmaTechThemeBase.TreeView.VistaTreeView
     Friend WithEvents DataGridView1 As DataGridView
     Friend WithEvents CB_Overwrite As GoogleMDToggle
-    Friend WithEvents Panel_CopyMove As Panel
+    Friend WithEvents Panel_CopyMove As System.Windows.Forms.Panel
     Friend WithEvents CloseBtn1 As CloseBtn
     Friend WithEvents ProgressIndicator1 As TransparentIndicator
     Friend WithEvents Col_Path As DataGridViewTextBoxColumn

@@ -4,9 +4,5 @@ Partial Public Class _Properties
     ''' </summary>
     Public Property PreviewUrl As String
 
-    Private Sub _Properties_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-
-
-    End Sub
 
 End Class

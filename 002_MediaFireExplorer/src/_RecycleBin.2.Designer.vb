@@ -55,7 +55,6 @@ Partial Class _RecycleBin
         '
         Me.Col_PermanentlyDelete.HeaderText = "Permanently delete"
         Me.Col_PermanentlyDelete.Name = "Col_PermanentlyDelete"
-        Me.Col_PermanentlyDelete.Text = "Permanently delete"
         '
         'Col_ID
         '
@@ -112,6 +111,7 @@ Partial Class _RecycleBin
         Me.DataGridView1.AllowUserToResizeRows = False
         Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Col_Name, Me.Col_Size, Me.Col_Type, Me.Col_PermanentlyDelete, Me.Col_ID})
+        Me.Col_PermanentlyDelete.Text = "Permanently delete"
         Me.DataGridView1.Location = New System.Drawing.Point(0, 61)
         Me.DataGridView1.MultiSelect = False
         Me.DataGridView1.Name = "DataGridView1"
@@ -163,4 +163,5 @@ Partial Class _RecycleBin
     Private WithEvents ProgressIndicator1 As ISisTransitions.ProgressIndicator
     Private WithEvents B_loadMore As Button
     Private WithEvents DataGridView1 As DataGridView
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -32,7 +32,7 @@ Public Class _RecycleBin
                 ffe = MediafireSDK.utilitiez.FilesFoldersEnum.files
             End If
 
-            t = Await MainForm.mdfr.Data.ListRecycleBin(ffe, False, StartPage)
+            t = Await If(ffe = MediafireSDK.utilitiez.FilesFoldersEnum.folders, MainForm.mdfr.RecycleBin.ListFolders(False, StartPage), MainForm.mdfr.RecycleBin.ListFiles(False, StartPage))
 
             ' StartPage advances only on "yes", so the next load fetches the following chunk; More
             ' is enabled by the same flag.
@@ -68,12 +68,12 @@ Public Class _RecycleBin
             ProgressIndicator1.Start()
             Try
                 If Row.Cells("Col_Type").Value = "File" Then
-                    Dim j As Boolean = Await MainForm.mdfr.Data.File.Delete(Row.Cells("Col_ID").Value)
+                    Dim j As Boolean = Await MainForm.mdfr.Data.File(Row.Cells("Col_ID").Value).Delete()
                     ' On success the ID cell is overwritten with the status, so the row no longer
                     ' holds the item ID.
                     If j Then Row.Cells("Col_ID").Value = utilitiez.StatusJSONEnum.success
                 ElseIf Row.Cells("Col_Type").Value = "Folder" Then
-                    Dim j As JSON_MoveFolder = Await MainForm.mdfr.Data.Folder.Delete(Row.Cells("Col_ID").Value)
+                    Dim j As JSON_MoveFolder = Await MainForm.mdfr.Data.Folder(Row.Cells("Col_ID").Value).Delete()
                     Row.Cells("Col_ID").Value = utilitiez.StatusJSONEnum.success
                 End If
             Catch ex As MediafireSDK.MediafireException
@@ -89,7 +89,7 @@ Public Class _RecycleBin
     ''' </summary>
     Private Async Sub B_emptyRecyclebin_Click(sender As Object, e As EventArgs) Handles B_emptyRecyclebin.Click
         ProgressIndicator1.Start()
-        Dim rsp As Boolean = Await MainForm.mdfr.Data.EmptyRecycleBin()
+        Dim rsp As Boolean = Await MainForm.mdfr.RecycleBin.Empty()
         If rsp Then
             Me.DialogResult = DialogResult.OK
         End If

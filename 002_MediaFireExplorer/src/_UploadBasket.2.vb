@@ -1,7 +1,7 @@
 Imports MediafireSDK
 Imports MediafireSDK.JSON
 
-Public Class _UploadBasket
+Partial Public Class _UploadBasket
 
     ''' <summary>
     ''' Runs on every close: position stored as "X,Y", e.g. "120,80", unfinished paths comma-joined.

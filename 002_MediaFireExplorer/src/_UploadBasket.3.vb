@@ -61,8 +61,8 @@ Public Class _UploadBasket
                 UpItm.L_name.Text = IO.Path.GetFileName(UpItm._LocalFilePath)
                 ' The upload is not awaited, so each file starts and the loop moves on; all
                 ' uploads share one token so clearing or closing stops them together.
-                MainForm.mdfr.Data.File.Upload(UpItm._LocalFilePath, MediafireSDK.utilitiez.UploadTypes.Files, UpItm._UploadToPath, _
-                              IO.Path.GetFileName(UpItm._LocalFilePath), MediafireSDK.utilitiez.IfAlreadyExist.Duplicate, report, _
+                MainForm.mdfr.Data.Folder(UpItm._UploadToPath).Upload(UpItm._LocalFilePath, MediafireSDK.utilitiez.UploadTypes.FilePath, _
+                              IO.Path.GetFileName(UpItm._LocalFilePath), MediafireSDK.utilitiez.IfAlreadyExist.keep, report, _
                               UploadCancellationToken.Token)
                 MainForm.L_status.Text = String.Format("File <{0}> Added to Uploaded Queue <{1}>", UpItm._LocalFilePath, UpItm._UploadToPath)
                 FuncCore.Logging(LoggingTable.LoggingEnum.Upload, MainForm.L_status.Text, Nothing)
@@ -113,8 +113,8 @@ Public Class _UploadBasket
                         End Sub)
 
                     UpItm.L_name.Text = IO.Path.GetFileName(UpItm._LocalFilePath)
-                    MainForm.mdfr.Data.File.Upload(UpItm._LocalFilePath, MediafireSDK.utilitiez.UploadTypes.Files, UpItm._UploadToPath, _
-                      IO.Path.GetFileName(UpItm._LocalFilePath), MediafireSDK.utilitiez.IfAlreadyExist.Duplicate, report, _
+                    MainForm.mdfr.Data.Folder(UpItm._UploadToPath).Upload(UpItm._LocalFilePath, MediafireSDK.utilitiez.UploadTypes.FilePath, _
+                      IO.Path.GetFileName(UpItm._LocalFilePath), MediafireSDK.utilitiez.IfAlreadyExist.keep, report, _
                       UploadCancellationToken.Token)
                     MainForm.L_status.Text = String.Format("File <{0}> Added to Uploaded Queue <{1}>", UpItm._LocalFilePath, UpItm._UploadToPath)
                     FuncCore.Logging(LoggingTable.LoggingEnum.Upload, MainForm.L_status.Text, Nothing)

@@ -3,7 +3,6 @@ Public Enum DBEnum
     Load
 End Enum
 
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class _opations
     Inherits System.Windows.Forms.Form
 End Class

@@ -78,7 +78,7 @@ Public Class _opations
 
     Private Async Sub B_UploadMagnet_login_Click(sender As Object, e As EventArgs) Handles B_UploadMagnet_login.Click
         Select Case B_UploadMagnet_login.Text
-            Case LoginAction.Login.ToString
+            Case "Login"
                 Dim U_meg = CloudsLoginAPI.Login.UploadMagnet(T_UploadMagnet_user.Text, T_UploadMagnet_pass.Text, B_UploadMagnet_login)
                 ' The indicator shows 50 while waiting and 100 afterwards, whether or not login
                 ' returned a result.
