@@ -122,7 +122,7 @@ Public Class BackBlazeCls
 
         Dim Content As New StringContent(JsonConvert.SerializeObject(New With {.fileId = fileId}), System.Text.Encoding.UTF8, "application/json")
 
-        Using Client = New HttpClient()
+        Using Client = New Base.HttpClient()
 
             Dim request = New HttpRequestMessage() With {
                     .RequestUri = New Uri(String.Format("{0}/b2api/v2/b2_get_upload_part_url", ApiUrl)),
@@ -162,7 +162,7 @@ Public Class BackBlazeCls
                     .fileName = fileName
                     }), System.Text.Encoding.UTF8, "application/json")
 
-        Using client = New HttpClient()
+        Using client = New Base.HttpClient()
 
             Dim request = New HttpRequestMessage() With {
                     .RequestUri = New Uri(String.Format("{0}/b2api/v2/b2_start_large_file", apiUrl)),
@@ -193,7 +193,7 @@ Public Class BackBlazeCls
 
         Dim Content As New StringContent(JsonConvert.SerializeObject(New With {.fileId = Fileid, .partSha1Array = sha1Array}), System.Text.Encoding.UTF8, "application/json")
 
-        Using Client As New Http.HttpClient()
+        Using Client As New Base.HttpClient()
 
             Dim Request = New HttpRequestMessage() With {
                     .RequestUri = New Uri(String.Format("{0}/b2api/v2/b2_finish_large_file", ApiUrl)),
@@ -228,7 +228,7 @@ Public Class BackBlazeCls
     ''' </summary>
     Shared Async Function GetfileInfoAsync(authorizationToken As String, apiUrl As String, fileId As String) As Task(Of ExportToCloud.json.JSON_BackBlazeGetFileinfoStruct)
 
-        Dim client = New Http.HttpClient()
+        Dim client = New Base.HttpClient()
 
         Dim content = New StringContent(JsonConvert.SerializeObject(New With {.fileId = fileId}), System.Text.Encoding.UTF8, "application/json")
         Dim request = New HttpRequestMessage()

@@ -18,7 +18,7 @@ Public Class BoxCls
         ' value.
         Dim Content As New FormUrlEncodedContent(New Dictionary(Of String, String) From {{"grant_type", "refresh_token"}, {"refresh_token", RefreshToken}, {"client_id", ClientId}, {"client_secret", ClientSecret}})
 
-        Using Client = New HttpClient()
+        Using Client = New Base.HttpClient()
 
             Using Resp = Await Client.PostAsync("https://api.box.com/oauth2/token", Content).ConfigureAwait(False)
 
@@ -43,7 +43,7 @@ Public Class BoxCls
     ''' </summary>
     Shared Async Function CreateFolderAsync(accessToken As String, folderName As String, parentId As String) As Task(Of ExportToCloud.json.JSON_BoxCreateFolder)
 
-        Using Client = New HttpClient()
+        Using Client = New Base.HttpClient()
 
             Dim C = New With {.name = folderName, .parent = New With {.id = parentId}}
 
@@ -68,7 +68,7 @@ Public Class BoxCls
 
     Shared Async Function GetFolderFilesAsync(AccessToken As String, FolderId As String) As Task(Of ExportToCloud.json.JSON_BoxGetFolderFiles)
 
-        Using Client = New HttpClient()
+        Using Client = New Base.HttpClient()
 
             Client.DefaultRequestHeaders.Add("Authorization", "Bearer " & AccessToken)
 
@@ -92,7 +92,7 @@ Public Class BoxCls
     ''' </summary>
     Shared Async Function GetFileAsync(AccessToken As String, FileId As String, Fields As String) As Task(Of ExportToCloud.json.JSON_BoxGetFile)
 
-        Using Client = New HttpClient()
+        Using Client = New Base.HttpClient()
 
             Dim url = "https://api.box.com/2.0/files/" & FileId & "?fields=" & Fields
 
@@ -119,7 +119,7 @@ Public Class BoxCls
     ''' </summary>
     Shared Async Function PostFolderAsync(AccessToken As String, ParentId As String, FolderName As String) As Task(Of ExportToCloud.json.JSON_BoxPostFolder)
 
-        Using Client = New HttpClient
+        Using Client = New Base.HttpClient
 
             Dim Request As New HttpRequestMessage With {.RequestUri = New Uri("https://api.box.com/2.0/folders/")}
             Request.Headers.Add("Authorization", "Bearer " & AccessToken)
@@ -152,7 +152,7 @@ Public Class BoxCls
     ''' </summary>
     Shared Async Function PostFilesContentAsync(AccessToken As String, ParentId As String, FileName As String, ByteArray() As Byte) As Task(Of ExportToCloud.json.JSON_BoxPostFilesContent)
 
-        Using Client = New HttpClient
+        Using Client = New Base.HttpClient
 
             Dim Request As New HttpRequestMessage With {.RequestUri = New Uri("https://upload.box.com/api/2.0/files/content")}
             Request.Headers.Add("Authorization", "Bearer " & AccessToken)

@@ -36,7 +36,7 @@ Public Class CloudinaryCls
     Shared Async Function UploadAsync(CloudiName As String, ApiKey As String, ByteArray() As Byte,
                                       FileName As String, FileMimeType As String) As Task(Of Json_CloudinaryUpload)
 
-        Using Client = New Http.HttpClient
+        Using Client = New Base.HttpClient
 
             ' "auto" in the path lets the service choose the resource type from the content.
             Dim requestUri = "https://api.cloudinary.com/v1_1/" & CloudiName & "/auto/upload"

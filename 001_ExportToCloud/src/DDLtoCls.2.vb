@@ -49,7 +49,7 @@ Public Class DDLtoCls
 
         Dim parameters As New Dictionary(Of String, String)
         parameters.Add("key", key)
-        parameters.Add("url", HttpUtility.UrlEncode(url))
+        parameters.Add("url", url)
 
         Using client = New Base.HttpClient
 

@@ -125,7 +125,7 @@ Public Class DracoonCls
 
         Using httpClient As New Base.HttpClient
             Dim url As New Uri(uploadURL)
-            Using response = Await httpClient.PutAsync(url, Nothing).ConfigureAwait(False)
+            Using response = Await httpClient.PutAsync(url, New ByteArrayContent(IO.File.ReadAllBytes(File.FullName))).ConfigureAwait(False)
 
             End Using
         End Using

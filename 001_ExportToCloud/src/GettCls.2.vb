@@ -7,7 +7,7 @@ Imports System.Text
 Imports CloudsLoginAPI
 Imports Newtonsoft.Json
 
-Public Class GettCls
+Partial Public Class GettCls
 
     ''' <summary>
     ''' Signs in with email, password and API key and returns only the access token. Only HTTP 200

@@ -2,7 +2,7 @@ Imports System.Net.Http
 Imports System.Net.Http.Formatting
 Imports System.Net.Http.Headers
 
-Public Class HiDriveCls
+Partial Public Class HiDriveCls
 
     ''' <summary>
     ''' The body is empty, so awaiting this completes at once and sends no request.

@@ -52,21 +52,21 @@ Public Class ExportClient
             Case Enums.CloudEnum.VidCloud
                 Return Await VidCloudCls.VidCloudUpload(FileToUP, TheUpType, Filename)
 
-            Case Enums.CloudEnum.Zacly
-                Dim login = Base.CLoginAPI.GetCustomLoginByID("xaJapDFTkHp3VvqF5ub", Enums.Provider.FromZaclys)
+            Case Enums.CloudEnum.Zaclys
+                Dim login = Base.CLoginAPI.GetCustomLoginByID("xaJapDFTkHp3VvqF5ub", CloudsLoginAPI.Enums.Provider.FromZaclys)
                 Return Await ZaclysCls.ZaclysUpload(FileToUP, TheUpType, Filename, login.Username, login.Password)
 
-            Case Enums.CloudEnum.Woelki
-                Dim login = Base.CLoginAPI.GetCustomLoginByID("riTOxpBO6KeRY3yzZ61", Enums.Provider.FromWoelki)
+            Case Enums.CloudEnum.Woelkli
+                Dim login = Base.CLoginAPI.GetCustomLoginByID("riTOxpBO6KeRY3yzZ61", CloudsLoginAPI.Enums.Provider.FromWoelki)
                 Return Await WoelkliCls.WoelkliUpload(FileToUP, TheUpType, Filename, login.Username, login.Password)
 
             Case Enums.CloudEnum.yandex
                 ' Only the stored password is passed, used as the service token.
-                Dim login = Base.CLoginAPI.GetCustomLoginByID("szmViD08zGSvWqGC8xU", Enums.Provider.FromYandex)
+                Dim login = Base.CLoginAPI.GetCustomLoginByID("szmViD08zGSvWqGC8xU", CloudsLoginAPI.Enums.Provider.FromYandex)
                 Return Await YandexCls.YandexUpload(FileToUP, TheUpType, Filename, login.PassWord)
 
             Case Enums.CloudEnum.zoho
-                Dim login = Base.CLoginAPI.GetCustomLoginByID("eP48PFhhqP4JIQmkCe", Enums.Provider.FromZoho)
+                Dim login = Base.CLoginAPI.GetCustomLoginByID("eP48PFhhqP4JIQmkCe", CloudsLoginAPI.Enums.Provider.FromZoho)
                 Return Await ZohoCls.ZohoUpload(FileToUP, TheUpType, Filename, login.PassWord)
 
         End Select

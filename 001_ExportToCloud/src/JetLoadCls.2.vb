@@ -5,7 +5,7 @@ Imports System.Security.Cryptography
 Imports CloudAPIs
 Imports Newtonsoft.Json
 
-Public Class JetLoadCls
+Partial Public Class JetLoadCls
 
     ''' <summary>
     ''' The API key goes in the URL path. Success is judged by the JSON status field, not the HTTP

@@ -13,7 +13,7 @@ Public Class KoofrCls
     ''' </summary>
     Public Shared Async Function _GetDatacenter(ByVal AccessToken As String) As Task
 
-        Using httpclient As New System.Net.Http.HttpClient
+        Using httpclient As New Base.HttpClient
             Dim response As HttpResponseMessage
 
             httpclient.DefaultRequestHeaders.Add("Authorization", $"Bearer {AccessToken}")

@@ -9,7 +9,7 @@ Partial Public Class MagentaCLOUDCls
 
     Public Shared Async Function _DeleteSearch(ByVal AccessToken As String) As Task
 
-        Using httpclient As New System.Net.Http.HttpClient
+        Using httpclient As New Base.HttpClient
             Dim response As HttpResponseMessage
 
             ' This service uses the "Token" scheme rather than "Bearer".

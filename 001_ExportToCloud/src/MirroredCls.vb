@@ -12,6 +12,7 @@ Imports System.Net.Http.Handlers
 ''' copy from a remote URL.
 ''' </summary>
 Public Class MirroredCls
+#If False Then ' helper-library copy (needs HttpHelper, ProgressBarCls, DoWork...): left out of the build
     ''' <summary>
     ''' Gets Upload url from mirrored, to be able to upload Files to mirrored servers
     ''' </summary>
@@ -176,6 +177,7 @@ Public Class MirroredCls
     End Function
 
 
+#End If
     ''' <summary>
     ''' The hosts a caller can choose as copy targets.
     ''' </summary>

@@ -6,6 +6,7 @@ Imports System.Text
 Imports System.Threading
 Imports System.Web
 Imports Newtonsoft.Json
+#If False Then ' helper-library copy (needs HttpHelper, ProgressBarCls, DoWork...): left out of the build
 ''' <summary>
 ''' Uploads through an address fetched from VeryStreamApi. The same login and key go into that
 ''' address query and again into the form.
@@ -97,6 +98,7 @@ Public Class VeryStreamCls
 
     End Function
 End Class
+#End If
 
 Namespace json
 ''' <summary>

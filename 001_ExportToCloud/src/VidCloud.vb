@@ -6,6 +6,7 @@ Imports System.Text
 Imports System.Threading
 Imports System.Web
 Imports Newtonsoft.Json
+#If False Then ' helper-library copy (needs HttpHelper, ProgressBarCls, DoWork...): left out of the build
 ''' <summary>
 ''' Follows the same flow as VeryStreamCls against VidCloudApi, except that the upload address sits
 ''' one level deeper in the reply.
@@ -98,6 +99,7 @@ Public Class VidCloudCls
         Return StrResult
     End Function
 End Class
+#End If
 Namespace json
 ''' <summary>
 ''' Common reply envelope: a numeric status, the "msg" text and a payload whose type depends on the

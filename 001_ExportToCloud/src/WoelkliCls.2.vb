@@ -5,6 +5,6 @@ Imports Newtonsoft.Json
 ''' <summary>
 ''' Declares no members, so it offers no calls to the service.
 ''' </summary>
-Public Class WoelkliCls
+Partial Public Class WoelkliCls
 
 End Class

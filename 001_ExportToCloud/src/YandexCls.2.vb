@@ -4,7 +4,7 @@ Imports System.Net.Http
 Imports System.Threading.Tasks
 Imports Newtonsoft.Json.Linq
 
-Public Class YandexCls
+Partial Public Class YandexCls
     ''' <summary>
     ''' Returns a one-time upload address for the file at the disk root. Any reply other than 200
     ''' throws with the service's description.

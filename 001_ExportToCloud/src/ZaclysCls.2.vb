@@ -4,7 +4,7 @@ Imports Newtonsoft.Json.Linq
 ''' <summary>
 ''' Both methods return a fixed text without sending any request.
 ''' </summary>
-Public Class ZaclysCls
+Partial Public Class ZaclysCls
     Public Shared Async Function Put_UploadLink(Up As String, ILP As String, Api As String) As Task(Of String)
         Return "Nada//CoB Cant Handle it."
     End Function

@@ -2,7 +2,7 @@ Imports System.Collections.Generic
 Imports System.Net.Http
 Imports System.Threading.Tasks
 Imports Newtonsoft.Json.Linq
-Public Class ZohoCls
+Partial Public Class ZohoCls
 
     ''' <summary>
     ''' Makes docid readable to anyone holding the link and returns its permaLink.

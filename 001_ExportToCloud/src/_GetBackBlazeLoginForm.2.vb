@@ -1,5 +1,5 @@
 Partial Public Class _GetBackBlazeLoginForm
-    Private Async Sub B_ListBuckets_Click(sender As Object, e As EventArgs)
+    Private Async Sub B_ListBuckets_Click(sender As Object, e As EventArgs) Handles B_ShowBuckets.Click
         ' Both fields are required. The check runs before any request is sent.
         If Me.T_user.Text = String.Empty OrElse Me.T_pass.Text = String.Empty Then
             Throw New System.Exception("Insert username/password.")
