@@ -115,14 +115,14 @@ Partial Public Class MainForm
         Me.L_status.Text = ErrorMsg
     End Sub
 #Region "Login && Refresh"
-    Private Async Sub B_login_Click(sender As Object, e As EventArgs) Handles B_login.Click
-        Dim aass As Object = sender
-        Dim jhn As Object = e
-
+    Private Sub B_login_Click(sender As Object, e As EventArgs) Handles B_login.Click
+        TSB_FILE_Connect_Click(sender, e)
     End Sub
     Private Async Sub TSB_refresh_Click(sender As Object, e As EventArgs) Handles TSB_refresh.Click
-        Dim aass As Object = sender
-        Dim jhn As Object = e
+        ' The selected folder is listed again; a selected file stands for its folder, no selection for the root.
+        Dim _Node As CustomsItemNode = If(TreeListView1.SelectedItems.Count = 0, GrandRoot, TreeListView1.SelectedItems(0))
+        If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then _Node = _Node.Parent
+        Await RefreshAfterTaskFire(_Node)
     End Sub
     ''' <summary>
     ''' Clears the node's children before reloading. With LopBool False the node is left
@@ -178,8 +178,31 @@ Partial Public Class MainForm
     End Function
 #End Region
 #Region "Create Nodes"
+    ''' <summary>
+    ''' Adds the folder's content under RootNode: with _Page 1 its folders (one listing of up to 1000) and
+    ''' the first _Limit files; a later _Page (the SDK's chunk number, from 1) adds that chunk of files.
+    ''' </summary>
     Friend Async Function Get_FoldersFiles(ByVal RootNode As CustomsItemNode, ByVal _Limit As Integer, ByVal _Page As Integer) As Task
-
+        Try
+            If _Page = 1 Then
+                Dim FoldersResult As JSON_ListFolder = Await mdfr.Data.Folder(RootNode._ID).ListFolders(Nothing, Utilitiez.FoldersOrderByEnum.name, Utilitiez.SortEnum.asc, 1000, 1)
+                For Each FolderItem As JSON_FolderMetadata In FoldersResult.response.folder_content.FoldersList
+                    RootNode.Nodes.Add(MaKeSingleFolderNode(FolderItem))
+                Next
+            End If
+            Dim FilesResult As JSON_ListFolder = Await mdfr.Data.Folder(RootNode._ID).ListFiles(Utilitiez.FilesFilterEnum.all, Utilitiez.FilesOrderByEnum.name, Utilitiez.SortEnum.asc, _Limit, _Page)
+            For Each FileItem As JSON_FileMetadata In FilesResult.response.folder_content.FilesList
+                RootNode.Nodes.Add(MaKeSingleFileNode(FileItem))
+            Next
+            ' Load More carries on this listing (folder, chunk size, next chunk) while the service says more remain.
+            B_LoadMore.Enabled = FilesResult.response.folder_content.HasMore
+            B_LoadMore.Tag = If(B_LoadMore.Enabled, Tuple.Create(RootNode, _Limit, _Page + 1), Nothing)
+            L_FoldersCount.Text = RootNode.Nodes.Cast(Of CustomsItemNode).Count(Function(n) n._FileOrFolder = CustomsItemNode.TyPeEnum.Directory)
+            L_FileCount.Text = RootNode.Nodes.Cast(Of CustomsItemNode).Count(Function(n) n._FileOrFolder = CustomsItemNode.TyPeEnum.File)
+        Catch ex As MediafireException
+            ThrowError(ex.Message)
+        End Try
+        RootNode.Expand()
     End Function
     ''' <summary>
     ''' The sub-item order (size, date, downloads, views) has to match the column order of the list
@@ -300,9 +323,8 @@ Partial Public Class MainForm
     End Function
 #End If
     Private Async Sub B_LoadMore_Click(sender As Object, e As EventArgs) Handles B_LoadMore.Click
-        Dim x As Object = sender
-        Dim xE As Object = e
-
+        Dim More As Tuple(Of CustomsItemNode, Integer, Integer) = B_LoadMore.Tag
+        If More IsNot Nothing Then Await Get_FoldersFiles(More.Item1, More.Item2, More.Item3)
     End Sub
 #End Region
 #Region "File Management"
@@ -327,9 +349,12 @@ Partial Public Class MainForm
         End Try
     End Sub
     Private Async Sub TreeListView1_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles TreeListView1.MouseDoubleClick
-        Dim x As Object = sender
-        Dim xE As Object = e
-
+        ' A folder (or the root) opens: its content is listed again under it.
+        If TreeListView1.SelectedItems.Count = 0 Then Return
+        Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
+        If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Return
+        _Node.Nodes.Clear()
+        Await Get_FoldersFiles(_Node, ReadOnlySettings.opt.LimitResults, 1)
     End Sub
     Private Async Sub MB_CreateNewFolder_Click(sender As Object, e As EventArgs) Handles MB_CreateNewFolder.Click
         Dim us As Object = sender

@@ -42,6 +42,8 @@ Partial Public Class MainForm
                 ToolStrip_Checked.Enabled = True
                 P_search.Enabled = True
                 L_UsageResult.Enabled = True
+                TSB_tasks.Enabled = True
+                ToolStrip1.Enabled = True
                 ' Dragging in the tree moves folders, so it is on exactly when the
                 ' upload-by-drag-drop option is off.
                 TreeListView1.AllowDefaultDragDrop = Not ReadOnlySettings.opt.UploadingFilesByDragDrop

@@ -6,7 +6,7 @@ Public Class _login
         Dim P_dc = New DragControl With {.TargetControl = P_TITLE, .MaximiseOnDoubleClick = False}
         Dim L_dc = New DragControl With {.TargetControl = L_apptitle, .MaximiseOnDoubleClick = False}
         ' With no saved "Selected" entry, the fields stay blank and LoginNode stays Nothing.
-        Dim Node = ReadOnlySettings.CLoginAPI.Select.Single.MediaFire(CloudsLoginAPI.Enums.SingleWith.Id, "Selected")
+        Dim Node = ReadOnlySettings.CLoginAPI.Select.Single.MediaFire(CloudsLoginAPI.Enums.SingleWith.Selected, "Selected")
         If Not Node Is Nothing Then
             T_username.Text = Node.Username
             T_password.Text = Node.Password
@@ -20,7 +20,11 @@ Public Class _login
         If Not String.IsNullOrEmpty(T_username.Text) AndAlso Not String.IsNullOrEmpty(T_password.Text) Then
             ProgressIndicator1.Start()
             'Login!
-            ReadOnlySettings.CLoginAPI.Insert.MediaFire(New Model.MediaFire With {.Username = T_username.Text, .Password = T_password.Text, ._UsedDate = DateTime.Now})
+            ' Typed credentials (not those of the login picked from the history) become a new saved login.
+            If LoginNode Is Nothing OrElse LoginNode.Username <> T_username.Text OrElse LoginNode.Password <> T_password.Text Then
+                LoginNode = New Model.MediaFire With {.Username = T_username.Text, .Password = T_password.Text, ._UsedDate = DateTime.Now}
+                ReadOnlySettings.CLoginAPI.Insert.MediaFire(LoginNode)
+            End If
             ' Setting DialogResult closes the form once this handler returns, so Stop below still
             ' runs.
             Me.DialogResult = DialogResult.OK

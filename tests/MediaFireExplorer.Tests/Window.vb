@@ -1,0 +1,128 @@
+' The window tests' fixture: the stand-in server in this process, MainForm opened as the program opens it,
+' and helpers that pump the message loop, act on modal dialogs, answer message boxes and sign in.
+Imports System.Reflection
+Imports System.Threading
+Imports MediaFire_Explorer
+Imports StandInServer
+
+' The program keeps its state in statics (mdfr, opt, default form instances): one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Module Window
+    Private _Server As Server
+    Private ReadOnly Pending As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private Watcher As Windows.Forms.Timer
+
+    ''' <summary>The texts of the message boxes answered since Open.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    ''' <summary>How the next message boxes are answered.</summary>
+    Public Answer As DialogResult = DialogResult.OK
+    ''' <summary>Exceptions that reached the message loop (an Async Sub handler's, or a dialog action's).</summary>
+    Public ReadOnly Errors As New List(Of Exception)
+
+    ''' <summary>The stand-in server, started once, with the variables that point the code at it.</summary>
+    Public ReadOnly Property Stand As Server
+        Get
+            If _Server Is Nothing Then
+                _Server = New Server(Server.FreePort())
+                Environment.SetEnvironmentVariable("MEDIAFIRE_API_BASE", _Server.BaseUrl & "/api/1.5")
+                Environment.SetEnvironmentVariable("UPLOADMAGNET_BASE", _Server.BaseUrl & "/uploadmagnet")
+                Environment.SetEnvironmentVariable("EXPORTTOCLOUD_SERVICE_ROOT", _Server.BaseUrl & "/cloud")
+                Environment.SetEnvironmentVariable("GITHUB_API_BASE", _Server.BaseUrl & "/github")
+                AddHandler Application.ThreadException, Sub(s, e) Errors.Add(e.Exception)
+            End If
+            Return _Server
+        End Get
+    End Property
+
+    ''' <summary>A new account of the MediaFire stand-in, with a unique email.</summary>
+    Public Function NewAccount(Optional password As String = "secret-1") As MfAccount
+        Return Stand.Get(Of MediaFireService)().AddAccount($"u{Guid.NewGuid():N}@example.com", password, "Test", "User")
+    End Function
+
+    ''' <summary>Shows the program's MainForm (its default instance, which the dialogs read) and runs its Load.</summary>
+    Public Function Open() As MainForm
+        Dim unused = Stand
+        Messages.Clear() : Errors.Clear() : Pending.Clear() : Answer = DialogResult.OK
+        Dim form = Global.MediaFire_Explorer.My.MyProject.Forms.MainForm
+        form.Show()
+        Watch()
+        Pump()
+        Return form
+    End Function
+
+    ''' <summary>Closes every open form and stops watching for dialogs.</summary>
+    Public Sub Close()
+        Watcher?.Dispose() : Watcher = Nothing
+        For Each f In Application.OpenForms.Cast(Of Form).Reverse().ToList()
+            f.Dispose()
+        Next
+        Pump()
+    End Sub
+
+    ''' <summary>Runs the message loop for a moment.</summary>
+    Public Sub Pump(Optional ms As Integer = 50)
+        Dim until = DateTime.Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents() : Thread.Sleep(5)
+        Loop While DateTime.Now < until
+    End Sub
+
+    ''' <summary>Runs the message loop until cond holds; fails after the timeout or on an error in the loop.</summary>
+    Public Sub PumpUntil(cond As Func(Of Boolean), Optional timeoutMs As Integer = 15000)
+        Dim until = DateTime.Now.AddMilliseconds(timeoutMs)
+        Do Until cond()
+            If Errors.Count > 0 Then Throw New Exception("Error in the message loop", Errors(0))
+            If DateTime.Now > until Then Throw New TimeoutException("Condition not met. Messages: " & String.Join(" | ", Messages))
+            Application.DoEvents() : Thread.Sleep(5)
+        Loop
+    End Sub
+
+    ''' <summary>Runs act once on the next form of type T that is shown (e.g. a modal dialog that blocks its opener).</summary>
+    Public Sub OnDialog(Of T As Form)(act As Action(Of T))
+        Pending.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(CType(f, T))))
+    End Sub
+
+    ''' <summary>Signs in through B_login and the _login dialog's controls, and waits for the result.</summary>
+    Public Sub SignIn(form As MainForm, email As String, password As String)
+        OnDialog(Of _login)(Sub(d)
+                                d.T_username.Text = email
+                                d.T_password.Text = password
+                                d.B_login.PerformClick()
+                            End Sub)
+        Dim before = Messages.Count
+        form.B_login.PerformClick()
+        PumpUntil(Function() form.TSB_refresh.Enabled OrElse Messages.Count > before)
+    End Sub
+
+    ' A WinForms timer ticks inside every modal loop of this thread. Mono does not tick a timer again while its
+    ' handler runs, so an action (which may open a nested dialog) is handed to a fresh timer first.
+    Private Sub Watch()
+        Dim t As New Windows.Forms.Timer With {.Interval = 30}
+        AddHandler t.Tick, Sub() Tick(t)
+        Watcher = t
+        t.Start()
+    End Sub
+
+    Private Sub Tick(t As Windows.Forms.Timer)
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Visible Then Continue For
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(f)))
+                f.DialogResult = Answer
+                Return
+            End If
+            Dim p = Pending.FirstOrDefault(Function(x) x.Key.IsInstanceOfType(f))
+            If p.Key Is Nothing Then Continue For
+            Pending.Remove(p)
+            t.Dispose()
+            Watch()
+            Try
+                p.Value.Invoke(f)
+            Catch ex As Exception
+                Errors.Add(ex)
+            End Try
+            Return
+        Next
+    End Sub
+End Module
