@@ -168,8 +168,11 @@ namespace DevComponents.AdvTree
     /// further cells at the column positions; nodes can be dragged onto other nodes when
     /// DragDropEnabled is set.
     /// </summary>
-    public class AdvTree : TreeView
+    public class AdvTree : TreeView, System.ComponentModel.ISupportInitialize
     {
+        public void BeginInit() { BeginUpdate(); }
+        public void EndInit() { EndUpdate(); }
+
         public AdvTree()
         {
             DrawMode = TreeViewDrawMode.OwnerDrawText;
