@@ -40,6 +40,34 @@ Public Class EClient
         End Get
     End Property
 
+    ' The sends of the program's "Send to" menu: thin calls into the provider classes, with the
+    ' logins stored under the provider's name. A failure throws ExportToCloudException.
+
+    ''' <summary>Dropbox saves the link as SavePath ("/name").</summary>
+    Public Async Function DropBox_Save(Url As String, SavePath As String) As Task(Of json.JSON_UploadResult)
+        Return ZallelixSDK.Checked(Await DropboxCls.SaveUrl(Url, "", SavePath.TrimStart("/"c), ZallelixSDK.Login(CloudsLoginAPI.Enums.Provider.FromDropbox).Password))
+    End Function
+
+    ''' <summary>pCloud fetches the link into its root folder, under the link's own file name.</summary>
+    Public Async Function pCloud_Save(Url As String, Filename As String) As Task(Of Boolean)
+        Dim L = ZallelixSDK.Login(CloudsLoginAPI.Enums.Provider.FromPCloud)
+        Return ZallelixSDK.Checked(Await pCloudCls.RemoteUpload(L.Username, L.Password, Url, "/")).Success
+    End Function
+
+    ''' <summary>No file holds Fembed request code: not available.</summary>
+    Public Function Fembed_Save(Url As String) As Task
+        Throw ExceptionCls.NotAvailableEX
+    End Function
+
+    ''' <summary>
+    ''' mirrored.to fetches the link; the reply's "ticket" lists the link sent, the only handle the
+    ''' remote upload gives back.
+    ''' </summary>
+    Public Async Function Mirrored_AddRemote(Url As String) As Task(Of Newtonsoft.Json.Linq.JObject)
+        Await MirroredCls.POST_MirroredRemoteUpload(ZallelixSDK.Login(CloudsLoginAPI.Enums.Provider.FromMirrored).ApiKey, Url, New List(Of MirroredCls.MirroredUploadServersEnum))
+        Return New Newtonsoft.Json.Linq.JObject From {{"ticket", New Newtonsoft.Json.Linq.JArray(Url)}}
+    End Function
+
 End Class
 
 Public Class ExportClient

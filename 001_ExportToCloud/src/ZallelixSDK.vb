@@ -14,7 +14,7 @@ Imports P = CloudsLoginAPI.Enums.Provider
 Friend Module ZallelixSDK
 
 #Region "Helpers"
-    Private Function Login(p As P) As CloudsLoginAPI.Model.CustomLogin
+    Friend Function Login(p As P) As CloudsLoginAPI.Model.CustomLogin
         Return Base.CLoginAPI.GetCustomLoginByID(p.ToString, p)
     End Function
 
@@ -64,7 +64,7 @@ Friend Module ZallelixSDK
     End Function
 
     ''' <summary>For the calls that return True or the service's error text.</summary>
-    Private Function Checked(Result As Object) As json.JSON_UploadResult
+    Friend Function Checked(Result As Object) As json.JSON_UploadResult
         If TypeOf Result Is Boolean AndAlso CBool(Result) Then Return Done(Nothing)
         Throw ExceptionCls.CreateException(CStr(Result), "")
     End Function

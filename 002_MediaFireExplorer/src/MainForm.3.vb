@@ -145,11 +145,43 @@ Partial Public Class MainForm
         Dim selectednode As CustomsItemNode = TreeListView1.SelectedItems(0)
         If Not selectednode.Text IsNot Nothing Then Return
 
+        If selectednode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then selectednode = selectednode.Parent
         Using M As New _AddUrls
-            If M.ShowDialog() = DialogResult.OK Then
-
-
-            End If
+            M.Text = MB_UploadUrl.Text
+            M.CB_Shorten.Checked = False
+            ' The dialog has no OK button: the URLs it holds when closed are sent.
+            M.ShowDialog()
+            Dim Urls = M.T_UrlsLines.Lines.Where(Function(u) Not String.IsNullOrWhiteSpace(u)).Select(Function(u) u.Trim).ToList
+            If Urls.Count = 0 Then Return
+            ProgressIndicator1.Start()
+            Try
+                ' With the UploadMagnet API key of the options' RemoteUpload tab, UploadMagnet fetches the URLs into
+                ' the MediaFire account; without one, MediaFire's own web upload fetches them into the folder.
+                Dim UploadMagnet = ReadOnlySettings.CLoginAPI.Select.Single.UploadMagnet(CloudsLoginAPI.Enums.SingleWith.Selected, "Selected")
+                If UploadMagnet IsNot Nothing AndAlso Not String.IsNullOrEmpty(UploadMagnet.ApiKey) Then
+                    Dim Jobs As New List(Of String)
+                    For Each Url In Urls
+                        Jobs.Add(Await New DorsaRa.XClient(New DorsaRa.GetToken.loginSession).APIRemoteUpload(UploadMagnet.ApiKey, Url, DorsaRa.UPMutilities.FileShareTagEnum.MediaFire))
+                    Next
+                    L_status.Text = $"UploadMagnet : <{String.Join(",", Jobs)}> remote upload started"
+                Else
+                    For Each Url In Urls
+                        Await mdfr.Data.Folder(selectednode._ID).UploadRemotly(Url)
+                    Next
+                    ' The folder is listed again until every file is in it (at most a minute).
+                    Dim Names = Urls.Select(Function(u) Path.GetFileName(u)).ToList
+                    For i = 1 To 60
+                        Await RefreshAfterTaskFire(selectednode)
+                        If Names.All(Function(n) selectednode.Nodes.Cast(Of CustomsItemNode).Any(Function(c) c._Name = n)) Then
+                            L_status.Text = $"<{String.Join(",", Names)}> Uploaded" : Exit For
+                        End If
+                        Await Task.Delay(1000)
+                    Next
+                End If
+            Catch ex As Exception
+                ThrowError(ex.Message)
+            End Try
+            ProgressIndicator1.Stop()
         End Using
     End Sub
 
@@ -378,8 +410,8 @@ Partial Public Class MainForm
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
                 Dim strinMF As String = links.response.links(0).direct_download
                 If String.IsNullOrEmpty(strinMF) Then Return
-                Dim res = Await ExpClnt.Providers.DropboxUpload(strinMF, SentFileType.Url, _Node._Name)
-                L_status.Text = If(res.Success, "Dropbox : Save from mediafire(URL) Done", "Dropbox : failed")
+                Await ExpClnt.DropBox_Save(strinMF, "/" & _Node.Text)
+                L_status.Text = "Dropbox : Save from mediafire(URL) Done"
             Catch ex As Exception
                 ThrowError(ex.Message)
             End Try
@@ -398,8 +430,9 @@ Partial Public Class MainForm
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
                 Dim strinMF As String = links.response.links(0).direct_download
                 If String.IsNullOrEmpty(strinMF) Then Return
-                Dim res = Await ExpClnt.Providers.pCloudUpload(strinMF, SentFileType.Url, _Node._Name)
-                L_status.Text = If(res.Success, "PCloud : Save from mediafire(URL) Done", "PCloud : failed")
+                If Await ExpClnt.pCloud_Save(strinMF, _Node.Text) Then
+                    L_status.Text = "PCloud : Save from mediafire(URL) Done"
+                End If
             Catch ex As Exception
                 ThrowError(ex.Message)
             End Try
@@ -418,8 +451,8 @@ Partial Public Class MainForm
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
                 Dim strinMF As String = links.response.links(0).direct_download
                 If String.IsNullOrEmpty(strinMF) Then Return
-                Dim res = Await ExpClnt.Providers.FembedUpload(strinMF, SentFileType.Url, _Node._Name)
-                L_status.Text = If(res.Success, "Fembed : Save from mediafire(URL) Done", "Fembed : failed")
+                Await ExpClnt.Fembed_Save(strinMF)
+                L_status.Text = "Fembed : Save from mediafire(URL) Done"
             Catch ex As Exception
                 ThrowError(ex.Message)
             End Try
@@ -437,8 +470,13 @@ Partial Public Class MainForm
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
                 Dim strinMF As String = links.response.links(0).direct_download
                 If String.IsNullOrEmpty(strinMF) Then Return
-                Dim res = Await ExpClnt.Providers.MirroredUpload(strinMF, SentFileType.Url, _Node._Name)
-                L_status.Text = If(res.Success, "mirrored : Save from mediafire(URL) Done", "mirrored : failed")
+                Dim res As JObject = Await ExpClnt.Mirrored_AddRemote(strinMF)
+                If res IsNot Nothing AndAlso res.Item("ticket") IsNot Nothing Then
+                    L_status.Text = "mirrored : Save from mediafire(URL) Done"
+                    ' A listing by ticket starts only when no entry in InProcess has a "LastList" key.
+                    Dim getChk = CloudsLoginAPI.MirRoredMe.InProcess.Where(Function(cmn) cmn.ContainsKey("LastList"))
+                    If getChk Is Nothing OrElse getChk.Count = 0 Then Await CloudsLoginAPI.MirRoredMe.ListUploadStatus_bytickets(CType(res.Item("ticket"), JArray))
+                End If
             Catch ex As Exception
                 ThrowError(ex.Message)
             End Try
@@ -468,6 +506,21 @@ Partial Public Class MainForm
 
     Private Async Sub TSDDB_ExportTo_DropDownItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) _
         Handles TSDDB_ExportTo.DropDownItemClicked
+        If TreeListView1.SelectedItems.Count = 0 Then Return
+        Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
+        If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.Directory Then Return
+        Dim Cloud = CType(e.ClickedItem.Tag, CloudEnum)
+        ProgressIndicator1.Start()
+        Try
+            Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
+            Dim res = Await ExpClnt.Export.ExportTo(Cloud, links.response.links(0).direct_download, SentFileType.Url, _Node._Name, _RCls)
+            ' ExportTo answers Nothing for a cloud it has no case for.
+            If res Is Nothing Then Throw ExceptionCls.CreateException($"{Cloud} : Export To does not handle this cloud.", "NotAvailable")
+            L_status.Text = $"{Cloud} : Exported {If(res.Url, _Node._Name)}"
+        Catch ex As Exception
+            ThrowError(ex.Message)
+        End Try
+        ProgressIndicator1.Stop()
     End Sub
 
 
