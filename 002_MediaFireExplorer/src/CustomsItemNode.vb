@@ -22,6 +22,10 @@ Public Class CustomsItemNode : Inherits TreeListNode
     Public Property _Path As String = String.Empty
     Public Property _Shared As Boolean = False
     Public Property _SharesDirectLink As String = String.Empty
+    ' The view link, and the direct and one-time links last made for the node (the checked-list export writes them).
+    Public Property _link As String = String.Empty
+    Public Property _Directlink As String = String.Empty
+    Public Property _OneTimeDownloadLink As String = String.Empty
     Public Property _ParentID As String = String.Empty
     Public Property _ParentName As String = String.Empty
 

@@ -10,7 +10,7 @@ Partial Public Class FuncCore
         Dim wReq As HttpWebRequest
 
         ' The whole link is encoded so its own query and ampersands stay inside the url parameter.
-        wReq = WebRequest.Create(String.Format("http://tinyurl.com/api-create.php?url={0}", WebUtility.UrlEncode(Url)))
+        wReq = WebRequest.Create(String.Format("{1}/api-create.php?url={0}", WebUtility.UrlEncode(Url), If(Environment.GetEnvironmentVariable("TINYURL_BASE"), "http://tinyurl.com")))
         wReq.PreAuthenticate = True
         wReq.Method = "GET"
         wReq.ContentType = "application/json"

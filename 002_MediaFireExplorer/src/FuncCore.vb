@@ -24,7 +24,7 @@ Public Class FuncCore
 
         Using client As New HttpClient()
             ' The URL goes into the query string after Uri.EscapeUriString.
-            Using request As New HttpRequestMessage(HttpMethod.Get, "http://tinyurl.com/api-create.php?url=" & Uri.EscapeUriString(TheUrl))
+            Using request As New HttpRequestMessage(HttpMethod.Get, If(Environment.GetEnvironmentVariable("TINYURL_BASE"), "http://tinyurl.com") & "/api-create.php?url=" & Uri.EscapeUriString(TheUrl))
                 Using response = Await client.SendAsync(request, HttpCompletionOption.ResponseContentRead, token)
                     Dim content = Await response.Content.ReadAsStringAsync()
                     Return content

@@ -226,6 +226,7 @@ Partial Public Class MainForm
             ' private.
             ._Shared = If(itm.privacy = 0, True, False)
             ._SharesDirectLink = itm.links.normal_download
+            ._link = itm.links.view
             ._Type = itm.filetype
             ._MediaType = itm.mimetype
             ' Keeps _PreviewUrl as an empty string rather than Nothing, so readers do not need a

@@ -214,8 +214,14 @@ Partial Public Class MainForm
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
         If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then
             Try
-                Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.one_time)
-                Dim Clipboardtext As String = links.response.links(0).one_time.download
+                ' The dialog's only button closes it; its choices are read then and sent with the request.
+                Dim Clipboardtext As String
+                Using OTU As New _OneTimeUrl
+                    OTU.ShowDialog()
+                    Dim link = Await mdfr.Share.GetFileOneTimeUseUrl(_Node._ID, OTU.CB_DestroyAfterUse.Checked, TimeSpan.FromMinutes(OTU.Num_VaildForMin.Value))
+                    Clipboardtext = link.response.one_time_download
+                End Using
+                _Node._OneTimeDownloadLink = Clipboardtext
                 L_status.Text = Clipboardtext
                 FuncCore.Logging(LoggingTable.LoggingEnum.Share, L_status.Text)
                 Clipboard.SetText(Clipboardtext)
@@ -233,6 +239,7 @@ Partial Public Class MainForm
             Try
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
                 Dim Clipboardtext As String = links.response.links(0).direct_download
+                _Node._Directlink = Clipboardtext
                 L_status.Text = Clipboardtext
                 FuncCore.Logging(LoggingTable.LoggingEnum.Share, L_status.Text)
                 Clipboard.SetText(Clipboardtext)
@@ -250,6 +257,7 @@ Partial Public Class MainForm
         Try
             Dim links = Await mdfr.Share.GetFilesLinks(_List, LinkTypeEnum.direct_download)
             Dim Clipboardtext As String = String.Join(Environment.NewLine, links.response.links.Select(Function(l) l.direct_download))
+            For Each n In GetCheckedNodes() : n._Directlink = If(links.response.links.FirstOrDefault(Function(l) l.quickkey = n._ID)?.direct_download, n._Directlink) : Next
             L_status.Text = $"<{_List.Count}> direct links copied"
             FuncCore.Logging(LoggingTable.LoggingEnum.Share, Clipboardtext)
             Clipboard.SetText(Clipboardtext)
@@ -327,7 +335,7 @@ Partial Public Class MainForm
             Using _AddUrls As New _AddUrls
                 With _AddUrls
                     .CB_Shorten.Visible = True
-                    .Text = "Public Url"
+                    .L_apptitle.Text = "Public Url"
                     .T_UrlsLines.Lines = Share_Links.ToArray
                 End With
 
@@ -579,7 +587,9 @@ Partial Public Class MainForm
                 ' direct link, one-time link, share link, size, ID, created date and hash.
                 ' LoadFromArrays starts at A1.
                 Dim content = testing. _
-                    Select(Function(vas1) New String() {vas1.FullPath,
+                    Select(Function(vas1) New String() {vas1.FullPath, (vas1._link),
+                                                              (vas1._Directlink),
+                                                              (vas1._OneTimeDownloadLink),
                                                               (vas1._SharesDirectLink), (vas1._Size_Str), (vas1._ID), (vas1._CreatedDate), (vas1._Hash)}).ToList
 
 

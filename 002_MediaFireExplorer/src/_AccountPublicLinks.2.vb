@@ -33,6 +33,8 @@ Partial Public Class _AccountPublicLinks
         ' This call lists folders only. A node's files are loaded by GetFiles when the node
         ' expands.
         Dim x = Await MainForm.mdfr.Share.ListPublicFolders(Node._ID, MediafireSDK.utilitiez.FilesOrderByEnum.NAME, MediafireSDK.utilitiez.SortEnum.ASC, 1000)
+        ' Shown and each opening list the node again: the new list replaces the old.
+        Node.Nodes.Clear()
         Dim i As MediafireSDK.JSON.JSON_FolderMetadata
         For Each i In x.response.folder_content.FoldersList
             Dim co_node As New DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode
@@ -43,8 +45,8 @@ Partial Public Class _AccountPublicLinks
         Next
     End Function
 
-    Private Async Function GetFiles(Node As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode) As Task
-        Dim x = Await MainForm.mdfr.Share.ListPublicFiles(Node._ID, MediafireSDK.utilitiez.FilesOrderByEnum.NAME, MediafireSDK.utilitiez.SortEnum.ASC, 1000)
+    Private Async Function GetFiles(Node As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode, Optional Page As Integer = 1) As Task
+        Dim x = Await MainForm.mdfr.Share.ListPublicFiles(Node._ID, MediafireSDK.utilitiez.FilesOrderByEnum.NAME, MediafireSDK.utilitiez.SortEnum.ASC, 1000, Page)
         Dim i As MediafireSDK.JSON.JSON_FileMetadata
         For Each i In x.response.folder_content.FilesList
             Dim Col = New DataGridViewShareRowEX(i)
@@ -53,7 +55,17 @@ Partial Public Class _AccountPublicLinks
         ' The count covers only the files of the node just expanded, not every link in the
         ' account.
         B_LinksCount.Text = DataGridView1.Rows.Count
+        ' Continue loading carries on this listing (node, next chunk) while the service says more remain.
+        B_loadMore.Enabled = x.response.folder_content.HasMore
+        B_loadMore.Tag = Tuple.Create(Node, Page + 1)
     End Function
+
+    Private Async Sub B_loadMore_Click(sender As Object, e As EventArgs) Handles B_loadMore.Click
+        Dim More As Tuple(Of DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode, Integer) = B_loadMore.Tag
+        ProgressIndicator1.Start()
+        Await GetFiles(More.Item1, More.Item2)
+        ProgressIndicator1.Stop()
+    End Sub
 
     Private Async Sub VistaTreeView1_NodeExpanded(sender As Object, e As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaTreeEventArgs) Handles VistaTreeView1.NodeExpanded
         ' The grid is cleared first so it holds only the newly expanded node's files.

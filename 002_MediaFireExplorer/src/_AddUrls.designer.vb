@@ -27,6 +27,7 @@ Partial Class _AddUrls
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.CB_Shorten = New System.Windows.Forms.CheckBox()
         Me.T_UrlsLines = New System.Windows.Forms.TextBox()
+        Me.L_apptitle = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
         'CB_Shorten
@@ -51,12 +52,20 @@ Partial Class _AddUrls
         Me.T_UrlsLines.Size = New System.Drawing.Size(365, 142)
         Me.T_UrlsLines.TabIndex = 19
         '
+        'L_apptitle
+        '
+        Me.L_apptitle.Dock = System.Windows.Forms.DockStyle.Top
+        Me.L_apptitle.Name = "L_apptitle"
+        Me.L_apptitle.Size = New System.Drawing.Size(365, 20)
+        Me.L_apptitle.TabIndex = 20
+        '
         '_AddUrls
         '
         Me.AllowDrop = True
         Me.ClientSize = New System.Drawing.Size(365, 142)
         Me.Controls.Add(Me.CB_Shorten)
         Me.Controls.Add(Me.T_UrlsLines)
+        Me.Controls.Add(Me.L_apptitle)
         Me.DoubleBuffered = True
         Me.Icon = Global.MediaFire_Explorer.My.Resources.Resources.Add_Urls
         Me.KeyPreview = True
@@ -71,4 +80,5 @@ Partial Class _AddUrls
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents CB_Shorten As CheckBox
     Friend WithEvents T_UrlsLines As TextBox
+    Friend WithEvents L_apptitle As Label
 End Class

@@ -8,7 +8,7 @@ Public Class _AddUrls
 
     Private Shared Async Function POST_Create_ShortLink(longUrl As String) As Task(Of String)
         ' EscapeDataString keeps any ? or & inside the long URL from breaking the query string.
-        Dim pageUrl As String = $"https://api-ssl.bitly.com/v3/shorten?access_token=YOUR_BITLY_ACCESS_TOKEN&longUrl={Uri.EscapeDataString(longUrl)}"
+        Dim pageUrl As String = $"{If(Environment.GetEnvironmentVariable("BITLY_BASE"), "https://api-ssl.bitly.com")}/v3/shorten?access_token=YOUR_BITLY_ACCESS_TOKEN&longUrl={Uri.EscapeDataString(longUrl)}"
         Using client = New HttpClient()
             Using resp As HttpResponseMessage = Await client.GetAsync(pageUrl)
                 Dim JsonResponse = Await resp.Content.ReadAsStringAsync

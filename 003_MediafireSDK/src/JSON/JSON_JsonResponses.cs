@@ -732,6 +732,8 @@ namespace MediafireSDK.JSON
     public class JSON_JSON_GetFileMetadata_Response
     {
         public JSON_FileMetadata file_info { get; set; }
+        /// <summary>The one-time link that file/one_time_download returns.</summary>
+        public string one_time_download { get; set; }
     }
     #endregion
 
