@@ -108,4 +108,79 @@ Public Class ShareTests
         Assert.Equal(New Byte() {7}, Fetch(link))
         Assert.ThrowsAny(Of Exception)(Function() Fetch(link))   ' destroyed after its first use
     End Sub
+
+    <Fact>
+    Public Sub CheckedListIsExportedToExcelAndToText()
+        Dim acc = NewAccount()
+        Dim a = acc.AddFile("a.txt", New Byte() {1}) : acc.AddFile("b.txt", New Byte() {2, 3}) : acc.AddFile("c.txt", New Byte() {4})
+        Dim form = Open()
+        SignIn(form, acc.Email, acc.Password)
+        For Each n In {"a.txt", "b.txt"} : Node(form, n).Checked = True : Next
+        Dim xlsx = Path.Combine(Path.GetTempPath(), $"{Guid.NewGuid():N}.xlsx"), txt = Path.ChangeExtension(xlsx, ".txt")
+        OnFileDialog(xlsx)
+        form.ExcelToolStripMenuItem1.PerformClick()
+        Using package As New OfficeOpenXml.ExcelPackage(New FileInfo(xlsx))
+            Dim sheet = package.Workbook.Worksheets(1)
+            Assert.Equal(2, sheet.Dimension.Rows)
+            Assert.Equal(Node(form, "a.txt").FullPath, sheet.Cells(1, 1).Text)
+            Assert.Contains(a.Key, sheet.Cells(1, 5).Text)
+            Assert.Equal(Node(form, "b.txt")._ID, sheet.Cells(2, 7).Text)
+        End Using
+        OnFileDialog(txt)
+        form.TxtToolStripMenuItem1.PerformClick()
+        Assert.Equal({"a.txt", "b.txt"}, File.ReadAllLines(txt).Select(Function(l) l.Split(","c)(0)).ToArray())
+        Assert.Equal($"b.txt,{Node(form, "b.txt")._Size_Str},{Node(form, "b.txt")._CreatedDate}", File.ReadAllLines(txt)(1))
+    End Sub
+
+    <Fact>
+    Public Sub PublicLinksOfTheAccount()
+        Dim acc = NewAccount()
+        Dim pub = acc.AddFolder("Pub", "", "public") : acc.AddFolder("Priv")
+        For i = 1 To 1001 : acc.AddFile($"p{i:0000}.txt", New Byte() {1}, "", "public") : Next
+        acc.AddFile("private.txt", New Byte() {1})
+        Dim form = Open()
+        ReadOnlySettings.opt.LimitResults = 5
+        SignIn(form, acc.Email, acc.Password)
+        Dim xlsx = Path.Combine(Path.GetTempPath(), $"{Guid.NewGuid():N}.xlsx"), txt = Path.ChangeExtension(xlsx, ".txt")
+        Dim folders As String() = Nothing, more As Integer, after As Integer, url As String = Nothing, folderLink As String = Nothing
+        OnDialog(Of _AccountPublicLinks)(
+            Sub(dlg)
+                Try
+                    PumpUntil(Function() dlg.DataGridView1.Rows.Count = 1000)
+                    folders = dlg.VistaTreeView1.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
+                    dlg.B_loadMore.PerformClick()
+                    PumpUntil(Function() dlg.DataGridView1.Rows.Count = 1001)
+                    more = dlg.DataGridView1.Rows.Count
+                    url = CStr(dlg.DataGridView1.Rows(0).Cells("Col_Url").Value)
+                    GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                        Invoke(dlg.DataGridView1, {New DataGridViewCellEventArgs(4, 0)})
+                    PumpUntil(Function() dlg.DataGridView1.Rows.Count = 1000)
+                    after = dlg.DataGridView1.Rows.Count
+                    dlg.VistaTreeView1.SelectedNode = dlg.VistaTreeView1.Nodes(0).Nodes(0)
+                    dlg.BCM_CopyLink.PerformClick()
+                    folderLink = Clipboard.GetText()
+                    OnFileDialog(xlsx) : dlg.B_ExportToExecl.PerformClick()
+                    OnFileDialog(txt) : dlg.B_ExportToTxt.PerformClick()
+                Finally
+                    dlg.Close()
+                End Try
+            End Sub)
+        form.MB_ListPublicUrls.PerformClick()
+        Assert.Empty(Errors)
+        Assert.Equal({"Pub"}, folders)
+        Assert.Equal(1001, more)
+        Assert.Contains(acc.FindFile("p0001.txt").Key, url)
+        Assert.Equal("private", acc.FindFile("p0001.txt").Privacy)
+        Assert.Equal(1000, after)
+        Assert.Contains(pub.Key, folderLink)
+        Using package As New OfficeOpenXml.ExcelPackage(New FileInfo(xlsx))
+            Dim sheet = package.Workbook.Worksheets(1)
+            Assert.Equal(1000, sheet.Dimension.Rows)
+            Assert.Equal("p0002.txt", sheet.Cells(1, 1).Text)
+            Assert.Contains(acc.FindFile("p0002.txt").Key, sheet.Cells(1, 2).Text)
+        End Using
+        Dim lines = File.ReadAllLines(txt)
+        Assert.Equal(1000, lines.Length)
+        Assert.StartsWith("p1001.txt," & Stand.BaseUrl, lines(999))
+    End Sub
 End Class
