@@ -27,6 +27,8 @@ export MEDIAFIRE_API_BASE=http://127.0.0.1:$PORT/api/1.5
 export UPLOADMAGNET_BASE=http://127.0.0.1:$PORT/uploadmagnet
 export EXPORTTOCLOUD_SERVICE_ROOT=http://127.0.0.1:$PORT/cloud
 export GITHUB_API_BASE=http://127.0.0.1:$PORT/github
+export BITLY_BASE=http://127.0.0.1:$PORT/shortlinks/bitly
+export TINYURL_BASE=http://127.0.0.1:$PORT/shortlinks/tinyurl
 export MONO_IOMAP=all
 mono "$PROG" "$@" &
 APP_PID=$!
