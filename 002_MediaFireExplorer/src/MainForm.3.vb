@@ -51,7 +51,7 @@ Partial Public Class MainForm
             If dd.ShowDialog(Me) <> DialogResult.OK Then Return
             Try
                 P_Down_Progress.Visible = True
-                Await mdfr.Data.File(_Node._ID).DownloadLarge(dd.SelectedPath, _Node._Name, UPprog_ReportCls)
+                Await mdfr.Data.File(_Node._ID).DownloadLarge(dd.SelectedPath, _Node._Name, UPprog_ReportCls, DownloadCancellation.Token)
                 FuncCore.Logging(LoggingTable.LoggingEnum.Download, _Node._Name)
             Catch ex As MediafireException
                 ThrowError(ex.Message)
@@ -59,6 +59,19 @@ Partial Public Class MainForm
         End Using
     End Sub
 
+
+    ''' <summary>
+    ''' B_cancelUpload and B_cancelDownlod cancel the transfers running; a fresh source serves the next ones.
+    ''' </summary>
+    Private UploadCancellation As New Threading.CancellationTokenSource, DownloadCancellation As New Threading.CancellationTokenSource
+
+    Private Sub B_cancelUpload_Click(sender As Object, e As EventArgs) Handles B_cancelUpload.Click
+        UploadCancellation.Cancel() : UploadCancellation = New Threading.CancellationTokenSource
+    End Sub
+
+    Private Sub B_cancelDownlod_Click(sender As Object, e As EventArgs) Handles B_cancelDownlod.Click
+        DownloadCancellation.Cancel() : DownloadCancellation = New Threading.CancellationTokenSource
+    End Sub
 
     Private Async Sub MB_UploadFile_Click(sender As Object, e As EventArgs) Handles MB_UploadFile.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
@@ -77,9 +90,10 @@ Partial Public Class MainForm
     Friend Async Function UploadFiles(FilePaths As String(), ToNode As CustomsItemNode) As Task
         ProgressIndicator1.Start()
         P_Up_Progress.Visible = True
+        Dim token = UploadCancellation.Token
         Try
             For Each f In FilePaths
-                Await mdfr.Data.Folder(ToNode._ID).UploadLarge(f, UploadTypes.FilePath, Path.GetFileName(f), IfAlreadyExist.keep, UPprog_ReportCls)
+                Await mdfr.Data.Folder(ToNode._ID).UploadLarge(f, UploadTypes.FilePath, Path.GetFileName(f), IfAlreadyExist.keep, UPprog_ReportCls, token)
                 FuncCore.Logging(LoggingTable.LoggingEnum.Upload, f)
             Next
             Await RefreshAfterTaskFire(ToNode, True)
@@ -96,24 +110,26 @@ Partial Public Class MainForm
         Using dq = New FolderBrowserDialog()
             dq.ShowNewFolderButton = True
             If dq.ShowDialog(Me) <> DialogResult.OK Then Return
-            Await POST_UploadFolder(dq.SelectedPath, (selectednode)._ID)
+            P_Up_Progress.Visible = True
+            Await POST_UploadFolder(dq.SelectedPath, (selectednode)._ID, UploadCancellation.Token)
+            Await RefreshAfterTaskFire(selectednode)
         End Using
     End Sub
 
 #Enable Warning BC42016
 
-    Friend Async Function POST_UploadFolder(FolderLocalPath As String, UploadToFolderID As String) As Task
+    Friend Async Function POST_UploadFolder(FolderLocalPath As String, UploadToFolderID As String, Optional token As Threading.CancellationToken = Nothing) As Task
         Dim root As New DirectoryInfo(FolderLocalPath)
-        If Not root.Exists Then Return
+        If Not root.Exists OrElse token.IsCancellationRequested Then Return
         Try
             ' The local folder is created under the target, then its files and sub-folders go into it.
             Dim created = Await mdfr.Data.Folder(UploadToFolderID).Create(root.Name, True)
             Dim NewID = created.response.FolderID
             For Each f In root.GetFiles()
-                Await mdfr.Data.Folder(NewID).UploadLarge(f.FullName, UploadTypes.FilePath, f.Name, IfAlreadyExist.keep, UPprog_ReportCls)
+                Await mdfr.Data.Folder(NewID).UploadLarge(f.FullName, UploadTypes.FilePath, f.Name, IfAlreadyExist.keep, UPprog_ReportCls, token)
             Next
             For Each d In root.GetDirectories()
-                Await POST_UploadFolder(d.FullName, NewID)
+                Await POST_UploadFolder(d.FullName, NewID, token)
             Next
         Catch ex As MediafireException
             ThrowError(ex.Message)
@@ -127,9 +143,11 @@ Partial Public Class MainForm
         Using ACF As New _AddCompressedFile
             If ACF.ShowDialog() <> DialogResult.OK Then Return
             ProgressIndicator1.Start()
+            P_Up_Progress.Visible = True
+            Dim token = UploadCancellation.Token
             Try
                 For Each itm In ACF.ExtractedStreams
-                    Await mdfr.Data.Folder(selectednode._ID).Upload(itm.ByteArr, UploadTypes.BytesArry, itm.ByteArrName, IfAlreadyExist.keep, UPprog_ReportCls)
+                    Await mdfr.Data.Folder(selectednode._ID).Upload(itm.ByteArr, UploadTypes.BytesArry, itm.ByteArrName, IfAlreadyExist.keep, UPprog_ReportCls, token)
                 Next
                 Await RefreshAfterTaskFire(selectednode, True)
             Catch ex As MediafireException
@@ -157,8 +175,8 @@ Partial Public Class MainForm
 
     Private Sub TreeListViewOnDragOver(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles TreeListView1.DragOver
 
-        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
-            ' Only shell file drops get an effect. Without one the list does not raise DragDrop.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) AndAlso ReadOnlySettings.opt.UploadingFilesByDragDrop Then
+            ' Only shell file drops, and only with the upload-by-drag-drop option on, get an effect. Without one the list does not raise DragDrop.
             e.Effect = DragDropEffects.Move
         End If
 

@@ -42,8 +42,7 @@ Public Class _UploadBasket
             If IO.File.Exists(TheUp) Then
                 Dim UpItm As New UploadItem With {
                     ._LocalFilePath = TheUp,
-                    ._UploadToPath = If(String.IsNullOrEmpty(ReadOnlySettings.opt.UploadBasketDestinationUpoadFolder), _
-                      String.Empty, ReadOnlySettings.opt.UploadBasketDestinationUpoadFolder)}
+                    ._UploadToPath = If(String.IsNullOrEmpty(Me.UploadToPath), String.Empty, Me.UploadToPath)}
                 FlowLayoutPanel1.Controls.Add(UpItm)
 
                 Dim report = New Progress(Of MediafireSDK.ReportStatus)(
@@ -120,10 +119,11 @@ Public Class _UploadBasket
                     FuncCore.Logging(LoggingTable.LoggingEnum.Upload, MainForm.L_status.Text, Nothing)
 
                 End Sub)
-            Me.UploadToPath = ReadOnlySettings.opt.UploadBasketDestinationUpoadFolder
-            If ReadOnlySettings.opt.UploadBasketDestinationUpoadFolder IsNot Nothing Then
-                B_SetDesFoldr.FlasherButtonStop()
-            End If
+        End If
+        ' The destination chosen before is kept, with or without unfinished files.
+        Me.UploadToPath = ReadOnlySettings.opt.UploadBasketDestinationUpoadFolder
+        If ReadOnlySettings.opt.UploadBasketDestinationUpoadFolder IsNot Nothing Then
+            B_SetDesFoldr.FlasherButtonStop()
         End If
 
     End Sub

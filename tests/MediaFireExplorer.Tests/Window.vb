@@ -125,4 +125,28 @@ Public Module Window
             Return
         Next
     End Sub
+
+    ''' <summary>Answers the next Windows Forms file or folder dialog: OK with the paths given, Cancel with none.</summary>
+    Public Sub OnFileDialog(ParamArray paths As String())
+        Dim formType = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)
+        Pending.Add(New KeyValuePair(Of Type, Action(Of Form))(formType, Sub(f)
+            Dim dlg = formType.GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+            If TypeOf dlg Is FolderBrowserDialog AndAlso paths.Length > 0 Then CType(dlg, FolderBrowserDialog).SelectedPath = paths(0)
+            If TypeOf dlg Is FileDialog AndAlso paths.Length > 0 Then
+                ' As its OK button does; otherwise closing the dialog counts as Cancel.
+                GetType(FileDialog).GetField("fileNames", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dlg, paths)
+                GetType(FileDialog).GetMethod("CleanupOnClose", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dlg, Nothing)
+            End If
+            f.DialogResult = If(paths.Length > 0, DialogResult.OK, DialogResult.Cancel)
+        End Sub))
+    End Sub
+
+    ''' <summary>Drops local files on a control as the shell does: DragOver, then DragDrop when it took them.</summary>
+    Public Sub DropFiles(target As Control, ParamArray paths As String())
+        Dim e As New DragEventArgs(New DataObject(DataFormats.FileDrop, paths), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+        For Each m In {"OnDragOver", "OnDragDrop"}
+            If m = "OnDragDrop" AndAlso e.Effect = DragDropEffects.None Then Return
+            GetType(Control).GetMethod(m, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {e})
+        Next
+    End Sub
 End Module
