@@ -58,7 +58,8 @@ Public Class TransferTests
         LocalFile("Pack\d.txt", "delta") : LocalFile("Pack\Inner\e.txt", "echo")
         OnFileDialog(Path.Combine(Local, "Pack"))
         form.MB_UploadFolder.PerformClick()
-        PumpUntil(Function() acc.Files.Count = 5)
+        Dim docsRow = form.TreeListView1.SelectedNode
+        PumpUntil(Function() acc.Files.Count = 5 AndAlso docsRow.Nodes.Cast(Of CustomsItemNode).Select(Function(n) n.Text).SequenceEqual({"Pack", "b.txt", "c.txt"}))
         Dim pack = acc.FindFolder("Pack"), inner = acc.FindFolder("Inner")
         Assert.Equal({docs.Key, pack.Key}, {pack.ParentKey, inner.ParentKey})
         Assert.Equal({"delta", "echo"}, {Stored("d.txt", pack), Stored("e.txt", inner)})
