@@ -21,6 +21,37 @@ Public Class BrowseTests
     End Sub
 
     <Fact>
+    Public Sub OpenFolderLoadMoreRefreshAndSelect()
+        Dim acc = NewAccount()
+        Dim docs = acc.AddFolder("Docs")
+        acc.AddFolder("Inner", docs.Key)
+        For i = 1 To 7 : acc.AddFile($"f{i}.txt", New Byte(99) {}, docs.Key) : Next
+        Dim form = Open()
+        ReadOnlySettings.opt.LimitResults = 5
+        SignIn(form, acc.Email, acc.Password)
+        Dim node As CustomsItemNode = form.GrandRoot.Nodes(0)
+        DoubleClick(node)
+        PumpUntil(Function() node.Nodes.Count = 6)
+        Assert.Equal({"Inner", "f1.txt", "f5.txt"}, {node.Nodes(0).Text, node.Nodes(1).Text, node.Nodes(5).Text})
+        Assert.Equal({"1", "5"}, {form.L_FoldersCount.Text, form.L_FileCount.Text})
+        Assert.True(form.B_LoadMore.Enabled)
+
+        form.B_LoadMore.PerformClick()
+        PumpUntil(Function() node.Nodes.Count = 8)
+        Assert.Equal("f7.txt", node.Nodes(7).Text)
+        Assert.False(form.B_LoadMore.Enabled)
+
+        Dim file As CustomsItemNode = node.Nodes(1)
+        form.TreeListView1.SelectedNode = file
+        Assert.Equal("Test User\Docs\f1.txt", form.CrumbEX1.FullPath)
+        Assert.Equal({"100 Bytes", "f1.txt"}, {file.SubItems(0).Text, CType(form.PropertyGridEx1.SelectedObject, MainForm.FileProperty).Name})
+
+        acc.AddFile("g.txt", New Byte() {1}, docs.Key)
+        form.TSB_refresh.PerformClick()
+        PumpUntil(Function() node.Nodes.Count = 9)
+    End Sub
+
+    <Fact>
     Public Sub WrongPasswordShowsTheServiceErrorAndStaysSignedOut()
         Dim acc = NewAccount()
         Dim form = Open()

@@ -95,6 +95,16 @@ Public Module Window
         PumpUntil(Function() form.TSB_refresh.Enabled OrElse Messages.Count > before)
     End Sub
 
+    ''' <summary>Double-clicks a row of the tree as a user does: the click selects it, then the double click.</summary>
+    Public Sub DoubleClick(node As WinControls.ListView.TreeListNode)
+        Dim view = node.ListView
+        view.UpdateItems()
+        view.SelectedNode = node
+        Dim row = view.Items.Cast(Of ListViewItem).First(Function(r) r.Tag Is node).Bounds
+        GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(view,
+            {New MouseEventArgs(MouseButtons.Left, 2, row.X + 5, row.Y + row.Height \ 2, 0)})
+    End Sub
+
     ' A WinForms timer ticks inside every modal loop of this thread. Mono does not tick a timer again while its
     ' handler runs, so an action (which may open a nested dialog) is handed to a fresh timer first.
     Private Sub Watch()
