@@ -53,7 +53,7 @@ Public Class _LoginsHistory
 
         Dim row As DataGridViewRow = DataGridView1.Rows(e.RowIndex)
         Select Case e.ColumnIndex
-            Case DataGridView1.Columns("Col_OK").Index
+            Case DataGridView1.Columns("Col_ok").Index
                 LoginNode = _
                     ReadOnlySettings.CLoginAPI.Select.ByID.MediaFire(
                         CInt(row.Cells("ID").Value))

@@ -6,7 +6,7 @@ Public Class _login
         Dim P_dc = New DragControl With {.TargetControl = P_TITLE, .MaximiseOnDoubleClick = False}
         Dim L_dc = New DragControl With {.TargetControl = L_apptitle, .MaximiseOnDoubleClick = False}
         ' With no saved "Selected" entry, the fields stay blank and LoginNode stays Nothing.
-        Dim Node = ReadOnlySettings.CLoginAPI.Select.Single.MediaFire(CloudsLoginAPI.Enums.SingleWith.Selected, "Selected")
+        Dim Node = ReadOnlySettings.CLoginAPI.Select.Single.MediaFire(CloudsLoginAPI.Enums.SingleWith.Id, "Selected")
         If Not Node Is Nothing Then
             T_username.Text = Node.Username
             T_password.Text = Node.Password

@@ -52,6 +52,37 @@ Public Class BrowseTests
     End Sub
 
     <Fact>
+    Public Sub LoginsHistoryDeletesCopiesAndPicksASavedLogin()
+        Dim acc = NewAccount()
+        Dim form = Open()
+        ReadOnlySettings.CLoginAPI.Insert.MediaFire(New CloudsLoginAPI.Model.MediaFire With {.Username = acc.Email, .Password = acc.Password})
+        Dim goneId = ReadOnlySettings.CLoginAPI.Insert.MediaFire(New CloudsLoginAPI.Model.MediaFire With {.Username = "gone@example.com", .Password = "x"})
+        Dim copied As String = Nothing
+        OnDialog(Of _login)(Sub(d)
+                                d.B_LoginsHistory.PerformClick()
+                                d.B_login.PerformClick()
+                            End Sub)
+        OnDialog(Of _LoginsHistory)(
+            Sub(h)
+                Dim rowOf = Function(email As String) h.DataGridView1.Rows.Cast(Of DataGridViewRow).Last(Function(r) r.Cells("Col_email").Value = email)
+                h.DataGridView1.CurrentCell = rowOf("gone@example.com").Cells("Col_email")
+                h.DeleteLoginDetails_TSMI.PerformClick()
+                Dim row = rowOf(acc.Email)
+                h.DataGridView1.CurrentCell = row.Cells("Col_email")
+                h.CopyAccessToken_TSMI.PerformClick()
+                copied = Clipboard.GetText()
+                Raise(h.DataGridView1, "OnCellClick", New DataGridViewCellEventArgs(h.Col_ok.Index, row.Index))
+            End Sub)
+        Answer = DialogResult.Yes
+        form.B_login.PerformClick()
+        PumpUntil(Function() form.TSB_refresh.Enabled)
+        Assert.Equal(acc.Email & Environment.NewLine & acc.Password, copied)
+        Assert.Null(ReadOnlySettings.CLoginAPI.Select.ByID.MediaFire(goneId))
+        Assert.Single(ReadOnlySettings.CLoginAPI.Select.Collection.MediaFire(), Function(l) l.Username = acc.Email)
+        Assert.Equal("Deleted successfully", Messages.Last())
+    End Sub
+
+    <Fact>
     Public Sub WrongPasswordShowsTheServiceErrorAndStaysSignedOut()
         Dim acc = NewAccount()
         Dim form = Open()

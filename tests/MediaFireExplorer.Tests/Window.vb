@@ -12,6 +12,7 @@ Public Module Window
     Private _Server As Server
     Private ReadOnly Pending As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private Watcher As Windows.Forms.Timer
+    Private ReadOnly Shown As New Dictionary(Of Form, DateTime)
 
     ''' <summary>The texts of the message boxes answered since Open.</summary>
     Public ReadOnly Messages As New List(Of String)
@@ -43,7 +44,7 @@ Public Module Window
     ''' <summary>Shows the program's MainForm (its default instance, which the dialogs read) and runs its Load.</summary>
     Public Function Open() As MainForm
         Dim unused = Stand
-        Messages.Clear() : Errors.Clear() : Pending.Clear() : Answer = DialogResult.OK
+        Messages.Clear() : Errors.Clear() : Pending.Clear() : Shown.Clear() : Answer = DialogResult.OK
         Dim form = Global.MediaFire_Explorer.My.MyProject.Forms.MainForm
         form.Show()
         Watch()
@@ -101,8 +102,12 @@ Public Module Window
         view.UpdateItems()
         view.SelectedNode = node
         Dim row = view.Items.Cast(Of ListViewItem).First(Function(r) r.Tag Is node).Bounds
-        GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(view,
-            {New MouseEventArgs(MouseButtons.Left, 2, row.X + 5, row.Y + row.Height \ 2, 0)})
+        Raise(view, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, row.X + 5, row.Y + row.Height \ 2, 0))
+    End Sub
+
+    ''' <summary>Raises a control's event through its protected On... method (e.g. "OnCellClick" of a grid).</summary>
+    Public Sub Raise(target As Object, onMethod As String, args As EventArgs)
+        target.GetType().GetMethod(onMethod, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
     End Sub
 
     ' A WinForms timer ticks inside every modal loop of this thread. Mono does not tick a timer again while its
@@ -117,6 +122,13 @@ Public Module Window
     Private Sub Tick(t As Windows.Forms.Timer)
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Visible Then Continue For
+            ' After an error, or a dialog left open with nothing to do, the modal dialogs are cancelled so the test unwinds.
+            If f.Modal AndAlso Not Shown.ContainsKey(f) Then Shown(f) = DateTime.Now
+            If f.Modal AndAlso (Errors.Count > 0 OrElse DateTime.Now - Shown(f) > TimeSpan.FromSeconds(15)) Then
+                If Errors.Count = 0 Then Errors.Add(New TimeoutException(f.Name & " stayed open"))
+                f.DialogResult = DialogResult.Cancel
+                Continue For
+            End If
             If f.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(f)))
                 f.DialogResult = Answer
