@@ -204,7 +204,7 @@ Partial Public Class MainForm
         If (_Node._FileOrFolder = CustomsItemNode.TyPeEnum.Directory OrElse
               _Node._FileOrFolder = CustomsItemNode.TyPeEnum.Root) Then
 
-            RefreshAfterTaskFire(_Node, False)
+            RefreshAfterTaskFire(_Node, True)
         End If
 
     End Sub

@@ -58,7 +58,7 @@ namespace DeQmaTechThemeBase
         public string FullPath
         {
             get { return fullPath; }
-            set { fullPath = value ?? ""; Invalidate(); }
+            set { fullPath = value ?? ""; if (AutoSize) Size = GetPreferredSize(Size.Empty); Invalidate(); }
         }
 
         public string PathSeparator { get; set; } = "\\";

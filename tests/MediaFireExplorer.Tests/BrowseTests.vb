@@ -16,7 +16,8 @@ Public Class BrowseTests
         Dim form = Open()
         SignIn(form, acc.Email, acc.Password)
         Assert.Equal(New String() {"Docs", "a.txt"}, form.GrandRoot.Nodes.Select(Function(n) n.Text).ToArray())
-        Assert.Contains("(Test User)", form.L_UsageResult.Text)
+        Assert.Equal("Quota: 3 Bytes/10 GB - (Test User)", form.L_UsageResult.Text)
+        Assert.Contains(ReadOnlySettings.CLoginAPI.Select.Collection.MediaFire(), Function(l) l.Username = acc.Email)
         Assert.True(form.TSB_tasks.Enabled AndAlso form.ToolStrip1.Enabled AndAlso form.P_search.Enabled)
     End Sub
 
@@ -44,11 +45,16 @@ Public Class BrowseTests
         Dim file As CustomsItemNode = node.Nodes(1)
         form.TreeListView1.SelectedNode = file
         Assert.Equal("Test User\Docs\f1.txt", form.CrumbEX1.FullPath)
+        Assert.True(form.CrumbEX1.Width >= form.CrumbEX1.Control.GetPreferredSize(Drawing.Size.Empty).Width)   ' wide enough to show it
         Assert.Equal({"100 Bytes", "f1.txt"}, {file.SubItems(0).Text, CType(form.PropertyGridEx1.SelectedObject, MainForm.FileProperty).Name})
 
         acc.AddFile("g.txt", New Byte() {1}, docs.Key)
         form.TSB_refresh.PerformClick()
         PumpUntil(Function() node.Nodes.Count = 9)
+        acc.AddFile("h.txt", New Byte() {1}, docs.Key)
+        form.TreeListView1.SelectedNode = node
+        form.MB_Refresh.PerformClick()
+        PumpUntil(Function() node.Nodes.Count = 10)
     End Sub
 
     <Fact>
