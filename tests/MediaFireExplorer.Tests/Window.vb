@@ -86,20 +86,6 @@ Public Module Window
         Pending.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(CType(f, T))))
     End Sub
 
-    ''' <summary>Answers the next file dialog (Mono's own dialog form): types path as the file name and clicks Save/Open.</summary>
-    Public Sub OnFileDialog(path As String)
-        Pending.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic),
-            Sub(f)
-                Dim all = Descendants(f)
-                all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
-                all.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-            End Sub))
-    End Sub
-
-    Private Function Descendants(c As Control) As List(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Descendants(x))).ToList()
-    End Function
-
     ''' <summary>Signs in through B_login and the _login dialog's controls, and waits for the result.</summary>
     Public Sub SignIn(form As MainForm, email As String, password As String)
         OnDialog(Of _login)(Sub(d)
