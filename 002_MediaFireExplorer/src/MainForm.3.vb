@@ -761,8 +761,9 @@ Partial Public Class MainForm
 
     ''*************************************** Usage count********************************************
 
-    Private Async Sub L_UsageResult_Click(sender As Object, e As EventArgs) Handles L_UsageResult.Click
-        TSMI_AccountSummary_Click(sender, e)
+    Private Sub L_UsageResult_Click(sender As Object, e As EventArgs) Handles L_UsageResult.Click
+        ' The summary fills itself when it loads (_AccountSummary_Load).
+        Using f As New _AccountSummary : f.ShowDialog() : End Using
     End Sub
 
 

@@ -240,7 +240,7 @@ Partial Public Class MainForm
         ProgressIndicator1.Stop()
     End Sub
 
-    Private Async Sub T_SearchKeyword_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Async Sub T_SearchKeyword_KeyDown(sender As Object, e As KeyEventArgs) Handles T_SearchKeyword.KeyDown
         ' Enter with an empty keyword does nothing. The search button has no such check.
         If e.KeyCode = Keys.Enter AndAlso Not String.IsNullOrEmpty(T_SearchKeyword.Text) Then
             ' Clearing first makes the results replace the folder view. If the search throws, the

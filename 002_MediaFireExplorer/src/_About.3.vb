@@ -17,7 +17,7 @@ Public Class _About
         Application.DoEvents()
 
         'check for latest version
-        Dim TheRelease As JSON_GetLatest = Nothing
+        TheRelease = Nothing
         Dim _Local As New TaskFactory()
         ' Runs the release lookup on a thread-pool thread so the form stays responsive; after the
         ' Await, the code continues on the UI thread.
@@ -68,6 +68,13 @@ Public Class _About
                                   clnt.DownloadUpdate(TheRelease.assets.FirstOrDefault().browser_download_url, TMPPath, DOWNLOADCancellationToken.Token)
                               End Sub)
     End Function
+
+    ''' <summary>The release found on Load; its link downloads the first asset.</summary>
+    Private TheRelease As JSON_GetLatest
+
+    Private Async Sub L_GetLatestVersion_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles L_GetLatestVersion.LinkClicked
+        Await StartDownload(TheRelease)
+    End Sub
 
     Private Sub _About_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         'stop the download if open

@@ -20,7 +20,7 @@ Public Class _AccountSummary
         ListViewEmbeddedControls1.Items(1).SubItems(1).Text = userInfo.Response.user_info.last_name
         ListViewEmbeddedControls1.Items(2).SubItems(1).Text = userInfo.Response.user_info.email
         ' The storage row has no text of its own. The bar embedded at row 3 shows the usage.
-        ListViewEmbeddedControls1.AddEmbeddedControl(CreateSegmentProgressBar(spaceQuota.Response.storage_used, $"{spaceQuota.Response.storage_limit}{spaceQuota.Response.storage_bonus}", userInfo.Response.user_info.StorageOverQuota), 1, 3)
+        ListViewEmbeddedControls1.AddEmbeddedControl(CreateSegmentProgressBar(spaceQuota.Response.storage_used, Val(spaceQuota.Response.storage_limit) + Val(spaceQuota.Response.storage_bonus), userInfo.Response.user_info.StorageOverQuota), 1, 3)
 
         ListViewEmbeddedControls1.Items(4).SubItems(1).Text = FuncCore.ConvSize(spaceQuota.Response.bandwidth_used)
         ' Rows 5 and 6 pass False for the third argument where the storage bar passes

@@ -5,11 +5,10 @@ Imports System.Threading.Tasks
 
 Public Class _RecycleBin
     Public HasMore As Boolean
-    Public StartPage As Integer
+    Public StartPage As Integer = 1
 
     ''' <summary>
-    ''' Runs when the form opens and loads the chunk at StartPage, which starts at zero unless set
-    ''' before showing.
+    ''' Runs when the form opens and loads the chunk at StartPage (the service counts chunks from 1).
     ''' </summary>
     Private Async Sub F_RecycleBin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Await LoadRecycleBin()
@@ -26,10 +25,11 @@ Public Class _RecycleBin
         Try
             Dim ffe As utilitiez.FilesFoldersEnum
 
+            ' The switch reads "Files" when on and "Folders" when off.
             If Toggle_FileFolder.Checked Then
-                ffe = MediafireSDK.utilitiez.FilesFoldersEnum.folders
-            Else
                 ffe = MediafireSDK.utilitiez.FilesFoldersEnum.files
+            Else
+                ffe = MediafireSDK.utilitiez.FilesFoldersEnum.folders
             End If
 
             t = Await If(ffe = MediafireSDK.utilitiez.FilesFoldersEnum.folders, MainForm.mdfr.RecycleBin.ListFolders(False, StartPage), MainForm.mdfr.RecycleBin.ListFiles(False, StartPage))
@@ -61,6 +61,17 @@ Public Class _RecycleBin
         ProgressIndicator1.Stop()
     End Function
 
+    ''' <summary>More shows the next chunk, which LoadRecycleBin has already counted on.</summary>
+    Private Async Sub B_loadMore_Click(sender As Object, e As EventArgs) Handles B_loadMore.Click
+        Await LoadRecycleBin()
+    End Sub
+
+    ''' <summary>A click turns the switch over (files/folders); the list starts again from its first chunk.</summary>
+    Private Async Sub Toggle_FileFolder_Click(sender As Object, e As EventArgs) Handles Toggle_FileFolder.Click
+        StartPage = 1
+        Await LoadRecycleBin()
+    End Sub
+
     Private Async Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
         Dim Row As DataGridViewRow = DataGridView1.Rows(e.RowIndex)
         ' Only clicks in the delete link column do anything.
@@ -88,6 +99,7 @@ Public Class _RecycleBin
     ''' The form closes with OK only when the service confirms the bin was emptied.
     ''' </summary>
     Private Async Sub B_emptyRecyclebin_Click(sender As Object, e As EventArgs) Handles B_emptyRecyclebin.Click
+        If MsgBox("Empty the recycle bin? Its files and folders are deleted for good.", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Return
         ProgressIndicator1.Start()
         Dim rsp As Boolean = Await MainForm.mdfr.RecycleBin.Empty()
         If rsp Then

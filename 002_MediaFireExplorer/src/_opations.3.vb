@@ -79,16 +79,8 @@ Public Class _opations
     Private Async Sub B_UploadMagnet_login_Click(sender As Object, e As EventArgs) Handles B_UploadMagnet_login.Click
         Select Case B_UploadMagnet_login.Text
             Case "Login"
-                Dim U_meg = CloudsLoginAPI.Login.UploadMagnet(T_UploadMagnet_user.Text, T_UploadMagnet_pass.Text, B_UploadMagnet_login)
-                ' The indicator shows 50 while waiting and 100 afterwards, whether or not login
-                ' returned a result.
-                ProgressIndicator1.Percentage = 50
-                Await U_meg
-                If U_meg.Result IsNot Nothing Then
-                    T_UploadMagnet_apikey.Text = U_meg.Result.ApiKey
-                End If
-
-                ProgressIndicator1.Percentage = 100
+                ' Signs in through DorsaRa and stores the API key (_opations.2).
+                LoginUploadMagnet()
         End Select
     End Sub
 
