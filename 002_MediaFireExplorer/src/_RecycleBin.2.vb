@@ -46,11 +46,11 @@ Public Class _RecycleBin
             ' The response says which list it filled; any other value leaves the grid empty.
             If t.response.FilesOrFolders = utilitiez.FilesFoldersEnum.files Then
                 For Each Fil In t.response.FilesList
-                    DataGridView1.Rows.Add(Fil.name, FuncCore.ConvSize(Fil.size), "File", Fil.FileID)
+                    DataGridView1.Rows.Add(Fil.name, FuncCore.ConvSize(Fil.size), "File", Col_PermanentlyDelete.Text, Fil.FileID)
                 Next
             ElseIf t.response.FilesOrFolders = utilitiez.FilesFoldersEnum.folders Then
                 For Each Fol In t.response.FoldersList
-                    DataGridView1.Rows.Add(Fol.name, FuncCore.ConvSize(Fol.total_size), "Folder", Fol.FolderID)
+                    DataGridView1.Rows.Add(Fol.name, FuncCore.ConvSize(Fol.total_size), "Folder", Col_PermanentlyDelete.Text, Fol.FolderID)
                 Next
             End If
 
