@@ -28,14 +28,24 @@ Public Class ScreensTests
         target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
-    ''' <summary>Acts on the next dialog of type T and closes it whatever happens; the test fails with the action's error.</summary>
+    ''' <summary>
+    ''' Acts on the next dialog of type T and closes it whatever happens; the test fails with the action's error.
+    ''' The action waits for a later turn of the dialog's loop: a Load that pumps messages (_About) may show the dialog first.
+    ''' </summary>
     Private Shared Sub InDialog(Of T As Form)(act As Action(Of T))
         OnDialog(Of T)(Sub(d)
-                           Try
-                               act(d)
-                           Finally
-                               If d.Visible AndAlso d.DialogResult = DialogResult.None Then d.Close()
-                           End Try
+                           Dim later As New Windows.Forms.Timer With {.Interval = 100}
+                           AddHandler later.Tick, Sub()
+                                                      later.Dispose()
+                                                      Try
+                                                          act(d)
+                                                      Catch ex As Exception
+                                                          Errors.Add(ex)
+                                                      Finally
+                                                          If d.Visible AndAlso d.DialogResult = DialogResult.None Then d.Close()
+                                                      End Try
+                                                  End Sub
+                           later.Start()
                        End Sub)
     End Sub
 
@@ -170,6 +180,7 @@ Public Class ScreensTests
                                    d.T_IDMoutput.Text = "/tmp/idm"
                                    d.T_UploadMagnet_user.Text = um.Email
                                    d.T_UploadMagnet_pass.Text = "um-pass"
+                                   d.TabControl1.SelectedTab = d.TabPage4
                                    d.B_UploadMagnet_login.PerformClick()
                                    PumpUntil(Function() d.DialogResult = DialogResult.OK)
                                    Assert.Equal(um.ApiKey, d.T_UploadMagnet_apikey.Text)
@@ -181,8 +192,8 @@ Public Class ScreensTests
         ' Drag-and-drop upload takes the tree's drag away; the results limit pages the next listing.
         Assert.False(form.TreeListView1.AllowDefaultDragDrop)
         form.TSB_refresh.PerformClick()
-        PumpUntil(Function() form.B_LoadMore.Enabled)
-        Assert.Equal(100, form.GrandRoot.Nodes.Count)
+        PumpUntil(Function() form.GrandRoot.Nodes.Count = 100)
+        Assert.True(form.B_LoadMore.Enabled)
         form.B_Minimize.PerformClick()
         Assert.Equal(FormWindowState.Minimized, form.WindowState)
         form.B_close.PerformClick()
@@ -206,7 +217,7 @@ Public Class ScreensTests
         Dim version As String = Nothing
         InDialog(Of _About)(Sub(d)
                                 version = d.L_CureentVersion.Text
-                                PumpUntil(Function() d.L_GetLatestVersion.Visible)
+                                PumpUntil(Function() d.L_GetLatestVersion.Tag IsNot Nothing)
                                 Raise(d.L_GetLatestVersion, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(d.L_GetLatestVersion.Links(0)))
                                 PumpUntil(Function() File.Exists(target) AndAlso New FileInfo(target).Length = asset.Length AndAlso d.GoogleMDProgressBar1.Value = 100)
                                 d.Close()
