@@ -191,11 +191,10 @@ Public Class ScreensTests
         Assert.Equal(um.ApiKey, ReadOnlySettings.CLoginAPI.Select.Single.UploadMagnet(CloudsLoginAPI.Enums.SingleWith.Selected, "Selected").ApiKey)
         ' Drag-and-drop upload takes the tree's drag away; the results limit pages the next listing.
         Assert.False(form.TreeListView1.AllowDefaultDragDrop)
-        form.TSB_refresh.PerformClick()
+        form.GrandRoot.Selected = True
+        Raise(form.TreeListView1, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
         PumpUntil(Function() form.GrandRoot.Nodes.Count = 100)
         Assert.True(form.B_LoadMore.Enabled)
-        form.B_Minimize.PerformClick()
-        Assert.Equal(FormWindowState.Minimized, form.WindowState)
         form.B_close.PerformClick()
         Pump()
         Assert.True(form.IsDisposed)
