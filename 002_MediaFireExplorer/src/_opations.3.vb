@@ -92,4 +92,11 @@ Public Class _opations
     Private Sub CB_SetProxy_CheckedChanged(sender As Object) Handles CB_SetProxy.CheckedChanged
         P_Proxy.Enabled = CB_SetProxy.Checked
     End Sub
+
+    Private Sub T_IDMoutput_BTNButtonClicked(sender As Object, e As EventArgs) Handles T_IDMoutput.BTNButtonClicked
+        ' The box's button picks the download manager's output folder.
+        Using dlg As New FolderBrowserDialog With {.SelectedPath = T_IDMoutput.Text}
+            If dlg.ShowDialog() = DialogResult.OK Then T_IDMoutput.Text = dlg.SelectedPath
+        End Using
+    End Sub
 End Class
