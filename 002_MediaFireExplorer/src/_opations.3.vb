@@ -79,16 +79,8 @@ Public Class _opations
     Private Async Sub B_UploadMagnet_login_Click(sender As Object, e As EventArgs) Handles B_UploadMagnet_login.Click
         Select Case B_UploadMagnet_login.Text
             Case "Login"
-                Dim U_meg = CloudsLoginAPI.Login.UploadMagnet(T_UploadMagnet_user.Text, T_UploadMagnet_pass.Text, B_UploadMagnet_login)
-                ' The indicator shows 50 while waiting and 100 afterwards, whether or not login
-                ' returned a result.
-                ProgressIndicator1.Percentage = 50
-                Await U_meg
-                If U_meg.Result IsNot Nothing Then
-                    T_UploadMagnet_apikey.Text = U_meg.Result.ApiKey
-                End If
-
-                ProgressIndicator1.Percentage = 100
+                ' Signs in through DorsaRa and stores the API key (_opations.2).
+                LoginUploadMagnet()
         End Select
     End Sub
 
@@ -99,5 +91,12 @@ Public Class _opations
 
     Private Sub CB_SetProxy_CheckedChanged(sender As Object) Handles CB_SetProxy.CheckedChanged
         P_Proxy.Enabled = CB_SetProxy.Checked
+    End Sub
+
+    Private Sub T_IDMoutput_BTNButtonClicked(sender As Object, e As EventArgs) Handles T_IDMoutput.BTNButtonClicked
+        ' The box's button picks the download manager's output folder.
+        Using dlg As New FolderBrowserDialog With {.SelectedPath = T_IDMoutput.Text}
+            If dlg.ShowDialog() = DialogResult.OK Then T_IDMoutput.Text = dlg.SelectedPath
+        End Using
     End Sub
 End Class
