@@ -357,32 +357,77 @@ Partial Public Class MainForm
         Await Get_FoldersFiles(_Node, ReadOnlySettings.opt.LimitResults, 1)
     End Sub
     Private Async Sub MB_CreateNewFolder_Click(sender As Object, e As EventArgs) Handles MB_CreateNewFolder.Click
-        Dim us As Object = sender
-        Dim cr As Object = e
-
+        If TreeListView1.SelectedItems.Count = 0 Then Return
+        Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
+        ' A selected file stands for the folder that holds it.
+        If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then _Node = _Node.Parent
+        Using F As New _CreateNewFolder
+            ' A random 6-character name is prefilled so the dialog never opens empty.
+            F.T_NewFolderName.Text = ISisFunctions.GenerateRandomString.RandomString10Chart(6)
+            If F.ShowDialog() <> DialogResult.OK Then Return
+            Try
+                Await mdfr.Data.Folder(_Node._ID).Create(F.T_NewFolderName.Text, True)
+                FuncCore.Logging(LoggingTable.LoggingEnum.Create, F.T_NewFolderName.Text)
+                ' The new folder appears through the reload of its parent.
+                Await RefreshAfterTaskFire(_Node)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
+        End Using
     End Sub
     Private Async Sub MB_Delete_Click(sender As Object, e As EventArgs) Handles MB_Delete.Click
-        Dim src As Object = sender
-        Dim dex As Object = e
-
+        If TreeListView1.SelectedItems.Count = 0 Then Return
+        Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
+        ' Any answer other than Yes cancels before anything is sent.
+        If MessageBox.Show($"Are you sure about trashing [{_Node.Text}] . ?", "Deleting", MessageBoxButtons.YesNo) <> DialogResult.Yes Then Exit Sub
+        Try
+            If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Await mdfr.Data.File(_Node._ID).Trash() Else Await mdfr.Data.Folder(_Node._ID).Trash()
+            L_status.Text = String.Format("<{0}> Deleted", _Node.Text)
+            FuncCore.Logging(LoggingTable.LoggingEnum.Delete, L_status.Text)
+            ' The node is removed only after Trash returns.
+            _Node.Parent.Nodes.Remove(_Node)
+        Catch ex As MediafireException
+            ThrowError(ex.Message)
+        End Try
     End Sub
-    Private Async Sub DeleteAllCheckedItems_Click(sender As Object, e As EventArgs) Handles DeleteAllCheckedItems.Click
-        Dim src As Object = sender
-        Dim dex As Object = e
+    Private Sub DeleteAllCheckedItems_Click(sender As Object, e As EventArgs) Handles DeleteAllCheckedItems.Click
+        DeleteCheckedItems(sender, e)
     End Sub
 
 
 #End Region
 #Region "Drag And Drop in ListView"
     Private Async Sub MB_Move_Click(sender As Object, e As EventArgs) Handles MB_Move.Click
-        Dim src As Object = sender
-        Dim dex As Object = e
-
+        Await CopyOrMoveSelected(LoggingTable.LoggingEnum.Move)
     End Sub
     Private Async Sub MB_Copy_Click(sender As Object, e As EventArgs) Handles MB_Copy.Click
-        Dim src As Object = sender
-        Dim dex As Object = e
+        Await CopyOrMoveSelected(LoggingTable.LoggingEnum.Copy)
     End Sub
+    ''' <summary>
+    ''' Copies or moves the selected item to the folder chosen in _Folders, then reloads the tree from the root.
+    ''' </summary>
+    Private Async Function CopyOrMoveSelected(Tsk As LoggingTable.LoggingEnum) As Task
+        If TreeListView1.SelectedItems.Count = 0 Then Return
+        Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
+        Using F As New _Folders
+            F.L_apptitle.Text = Tsk.ToString() & "To.."
+            If F.ShowDialog() <> DialogResult.OK Then Return
+            Dim TheFolderID = F.TheSelectedNode
+            Dim IsFile = _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File
+            Try
+                If Tsk = LoggingTable.LoggingEnum.Move Then
+                    If IsFile Then Await mdfr.Data.File(_Node._ID).Move(TheFolderID) Else Await mdfr.Data.Folder(_Node._ID).Move(TheFolderID)
+                Else
+                    If IsFile Then Await mdfr.Data.File(_Node._ID).Copy(TheFolderID) Else Await mdfr.Data.Folder(_Node._ID).Copy(TheFolderID)
+                End If
+                L_status.Text = String.Format("<{0}> {1} done", _Node.Text, Tsk)
+                FuncCore.Logging(Tsk, L_status.Text)
+                Await RefreshAfterTaskFire(GrandRoot, True)
+            Catch ex As MediafireException
+                ThrowError(ex.Message)
+            End Try
+        End Using
+    End Function
     Private Sub TreeListView1_ItemDrop(sender As Object, e As TreeListViewItemDropEventArgs) Handles TreeListView1.ItemDrop
         Dim xelD = (From fle In e.Item.Cast(Of CustomsItemNode) Select fle).ToList
         Dim _CIN As CustomsItemNode = e.TargetNode
@@ -399,8 +444,22 @@ Partial Public Class MainForm
                                             .BackColor = Color.FromArgb(248, 250, 254), _
                                             .ForeColor = Color.FromArgb(80, 142, 245)}
         AddHandler cO.Click, Async Sub(cXc As Object, sasA As EventArgs)
+                                 Try
+                                     For Each n In xelD
+                                         If n._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Await mdfr.Data.File(n._ID).Copy(_CIN._ID) Else Await mdfr.Data.Folder(n._ID).Copy(_CIN._ID)
+                                         L_status.Text = String.Format("<{0}> Copied to: <{1}>", n.Text, _CIN.Text)
+                                         FuncCore.Logging(LoggingTable.LoggingEnum.Copy, L_status.Text)
+                                     Next
+                                     Await RefreshAfterTaskFire(_CIN)
+                                 Catch ex As MediafireException
+                                     ThrowError(ex.Message)
+                                 End Try
                              End Sub
         AddHandler mV.Click, Async Sub(cXc As Object, sa As EventArgs)
+                                 ' Each item is confirmed and moved on its own; a refusal or an error stops the rest.
+                                 For Each n In xelD
+                                     If Not Await TreeListView1_BeforeNodeDrop(n, _CIN) Then Exit For
+                                 Next
                              End Sub
         coOno.Items.Add(cO)
         coOno.Items.Add(mV)
@@ -411,14 +470,10 @@ Partial Public Class MainForm
 #Region "DownLoad Shared Links (Direct Link) With Internet Download Manager"
 
 #End Region
-    Private Async Sub CopyAllCheckedItems_Click(sender As Object, e As EventArgs) Handles CopyAllCheckedItems.Click
-        Dim us As Object = sender
-        Dim cr As Object = e
-
+    Private Sub CopyAllCheckedItems_Click(sender As Object, e As EventArgs) Handles CopyAllCheckedItems.Click
+        CopyCheckedItems(sender, e)
     End Sub
-    Private Async Sub MoveAllCheckedItems_Click(sender As Object, e As EventArgs) Handles MoveAllCheckedItems.Click
-        Dim us As Object = sender
-        Dim cr As Object = e
-
+    Private Sub MoveAllCheckedItems_Click(sender As Object, e As EventArgs) Handles MoveAllCheckedItems.Click
+        MoveCheckedItems(sender, e)
     End Sub
 End Class

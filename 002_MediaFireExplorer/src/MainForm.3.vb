@@ -181,6 +181,7 @@ Partial Public Class MainForm
             If _Fileopen.ShowDialog() <> DialogResult.OK Then Return
             Try
                 Await mdfr.Data.File(_Node._ID).Update(_Fileopen.FileName, UploadTypes.FilePath, _Node._Name, UPprog_ReportCls)
+                FuncCore.Logging(LoggingTable.LoggingEnum.Upload, _Node._Name)
                 Await RefreshAfterTaskFire(CType(_Node.Parent, CustomsItemNode), True)
             Catch ex As MediafireException
                 ThrowError(ex.Message)

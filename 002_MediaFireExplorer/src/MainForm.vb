@@ -83,6 +83,7 @@ Partial Public Class MainForm
                 ' The count is folders plus files. For example, 2 folders and 3 files show "<5>
                 ' Items Deleted".
                 L_status.Text = String.Format("<{0}> Items Deleted", folderIds.Count + fileIds.Count)
+                FuncCore.Logging(LoggingTable.LoggingEnum.Delete, L_status.Text)
                 ' Nodes are removed locally only after both calls return. If either throws, every
                 ' checked node stays in the tree.
                 checkedNodes.ForEach(Sub(n) n.Parent.Nodes.Remove(n))
@@ -111,6 +112,7 @@ Partial Public Class MainForm
                         Await mdfr.Data.Files(fileIds).Copy(targetId)
                     End If
                     L_status.Text = String.Format("<{0}> Items Copied", folderIds.Count + fileIds.Count)
+                    FuncCore.Logging(LoggingTable.LoggingEnum.Copy, L_status.Text)
                     ' The tree is reloaded from the root, not by editing nodes in place.
                     Await RefreshAfterTaskFire(GrandRoot, True)
                 Catch ex As MediafireException
@@ -137,6 +139,7 @@ Partial Public Class MainForm
                         Await mdfr.Data.Files(fileIds).Move(targetId)
                     End If
                     L_status.Text = String.Format("<{0}> Items Moved", folderIds.Count + fileIds.Count)
+                    FuncCore.Logging(LoggingTable.LoggingEnum.Move, L_status.Text)
                     ' The view is rebuilt from the server, so moved nodes appear under their new
                     ' parent only after this reload.
                     Await RefreshAfterTaskFire(GrandRoot, True)
@@ -160,8 +163,9 @@ Partial Public Class MainForm
                     Try
                         ' The root node itself is never moved.
                         If Node IsNot GrandRoot Then
-                            Await mdfr.Data.File(Node._ID).Move(NewParentNode._ID)
+                            If Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Await mdfr.Data.File(Node._ID).Move(NewParentNode._ID) Else Await mdfr.Data.Folder(Node._ID).Move(NewParentNode._ID)
                             L_status.Text = String.Format("<{0}> Moved to: <{1}>", Node.Text, NewParentNode.Text)
+                            FuncCore.Logging(LoggingTable.LoggingEnum.Move, L_status.Text)
                             Await RefreshAfterTaskFire(GrandRoot, True)
                         Else
                             Cancel = True

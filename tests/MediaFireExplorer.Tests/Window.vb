@@ -83,6 +83,23 @@ Public Module Window
         Pending.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(CType(f, T))))
     End Sub
 
+    ''' <summary>Answers the next open-file or folder-browser dialog with OK and the given path (Mono's dialogs, through their own controls).</summary>
+    Public Sub OnFileDialog(path As String)
+        Dim b = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim formType = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)
+        Pending.Add(New KeyValuePair(Of Type, Action(Of Form))(formType,
+            Sub(f)
+                Dim dlg = formType.GetField("owner", b).GetValue(f)
+                If TypeOf dlg Is FileDialog Then
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", b).GetValue(dlg), ComboBox).Text = path
+                    CType(GetType(FileDialog).GetField("openSaveButton", b).GetValue(dlg), Button).PerformClick()
+                Else
+                    GetType(FolderBrowserDialog).GetField("selectedPath", b).SetValue(dlg, path)
+                    f.DialogResult = DialogResult.OK
+                End If
+            End Sub))
+    End Sub
+
     ''' <summary>Signs in through B_login and the _login dialog's controls, and waits for the result.</summary>
     Public Sub SignIn(form As MainForm, email As String, password As String)
         OnDialog(Of _login)(Sub(d)
