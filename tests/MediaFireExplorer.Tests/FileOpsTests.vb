@@ -83,8 +83,9 @@ Public Class FileOpsTests
         SelectNode("a.txt")
         ChooseFolder("Docs")
         Form.MB_Copy.PerformClick()
-        PumpUntil(Function() Acc.Files.Any(Function(f) f.Name = "a.txt" AndAlso f.FolderKey = Docs.Key))
+        PumpUntil(Function() Copies("a.txt").Any(Function(f) f.FolderKey = Docs.Key))
         Assert.Equal("", Acc.FindFile("a.txt").FolderKey)
+        PumpUntil(Function() Form.L_status.Text = "<a.txt> Copy done" AndAlso Row("Sub") IsNot Nothing)
 
         SelectNode("Sub")
         ChooseFolder("Docs")
@@ -99,7 +100,8 @@ Public Class FileOpsTests
         Row("a.txt").Checked = True
         ChooseFolder("Docs")
         Form.CopyAllCheckedItems.PerformClick()
-        PumpUntil(Function() Acc.Files.Where(Function(f) f.Name = "a.txt").Count() = 2)
+        PumpUntil(Function() Copies("a.txt").Count = 2)
+        PumpUntil(Function() Form.TreeListView1.CheckedItems.Count = 0 AndAlso Row("Sub") IsNot Nothing)
 
         Row("Sub").Checked = True
         ChooseFolder("Docs")
@@ -114,7 +116,7 @@ Public Class FileOpsTests
         Form.TreeListView1.AllowDefaultDragDrop = True
         DropOn({Row("a.txt")}, Row("Docs"), "Copy")
         PumpUntil(Function() Child(Row("Docs"), "a.txt") IsNot Nothing)
-        Assert.Equal(2, Acc.Files.Where(Function(f) f.Name = "a.txt").Count())
+        Assert.Equal(2, Copies("a.txt").Count)
 
         Answer = DialogResult.Yes
         DropOn({Row("Sub")}, Row("Docs"), "Move")
@@ -124,7 +126,7 @@ Public Class FileOpsTests
 
     <Fact>
     Public Sub UpdatesAFilesContentFromALocalFileAndLeavesAFolder()
-        Dim local = Path.Combine(Path.GetTempPath(), "upd" & Tag & ".bin")
+        Dim local = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Tag)).FullName, "upd.bin")
         File.WriteAllBytes(local, New Byte() {9, 8, 7, 6})
         SelectNode("a.txt")
         OnFileDialog(local)
@@ -173,6 +175,13 @@ Public Class FileOpsTests
         box.Text = text
         button.PerformClick()
     End Sub
+
+    ''' <summary>The stand-in's files of that name (read under its lock: its server thread changes the list).</summary>
+    Private Function Copies(name As String) As List(Of MfFile)
+        SyncLock MfAccount.Gate
+            Return Acc.Files.Where(Function(f) f.Name = name).ToList()
+        End SyncLock
+    End Function
 
     Private Function Row(text As String) As CustomsItemNode
         Return Child(Form.GrandRoot, text)
