@@ -86,37 +86,6 @@ Public Module Window
         Pending.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) act(CType(f, T))))
     End Sub
 
-    ''' <summary>Answers the next open-file or folder-browser dialog with OK and the given path (Mono's dialogs, through their own controls).</summary>
-    Public Sub OnFileDialog(path As String)
-        Dim entry As KeyValuePair(Of Type, Action(Of Form)) = Nothing
-        entry = New KeyValuePair(Of Type, Action(Of Form))(GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic),
-                                                           Sub(f) If Not AnswerFileDialog(f, path) Then Pending.Insert(0, entry))
-        Pending.Add(entry)
-    End Sub
-
-    Private Function AnswerFileDialog(f As Form, path As String) As Boolean
-        Dim b = BindingFlags.Instance Or BindingFlags.NonPublic
-        Dim dlg = f.GetType().GetField("owner", b).GetValue(f)
-        If TypeOf dlg Is FileDialog Then
-            ' Mono's file view makes image thumbnails on a thread that, holding a lock, waits for this thread; closing
-            ' the dialog takes that lock. So the thread is stopped first, or the answer waits for the next tick.
-            Dim view = GetType(FileDialog).GetField("mwfFileView", b).GetValue(dlg)
-            Dim thumbs = view.GetType().GetField("thumbCreator", b).GetValue(view)
-            If thumbs IsNot Nothing Then
-                Dim gate = thumbs.GetType().GetField("lockobject", b).GetValue(thumbs)
-                If Not Monitor.TryEnter(gate) Then Return False
-                thumbs.GetType().GetField("stopped", b).SetValue(thumbs, True)
-                Monitor.Exit(gate)
-            End If
-            CType(GetType(FileDialog).GetField("fileNameComboBox", b).GetValue(dlg), ComboBox).Text = path
-            CType(GetType(FileDialog).GetField("openSaveButton", b).GetValue(dlg), Button).PerformClick()
-        Else
-            GetType(FolderBrowserDialog).GetField("selectedPath", b).SetValue(dlg, path)
-            f.DialogResult = DialogResult.OK
-        End If
-        Return True
-    End Function
-
     ''' <summary>Signs in through B_login and the _login dialog's controls, and waits for the result.</summary>
     Public Sub SignIn(form As MainForm, email As String, password As String)
         OnDialog(Of _login)(Sub(d)
