@@ -152,17 +152,32 @@ Public Module Window
 
     ''' <summary>Answers the next Windows Forms file or folder dialog: OK with the paths given, Cancel with none.</summary>
     Public Sub OnFileDialog(ParamArray paths As String())
+        Dim b = BindingFlags.Instance Or BindingFlags.NonPublic
         Dim formType = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)
-        Pending.Add(New KeyValuePair(Of Type, Action(Of Form))(formType, Sub(f)
-            Dim dlg = formType.GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+        Dim entry As KeyValuePair(Of Type, Action(Of Form)) = Nothing
+        entry = New KeyValuePair(Of Type, Action(Of Form))(formType, Sub(f)
+            Dim dlg = formType.GetField("owner", b).GetValue(f)
             If TypeOf dlg Is FolderBrowserDialog AndAlso paths.Length > 0 Then CType(dlg, FolderBrowserDialog).SelectedPath = paths(0)
-            If TypeOf dlg Is FileDialog AndAlso paths.Length > 0 Then
-                ' As its OK button does; otherwise closing the dialog counts as Cancel.
-                GetType(FileDialog).GetField("fileNames", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dlg, paths)
-                GetType(FileDialog).GetMethod("CleanupOnClose", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dlg, Nothing)
+            If TypeOf dlg Is FileDialog Then
+                ' Mono's file view makes image thumbnails on a thread that, holding a lock, waits for this thread; closing
+                ' the dialog takes that lock. So the thread is stopped first, or the answer waits for the next tick.
+                Dim view = GetType(FileDialog).GetField("mwfFileView", b).GetValue(dlg)
+                Dim thumbs = view.GetType().GetField("thumbCreator", b).GetValue(view)
+                If thumbs IsNot Nothing Then
+                    Dim gate = thumbs.GetType().GetField("lockobject", b).GetValue(thumbs)
+                    If Not Monitor.TryEnter(gate) Then Pending.Insert(0, entry) : Return
+                    thumbs.GetType().GetField("stopped", b).SetValue(thumbs, True)
+                    Monitor.Exit(gate)
+                End If
+                If paths.Length > 0 Then
+                    ' As its OK button does; otherwise closing the dialog counts as Cancel.
+                    GetType(FileDialog).GetField("fileNames", b).SetValue(dlg, paths)
+                    GetType(FileDialog).GetMethod("CleanupOnClose", b).Invoke(dlg, Nothing)
+                End If
             End If
             f.DialogResult = If(paths.Length > 0, DialogResult.OK, DialogResult.Cancel)
-        End Sub))
+        End Sub)
+        Pending.Add(entry)
     End Sub
 
     ''' <summary>Drops local files on a control as the shell does: DragOver, then DragDrop when it took them.</summary>
