@@ -2,11 +2,69 @@
 ' and helpers that pump the message loop, act on modal dialogs, answer message boxes and sign in.
 Imports System.Reflection
 Imports System.Threading
+Imports Xunit.Abstractions
+Imports Xunit.Sdk
 Imports MediaFire_Explorer
 Imports StandInServer
 
 ' The program keeps its state in statics (mdfr, opt, default form instances): one test at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: TestFramework("MediaFireExplorer.Tests.WindowThread", "MediaFireExplorer.Tests")>
+
+''' <summary>
+''' Runs every test of this assembly on one thread with a message loop. Mono's WindowsFormsSynchronizationContext posts
+''' to the thread that first made it, and X11 is not to be used from several threads: so the forms, the program's Async
+''' handlers and xunit's own continuations all stay on that thread, whichever thread xunit would have picked.
+''' </summary>
+Public Class WindowThread
+    Inherits XunitTestFramework
+
+    <Runtime.InteropServices.DllImport("libX11.so.6")>
+    Private Shared Function XOpenDisplay(name As IntPtr) As IntPtr
+    End Function
+
+    ''' <summary>
+    ''' Xvfb resets when its last client leaves, and Mono opens and closes a connection of its own on the way in; a reset
+    ''' then refuses the forms' connection. So one connection, made as soon as the server takes it, is held for the run.
+    ''' </summary>
+    Private Shared Sub HoldDisplay()
+        For i = 1 To 50
+            If XOpenDisplay(IntPtr.Zero) <> IntPtr.Zero Then Return
+            Thread.Sleep(100)
+        Next
+    End Sub
+
+    Public Sub New(sink As IMessageSink)
+        MyBase.New(sink)
+    End Sub
+
+    Protected Overrides Function CreateExecutor(name As AssemblyName) As ITestFrameworkExecutor
+        Return New Executor(name, SourceInformationProvider, DiagnosticMessageSink)
+    End Function
+
+    Private Class Executor
+        Inherits XunitTestFrameworkExecutor
+
+        Public Sub New(name As AssemblyName, info As ISourceInformationProvider, sink As IMessageSink)
+            MyBase.New(name, info, sink)
+        End Sub
+
+        Protected Overrides Sub RunTestCases(cases As IEnumerable(Of IXunitTestCase), sink As IMessageSink, options As ITestFrameworkExecutionOptions)
+            Dim ui As New Thread(Sub()
+                                     HoldDisplay()
+                                     SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                                     Dim runner As New XunitTestAssemblyRunner(TestAssembly, cases, DiagnosticMessageSink, sink, options)
+                                     runner.RunAsync().ContinueWith(Sub(t)
+                                                                        runner.Dispose()
+                                                                        Application.ExitThread()
+                                                                    End Sub, TaskScheduler.FromCurrentSynchronizationContext())
+                                     Application.Run()
+                                 End Sub)
+            ui.SetApartmentState(ApartmentState.STA)
+            ui.Start()
+        End Sub
+    End Class
+End Class
 
 Public Module Window
     Private _Server As Server
