@@ -55,10 +55,10 @@ Public Class ShareTests
 
         For Each n In {"b.txt", "D"} : Node(form, n).Checked = True : Next
         form.PublicAllCheckedItemsToolStripMenuItem.PerformClick()
-        PumpUntil(Function() Node(form, "D")._Shared)
+        PumpUntil(Function() Node(form, "D")._Shared AndAlso Node(form, "b.txt")._Shared)
         Assert.Equal({"public", "public"}, {b.Privacy, d.Privacy})
         form.PrivateAllCheckedItemsToolStripMenuItem.PerformClick()
-        PumpUntil(Function() Not Node(form, "D")._Shared)
+        PumpUntil(Function() Not Node(form, "D")._Shared AndAlso Not Node(form, "b.txt")._Shared)
         Assert.Equal({"private", "private"}, {b.Privacy, d.Privacy})
         form.MB_SetPrivate.PerformClick()
         PumpUntil(Function() Not Node(form, "a.txt")._Shared)

@@ -82,13 +82,16 @@ Public Class TransferTests
     <Fact>
     Public Sub CancelButtonsStopTheTransfers()
         Dim form = SignedIn("a.txt")
-        OnFileDialog(Local)
-        form.MB_Download.PerformClick()
-        form.B_cancelDownlod.PerformClick()
-        form.TreeListView1.SelectedNode = form.GrandRoot.Nodes.Cast(Of CustomsItemNode).First(Function(n) n.Text = "Docs")
-        OnFileDialog(LocalFile("b.txt", "bravo"))
-        form.MB_UploadFile.PerformClick()
-        form.B_cancelUpload.PerformClick()
+        ' The stand-in waits while its store is held, so each transfer is cancelled before its bytes move.
+        SyncLock MfAccount.Gate
+            OnFileDialog(Local)
+            form.MB_Download.PerformClick()
+            form.B_cancelDownlod.PerformClick()
+            form.TreeListView1.SelectedNode = form.GrandRoot.Nodes.Cast(Of CustomsItemNode).First(Function(n) n.Text = "Docs")
+            OnFileDialog(LocalFile("b.txt", "bravo"))
+            form.MB_UploadFile.PerformClick()
+            form.B_cancelUpload.PerformClick()
+        End SyncLock
         PumpUntil(Function() Not form.P_Up_Progress.Visible AndAlso Not form.P_Down_Progress.Visible)
         Pump(300)
         Assert.Single(acc.Files)
@@ -125,13 +128,17 @@ Public Class TransferTests
         DropFiles(basket, b)
         PumpUntil(Function() Stored("b.txt", docs) = "bravo" AndAlso basket.FlowLayoutPanel1.Controls.Count = 0)
 
-        DropFiles(basket, c)                           ' cleared before it is sent
-        basket.B_clearBasket.PerformClick()
+        SyncLock MfAccount.Gate                        ' cleared before it is sent: the stand-in waits meanwhile
+            DropFiles(basket, c)
+            basket.B_clearBasket.PerformClick()
+        End SyncLock
         Pump(300)
         Assert.Null(Stored("c.txt", docs))
 
-        DropFiles(basket, c)                           ' still queued when the basket closes
-        form.B_UploadBasket.PerformClick()
+        SyncLock MfAccount.Gate                        ' still queued when the basket closes
+            DropFiles(basket, c)
+            form.B_UploadBasket.PerformClick()
+        End SyncLock
         Assert.Equal(c, ReadOnlySettings.opt.UploadBasketFilesNotFinishedYet)
         Pump(300)
         Assert.Null(Stored("c.txt", docs))
