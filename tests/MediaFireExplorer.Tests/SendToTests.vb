@@ -17,8 +17,9 @@ Public Class SendToTests
         Logins(Sub(db) db.GetCollection(Of CloudsLoginAPI.Model.UploadMagnet)("UploadMagnet").DeleteAll())
     End Sub
 
-    ''' <summary>The program's logins store (the file its code opens), for the test to fill.</summary>
+    ''' <summary>The program's logins store (the file its code opens), for the test to fill; on a first run, before the program made its folder.</summary>
     Private Shared Sub Logins(act As Action(Of LiteDB.LiteDatabase))
+        IO.Directory.CreateDirectory(Application.StartupPath & "\Settings")
         Using db As New LiteDB.LiteDatabase(New LiteDB.ConnectionString With {.Filename = Application.StartupPath & "\Settings\CLogins.db"})
             act(db)
         End Using

@@ -53,12 +53,13 @@ Public Class WindowThread
             Dim ui As New Thread(Sub()
                                      HoldDisplay()
                                      SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-                                     Dim runner As New XunitTestAssemblyRunner(TestAssembly, cases, DiagnosticMessageSink, sink, options)
-                                     runner.RunAsync().ContinueWith(Sub(t)
-                                                                        runner.Dispose()
-                                                                        Application.ExitThread()
-                                                                    End Sub, TaskScheduler.FromCurrentSynchronizationContext())
-                                     Application.Run()
+                                     Using runner As New XunitTestAssemblyRunner(TestAssembly, cases, DiagnosticMessageSink, sink, options)
+                                         ' The loop ends with the run, so the thread is gone before xunit unloads the test domain.
+                                         Dim run = runner.RunAsync()
+                                         Do Until run.IsCompleted
+                                             Application.DoEvents() : Thread.Sleep(5)
+                                         Loop
+                                     End Using
                                  End Sub)
             ui.SetApartmentState(ApartmentState.STA)
             ui.Start()
