@@ -54,7 +54,7 @@ Public Class WindowThread
                                      HoldDisplay()
                                      SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
                                      Using runner As New XunitTestAssemblyRunner(TestAssembly, cases, DiagnosticMessageSink, sink, options)
-                                         ' The loop ends with the run, so the thread is gone before xunit unloads the test domain.
+                                         ' The loop ends with the run and never waits inside X11, so nothing holds up xunit's unload of the test domain.
                                          Dim run = runner.RunAsync()
                                          Do Until run.IsCompleted
                                              Application.DoEvents() : Thread.Sleep(5)
