@@ -51,11 +51,12 @@ Partial Public Class MainForm
             If dd.ShowDialog(Me) <> DialogResult.OK Then Return
             Try
                 P_Down_Progress.Visible = True
-                Await mdfr.Data.File(_Node._ID).DownloadLarge(dd.SelectedPath, _Node._Name, UPprog_ReportCls, DownloadCancellation.Token)
+                Await mdfr.Data.File(_Node._ID).DownloadLarge(dd.SelectedPath, _Node._Name, DOWNprog_ReportCls, DownloadCancellation.Token)
                 FuncCore.Logging(LoggingTable.LoggingEnum.Download, _Node._Name)
             Catch ex As MediafireException
                 ThrowError(ex.Message)
             End Try
+            P_Down_Progress.Visible = False
         End Using
     End Sub
 
@@ -101,6 +102,7 @@ Partial Public Class MainForm
             ThrowError(ex.Message)
         End Try
         ProgressIndicator1.Stop()
+        P_Up_Progress.Visible = False
     End Function
 
     Private Async Sub MB_UploadFolder_Click(sender As Object, e As EventArgs) Handles MB_UploadFolder.Click
@@ -113,6 +115,7 @@ Partial Public Class MainForm
             P_Up_Progress.Visible = True
             Await POST_UploadFolder(dq.SelectedPath, (selectednode)._ID, UploadCancellation.Token)
             Await RefreshAfterTaskFire(selectednode)
+            P_Up_Progress.Visible = False
         End Using
     End Sub
 
@@ -154,6 +157,7 @@ Partial Public Class MainForm
                 ThrowError(ex.Message)
             End Try
             ProgressIndicator1.Stop()
+            P_Up_Progress.Visible = False
         End Using
     End Sub
 

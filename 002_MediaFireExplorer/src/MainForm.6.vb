@@ -46,6 +46,7 @@ Partial Public Class MainForm
     ''' callbacks would run on the thread pool instead.
     ''' </summary>
     Private UPprog_ReportCls As Progress(Of MediafireSDK.ReportStatus) = New Progress(Of MediafireSDK.ReportStatus)(AddressOf ReportProgress)
+    Private DOWNprog_ReportCls As Progress(Of MediafireSDK.ReportStatus) = New Progress(Of MediafireSDK.ReportStatus)(Sub(r) ReportProgress(r, True))
     ''' <summary>
     ''' ReportIndexProgress follows the same rule: it is marshalled through the context captured
     ''' here. Report does not wait for the handler, so a callback can arrive after the work has

@@ -13,14 +13,13 @@ End Class
 
 Partial Public Class MainForm
     ''' <summary>
-    ''' Shows the progress of a transfer in the upload or the download row, whichever is visible.
+    ''' Shows the progress of a file's transfer in the upload row, or in the download row for a download.
     ''' </summary>
-    Private Sub ReportProgress(ReportClass As MediafireSDK.ReportStatus)
-        Dim Bar = If(P_Down_Progress.Visible, ISProgressPar_Download, ISProgressPar_Upload)
-        Dim Lbl = If(P_Down_Progress.Visible, lbl_DownloadStatus, lbl_UploadStatus)
+    Private Sub ReportProgress(ReportClass As MediafireSDK.ReportStatus, Optional Download As Boolean = False)
+        Dim Bar = If(Download, ISProgressPar_Download, ISProgressPar_Upload)
+        Dim Lbl = If(Download, lbl_DownloadStatus, lbl_UploadStatus)
         Bar.Value = ReportClass.ProgressPercentage
         Lbl.Text = $"{ConvSize(ReportClass.BytesTransferred)}/{ConvSize(ReportClass.TotalBytes)} ({ReportClass.ProgressPercentage}%)"
-        If ReportClass.Finished Then P_Up_Progress.Visible = False : P_Down_Progress.Visible = False
     End Sub
 
     ''' <summary>

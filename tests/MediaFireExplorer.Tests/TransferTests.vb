@@ -41,6 +41,14 @@ Public Class TransferTests
         Return If(f Is Nothing, Nothing, Text.Encoding.UTF8.GetString(f.Data))
     End Function
 
+    ''' <summary>From now on notes each progress report shown: its row, and whether that row is shown.</summary>
+    Private Function Reports(form As MainForm) As List(Of String)
+        Dim seen As New List(Of String)
+        AddHandler form.lbl_UploadStatus.TextChanged, Sub() seen.Add($"upload {form.P_Up_Progress.Visible}")
+        AddHandler form.lbl_DownloadStatus.TextChanged, Sub() seen.Add($"download {form.P_Down_Progress.Visible}")
+        Return seen
+    End Function
+
     <Fact>
     Public Sub UploadsFilesAndAFolderIntoTheSelectedFolder()
         Dim form = SignedIn()
@@ -49,9 +57,11 @@ Public Class TransferTests
         Pump(300)
         Assert.Single(acc.Files)
 
+        Dim seen = Reports(form)
         OnFileDialog(LocalFile("b.txt", "bravo"), LocalFile("c.txt", "charlie"))
         form.MB_UploadFile.PerformClick()
-        PumpUntil(Function() acc.Files.Count = 3)
+        PumpUntil(Function() acc.Files.Count = 3 AndAlso Not form.P_Up_Progress.Visible)
+        Assert.Equal({"upload True"}, seen.Distinct())  ' every file's progress in the upload row, shown till the end
         Assert.Equal("bravo", Stored("b.txt", docs))
         Assert.Equal("charlie", Stored("c.txt", docs))
 
@@ -106,9 +116,11 @@ Public Class TransferTests
         form.MB_Download.PerformClick()
         Pump(300)
         Assert.False(File.Exists(saved))
+        Dim seen = Reports(form)
         OnFileDialog(Local)
         form.MB_Download.PerformClick()
         PumpUntil(Function() Not form.P_Down_Progress.Visible)
+        Assert.Equal({"download True"}, seen.Distinct())
         Assert.Equal(acc.FindFile("a.txt").Data, File.ReadAllBytes(saved))
     End Sub
 
