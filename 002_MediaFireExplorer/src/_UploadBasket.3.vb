@@ -24,7 +24,7 @@ Public Class _UploadBasket
 
 #Region " Drag Drop Control "
 
-    Private Sub _UploadBasket_DragOver(ByVal sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
+    Private Sub _UploadBasket_DragOver(ByVal sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver, FlowLayoutPanel1.DragOver
 
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             ' Without a file list the effect stays None and DragDrop is never raised.
@@ -33,7 +33,7 @@ Public Class _UploadBasket
 
 
     End Sub
-    Private Async Sub _UploadBasket_DragDrop(ByVal sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
+    Private Async Sub _UploadBasket_DragDrop(ByVal sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop, FlowLayoutPanel1.DragDrop
 
         Dim files() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
         Dim itmRemove As Integer = -1
@@ -137,6 +137,7 @@ Public Class _UploadBasket
 #Region " Base Button Form Actions "
 
     Private Sub Button_close_Click(sender As System.Object, e As System.EventArgs) Handles Button_close.Click
+        MainForm.B_UploadBasket.Checked = False
         Me.Close()
     End Sub
 

@@ -129,6 +129,7 @@ Partial Class _UploadBasket
         '
         'FlowLayoutPanel1
         '
+        Me.FlowLayoutPanel1.AllowDrop = True
         Me.FlowLayoutPanel1.AutoScroll = True
         Me.FlowLayoutPanel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(248, Byte), Integer), CType(CType(250, Byte), Integer), CType(CType(254, Byte), Integer))
         Me.FlowLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill

@@ -137,7 +137,8 @@ Public Class TransferTests
         basket.B_SetDesFoldr.PerformClick()
         DropFiles(basket, Local)                       ' a folder is no file: nothing is queued
         Assert.Equal(0, basket.FlowLayoutPanel1.Controls.Count)
-        DropFiles(basket, b)
+        Assert.True(basket.FlowLayoutPanel1.AllowDrop)  ' the list fills the basket: files are dropped on it
+        DropFiles(basket.FlowLayoutPanel1, b)
         PumpUntil(Function() Stored("b.txt", docs) = "bravo" AndAlso basket.FlowLayoutPanel1.Controls.Count = 0)
 
         SyncLock MfAccount.Gate                        ' cleared before it is sent: the stand-in waits meanwhile
@@ -146,6 +147,10 @@ Public Class TransferTests
         End SyncLock
         Pump(300)
         Assert.Null(Stored("c.txt", docs))
+        basket.Button_close.PerformClick()             ' closed with its own button, one click opens it again
+        form.B_UploadBasket.PerformClick()
+        basket = Global.MediaFire_Explorer.My.MyProject.Forms._UploadBasket
+        Assert.True(basket.Visible)
 
         SyncLock MfAccount.Gate                        ' still queued when the basket closes
             DropFiles(basket, c)
