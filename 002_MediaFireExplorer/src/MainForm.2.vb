@@ -121,6 +121,12 @@ Partial Public Class MainForm
     Private Async Sub TSB_refresh_Click(sender As Object, e As EventArgs) Handles TSB_refresh.Click
         ' The selected folder is listed again; a selected file stands for its folder, no selection for the root.
         Dim _Node As CustomsItemNode = If(TreeListView1.SelectedItems.Count = 0, GrandRoot, TreeListView1.SelectedItems(0))
+        ' After a search the results stand in the tree: the account's root comes back in their place and is listed.
+        If Not TreeListView1.Nodes.Contains(GrandRoot) Then
+            TreeListView1.Nodes.Clear()
+            TreeListView1.Nodes.Add(GrandRoot)
+            _Node = GrandRoot
+        End If
         If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then _Node = _Node.Parent
         Await RefreshAfterTaskFire(_Node)
     End Sub

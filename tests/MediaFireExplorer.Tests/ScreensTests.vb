@@ -136,6 +136,11 @@ Public Class ScreensTests
         PumpUntil(Function() Messages.Count > 0)
         Assert.Contains("at least 3 characters", Messages(0))
         Assert.Equal(0, form.TreeListView1.Nodes.Count)
+        ' Refresh puts the account's root back in the tree and lists it.
+        acc.AddFile("new.txt", New Byte() {1})
+        form.TSB_refresh.PerformClick()
+        PumpUntil(Function() form.GrandRoot.Nodes.Count = 4)
+        Assert.Same(form.GrandRoot, Assert.Single(form.TreeListView1.Nodes))
     End Sub
 
     <Fact>
