@@ -606,6 +606,8 @@ Partial Public Class MainForm
     Private Async Sub MB_CheckifFileExists_Click(sender As Object, e As EventArgs) Handles MB_CheckifFileExists.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
+        ' A selected file stands for the folder that holds it.
+        If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then _Node = _Node.Parent
         Using M As New OpenFileDialog
             If M.ShowDialog() <> DialogResult.OK Then Return
             ProgressIndicator1.Start()
@@ -624,6 +626,8 @@ Partial Public Class MainForm
     Private Async Sub MB_CheckifFolderExists_Click(sender As Object, e As EventArgs) Handles MB_CheckifFolderExists.Click
         If TreeListView1.SelectedItems.Count = 0 Then Return
         Dim _Node As CustomsItemNode = TreeListView1.SelectedItems(0)
+        ' A selected file stands for the folder that holds it.
+        If _Node._FileOrFolder = CustomsItemNode.TyPeEnum.File Then _Node = _Node.Parent
         Using M As New FolderBrowserDialog
             If M.ShowDialog(Me) <> DialogResult.OK Then Return
             ProgressIndicator1.Start()

@@ -145,13 +145,20 @@ Public Class FileOpsTests
         Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Tag, "Docs")).FullName
         File.WriteAllBytes(Path.Combine(dir, "inner.txt"), New Byte() {0})
         File.WriteAllBytes(Path.Combine(dir, "missing.txt"), New Byte() {0})
+        File.WriteAllBytes(Path.Combine(dir, "a.txt"), New Byte() {0})
         SelectNode("Docs")
         OnFileDialog(Path.Combine(dir, "inner.txt"))
         Form.MB_CheckifFileExists.PerformClick()
         PumpUntil(Function() Form.L_status.Text.Contains("inner.txt"))
         Assert.Equal("File exists: inner.txt", Form.L_status.Text)
 
-        Form.TreeListView1.SelectedNode = Form.GrandRoot
+        ' On a file row the check runs in the file's folder (here the root).
+        SelectNode("a.txt")
+        OnFileDialog(Path.Combine(dir, "a.txt"))
+        Form.MB_CheckifFileExists.PerformClick()
+        PumpUntil(Function() Form.L_status.Text.Contains("a.txt"))
+        Assert.Equal("File exists: a.txt", Form.L_status.Text)
+
         OnFileDialog(dir)
         Form.MB_CheckifFolderExists.PerformClick()
         PumpUntil(Function() Form.L_status.Text.Contains("Docs"))
