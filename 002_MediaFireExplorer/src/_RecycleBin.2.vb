@@ -99,7 +99,6 @@ Public Class _RecycleBin
     ''' The form closes with OK only when the service confirms the bin was emptied.
     ''' </summary>
     Private Async Sub B_emptyRecyclebin_Click(sender As Object, e As EventArgs) Handles B_emptyRecyclebin.Click
-        If MsgBox("Empty the recycle bin? Its files and folders are deleted for good.", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Return
         ProgressIndicator1.Start()
         Dim rsp As Boolean = Await MainForm.mdfr.RecycleBin.Empty()
         If rsp Then

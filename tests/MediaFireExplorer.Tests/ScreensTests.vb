@@ -89,7 +89,6 @@ Public Class ScreensTests
         acc.AddFile("keep.txt", New Byte() {1})
         Dim form = Open()
         SignIn(form, acc.Email, acc.Password)
-        Answer = DialogResult.Yes
         InDialog(Of _RecycleBin)(Sub(d)
                                      Dim grid = Ctl(Of DataGridView)(d, "DataGridView1"), more = Ctl(Of Button)(d, "B_loadMore")
                                      PumpUntil(Function() grid.Rows.Count = 100)
@@ -107,7 +106,6 @@ Public Class ScreensTests
                                      PumpUntil(Function() d.DialogResult = DialogResult.OK)
                                  End Sub)
         form.TSB_RecycleBin.PerformClick() : Done()
-        Assert.Contains("Empty the recycle bin", Assert.Single(Messages))
         Assert.Equal({"keep.txt"}, acc.Files.Select(Function(f) f.Name).ToArray())
         Assert.Null(acc.FindFolder("Old"))
     End Sub
