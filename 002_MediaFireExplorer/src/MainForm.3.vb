@@ -613,7 +613,6 @@ Partial Public Class MainForm
             ProgressIndicator1.Start()
             Try
                 Dim result = Await mdfr.Data.Folder(_Node._ID).GetFileMetadataByFilename(Path.GetFileName(M.FileName), True)
-                result.response.FileNameToGet = Path.GetFileName(M.FileName)
                 L_status.Text = If(result.FileMetaData IsNot Nothing, "File exists: ", "File does not exist: ") & Path.GetFileName(M.FileName)
             Catch ex As MediafireException
                 ThrowError(ex.Message)
