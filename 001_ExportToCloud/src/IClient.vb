@@ -40,18 +40,17 @@ Public Class EClient
         End Get
     End Property
 
-    ' The sends of the program's "Send to" menu: thin calls into the provider classes, with the
-    ' logins stored under the provider's name. A failure throws ExportToCloudException.
+    ' The sends of the program's "Send to" menu: thin calls into ZallelixSDK's sends and the provider
+    ' classes, with the logins stored under the provider's name. A failure throws ExportToCloudException.
 
     ''' <summary>Dropbox saves the link as SavePath ("/name").</summary>
     Public Async Function DropBox_Save(Url As String, SavePath As String) As Task(Of json.JSON_UploadResult)
-        Return ZallelixSDK.Checked(Await DropboxCls.SaveUrl(Url, "", SavePath.TrimStart("/"c), ZallelixSDK.Login(CloudsLoginAPI.Enums.Provider.FromDropbox).Password))
+        Return Await ZallelixSDK.DropBoxUpload(Url, Enums.SentFileType.Url, SavePath.TrimStart("/"c), Nothing, Nothing)
     End Function
 
     ''' <summary>pCloud fetches the link into its root folder, under the link's own file name.</summary>
     Public Async Function pCloud_Save(Url As String, Filename As String) As Task(Of Boolean)
-        Dim L = ZallelixSDK.Login(CloudsLoginAPI.Enums.Provider.FromPCloud)
-        Return ZallelixSDK.Checked(Await pCloudCls.RemoteUpload(L.Username, L.Password, Url, "/")).Success
+        Return (Await ZallelixSDK.pCloudUpload(Url, Enums.SentFileType.Url, Filename, Nothing, Nothing)).Success
     End Function
 
     ''' <summary>No file holds Fembed request code: not available.</summary>
