@@ -60,10 +60,10 @@ Public Class EClient
 
     ''' <summary>
     ''' mirrored.to fetches the link; the reply's "ticket" lists the link sent, the only handle the
-    ''' remote upload gives back.
+    ''' remote upload gives back. Nothing when the service refused the link.
     ''' </summary>
     Public Async Function Mirrored_AddRemote(Url As String) As Task(Of Newtonsoft.Json.Linq.JObject)
-        Await MirroredCls.POST_MirroredRemoteUpload(ZallelixSDK.Login(CloudsLoginAPI.Enums.Provider.FromMirrored).ApiKey, Url, New List(Of MirroredCls.MirroredUploadServersEnum))
+        If Not Await MirroredCls.POST_MirroredRemoteUpload(ZallelixSDK.Login(CloudsLoginAPI.Enums.Provider.FromMirrored).ApiKey, Url, New List(Of MirroredCls.MirroredUploadServersEnum)) Then Return Nothing
         Return New Newtonsoft.Json.Linq.JObject From {{"ticket", New Newtonsoft.Json.Linq.JArray(Url)}}
     End Function
 
