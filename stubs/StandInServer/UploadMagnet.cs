@@ -4,6 +4,9 @@
 // that really fetch the given URL, their status, stored files' metadata, file ids and direct links.
 // Paths under /uploadmagnet-source/ are not the site: they are this stand-in's own file source, serving
 // bytes that a test registered with AddSourceFile, to be fetched by a remote upload job.
+// A job for the mediafire host (1014) also stores the file in the root folder of the MediaFire stand-in's
+// account whose email and password the user's mediafire host login holds.
+// At start it holds one account for a person trying the program by hand: user@example.com / password123.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -41,10 +44,13 @@ namespace StandInServer
         }
 
         readonly object gate = new object();
+        readonly Server server = Server.Current;
         readonly List<User> users = new List<User>();
         readonly Dictionary<string, User> sessions = new Dictionary<string, User>();
         readonly Dictionary<string, byte[]> sources = new Dictionary<string, byte[]>();
         int nextFileId = 9531490;
+
+        public UploadMagnetService() { AddUser("user@example.com", "password123"); }
 
         /// <summary>Adds an account; returns it (its Hash and ApiKey are made here).</summary>
         public User AddUser(string email, string password)
@@ -216,6 +222,10 @@ namespace StandInServer
                         ms.Write(buf, 0, n);
                         lock (gate) job.Uploaded += n;
                     }
+                    HostLogin mf;
+                    lock (gate) user.HostLogins.TryGetValue(1014, out mf);
+                    var account = mf != null && job.SiteIds.Contains(1014) ? server.Get<MediaFireService>().FindAccount(mf.Email) : null;
+                    if (account != null && account.Password == mf.Password) account.AddFile(job.Filename, ms.ToArray());
                     lock (gate)
                     {
                         var f = new StoredFile { Id = nextFileId++, Filename = job.Filename, Data = ms.ToArray() };

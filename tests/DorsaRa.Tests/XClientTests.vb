@@ -1,6 +1,6 @@
 Imports DorsaRa
 
-''' <summary>DorsaRa's public calls against the UploadMagnet stand-in, as the program signs in and uploads.</summary>
+''' <summary>DorsaRa's public calls against the UploadMagnet stand-in, as the program signs in and uploads, with the account that a person trying it by hand has.</summary>
 Public Class XClientTests
     Implements IDisposable
 
@@ -9,7 +9,6 @@ Public Class XClientTests
 
     Public Sub New()
         Environment.SetEnvironmentVariable("UPLOADMAGNET_BASE", Server.BaseUrl & "/uploadmagnet")
-        Site.AddUser("ann@example.com", "secret")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -30,10 +29,10 @@ Public Class XClientTests
         Dim data = Enumerable.Range(0, 300000).Select(Function(i) CByte(i Mod 251)).ToArray()
         Dim source = Site.AddSourceFile("movie.zip", data)
 
-        Dim client As New XClient(Await GetToken.GetToken("ann@example.com", "secret"))
-        Assert.True(Await client.SetFileShareLogins(UPMutilities.FileShareServiceEnum.mediafire, "mf@example.com", "mfpass", True, False, True))
-        Dim stored = Site.FindUser("ann@example.com")
-        Assert.Equal("mfpass", stored.HostLogins(1014).Password)
+        Dim client As New XClient(Await GetToken.GetToken("user@example.com", "password123"))
+        Assert.True(Await client.SetFileShareLogins(UPMutilities.FileShareServiceEnum.mediafire, "user@example.com", "password123", True, False, True))
+        Dim stored = Site.FindUser("user@example.com")
+        Dim mediaFire = Server.Get(Of StandInServer.MediaFireService)().FindAccount("user@example.com")
         Dim info = Await client.UserInfo()
         Assert.Equal(stored.ApiKey, info.APIKey)
 
@@ -42,6 +41,8 @@ Public Class XClientTests
         Dim status = Await Finished(client, job.JobID)
         Assert.Equal(data.Length, status.uploaded)
         Assert.Equal("finished", Await client.CheckFile(job.JobID))
+        ' The MediaFire account of the mediafire host login holds the fetched file.
+        Assert.Equal(data, mediaFire.FindFile("movie.zip").Data)
 
         Dim id = Await client.GetFileID(status.XmirrorFileUrl)
         Dim meta = Await client.FileMetadata(id.FileID)
@@ -54,11 +55,12 @@ Public Class XClientTests
         Dim apiJob = Await client.APIRemoteUpload(info.APIKey, source, UPMutilities.FileShareTagEnum.MediaFire)
         Assert.Equal("movie.zip", (Await Finished(client, apiJob)).filename)
         Assert.Equal(2, stored.Files.Count)
+        Assert.Equal(2, mediaFire.Files.Where(Function(f) f.Name = "movie.zip").Count)
     End Function
 
     <Fact>
     Public Async Function WrongPasswordGivesNoSessionAndCallsFail() As Task
-        Dim session = Await GetToken.GetToken("ann@example.com", "wrong")
+        Dim session = Await GetToken.GetToken("user@example.com", "wrong")
         Assert.Equal("", session.LoginUHash)
         Dim ex = Await Assert.ThrowsAsync(Of DorsaRaException)(Function() New XClient(session).UserInfo())
         Assert.Equal("Not logged in", ex.Message)

@@ -104,8 +104,10 @@ Public Class SendToTests
     End Sub
 
     <Fact>
-    Public Sub UploadUrlGoesThroughUploadMagnetWithItsApiKey()
+    Public Sub UploadUrlGoesThroughUploadMagnetWithItsApiKeyIntoTheAccount()
         Dim um = Stand.Get(Of UploadMagnetService)().AddUser($"m{Guid.NewGuid():N}@example.com", "pw")
+        ' The mediafire host login that Preferences -> RemoteUpload links: the signed-in account.
+        um.HostLogins(1014) = New UploadMagnetService.HostLogin With {.Email = Acc.Email, .Password = Acc.Password, .Upload = True, .Default = True}
         Logins(Sub(db) db.GetCollection(Of CloudsLoginAPI.Model.UploadMagnet)("UploadMagnet").Insert(
                    New CloudsLoginAPI.Model.UploadMagnet With {.ApiKey = um.ApiKey, ._TheDefaultMark = "Selected"}))
         Dim f = SignedInWithFileSelected()
@@ -116,6 +118,7 @@ Public Class SendToTests
                               End Sub)
         f.MB_UploadUrl.PerformClick()
         PumpUntil(Function() um.Files.Any(Function(x) x.Data.SequenceEqual(Bytes)))
+        Assert.Equal(Bytes, Acc.FindFile("um-" & Name).Data)
         PumpUntil(Function() f.L_status.Text.StartsWith("UploadMagnet : <"))
     End Sub
 End Class
