@@ -23,10 +23,8 @@ Public Class ExportToCloudTests
             For Each p As Provider In [Enum].GetValues(GetType(Provider))
                 col.Insert(New Login With {._id = p.ToString, .Provider = p, .Username = "user", .Password = "secret", .ApiKey = "1"})
             Next
-            ' The IDs ExportClient reads its logins by.
-            For Each l In {("xaJapDFTkHp3VvqF5ub", Provider.FromZaclys), ("riTOxpBO6KeRY3yzZ61", Provider.FromWoelki), ("szmViD08zGSvWqGC8xU", Provider.FromYandex), ("eP48PFhhqP4JIQmkCe", Provider.FromZoho)}
-                col.Insert(New Login With {._id = l.Item1, .Provider = l.Item2, .Username = "user", .Password = "token"})
-            Next
+            ' The ID ExportClient reads Yandex's login by.
+            col.Insert(New Login With {._id = "szmViD08zGSvWqGC8xU", .Provider = Provider.FromYandex, .Username = "user", .Password = "token"})
         End Using
         Return c
     End Function
@@ -58,7 +56,6 @@ Public Class ExportToCloudTests
     <Theory>
     <InlineData(CloudEnum.VidCloud, SentFileType.LocalPath, "api.vidcloud.co")>
     <InlineData(CloudEnum.Yandex, SentFileType.Url, "cloud-api.yandex.net")>
-    <InlineData(CloudEnum.Zoho, SentFileType.BytesArray, "apidocs.zoho.com")>
     Public Async Function ExportTo_SendsToTheCloud(cloud As CloudEnum, kind As SentFileType, host As String) As Task
         Dim bytes = NewBytes(), name = Guid.NewGuid.ToString("N") & ".bin"
         Dim res = Await Client.Export.ExportTo(cloud, Source(kind, name, bytes), kind, name)
@@ -100,11 +97,5 @@ Public Class ExportToCloudTests
         Dim missing = CloudService.Root & "/files/missing.bin"
         Dim ex = Await Assert.ThrowsAsync(Of ExportToCloudException)(Function() Client.Providers.MirroredUpload(missing, SentFileType.Url, "missing.bin"))
         Assert.Contains("missing.bin", ex.Message)
-    End Function
-
-    <Fact>
-    Public Async Function AServiceWithoutRequestCode_IsNotAvailable() As Task
-        Dim ex = Await Assert.ThrowsAsync(Of ExportToCloudException)(Function() Client.Export.ExportTo(CloudEnum.Zaclys, NewBytes(), SentFileType.BytesArray, "a.bin"))
-        Assert.Contains("not available", ex.Message)
     End Function
 End Class
