@@ -108,8 +108,12 @@ Public Class SendToTests
         Dim um = Stand.Get(Of UploadMagnetService)().AddUser($"m{Guid.NewGuid():N}@example.com", "pw")
         ' The mediafire host login that Preferences -> RemoteUpload links: the signed-in account.
         um.HostLogins(1014) = New UploadMagnetService.HostLogin With {.Email = Acc.Email, .Password = Acc.Password, .Upload = True, .Default = True}
-        Logins(Sub(db) db.GetCollection(Of CloudsLoginAPI.Model.UploadMagnet)("UploadMagnet").Insert(
-                   New CloudsLoginAPI.Model.UploadMagnet With {.ApiKey = um.ApiKey, ._TheDefaultMark = "Selected"}))
+        ' Only this key is selected: one an earlier test kept would be read in its place.
+        Logins(Sub(db)
+                   db.GetCollection(Of CloudsLoginAPI.Model.UploadMagnet)("UploadMagnet").DeleteAll()
+                   db.GetCollection(Of CloudsLoginAPI.Model.UploadMagnet)("UploadMagnet").Insert(
+                       New CloudsLoginAPI.Model.UploadMagnet With {.ApiKey = um.ApiKey, ._TheDefaultMark = "Selected"})
+               End Sub)
         Dim f = SignedInWithFileSelected()
         Dim url = CloudService.Serve("um-" & Name, Bytes)
         OnDialog(Of _AddUrls)(Sub(d)
