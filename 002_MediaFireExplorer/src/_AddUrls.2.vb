@@ -8,7 +8,7 @@ Imports System.Net.Http
 Partial Public Class _AddUrls
     Inherits System.Windows.Forms.Form
 
-    Private Async Sub B_Start_Click(sender As Object, e As EventArgs)
+    Private Async Sub B_Start_Click(sender As Object, e As EventArgs) Handles B_Start.Click
         If Me.CB_Shorten.Checked Then
             ' The bound is read once. Lines are shortened one at a time, each call awaited before
             ' the next.

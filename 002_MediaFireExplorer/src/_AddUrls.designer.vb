@@ -26,6 +26,7 @@ Partial Class _AddUrls
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(_AddUrls))
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.CB_Shorten = New System.Windows.Forms.CheckBox()
+        Me.B_Start = New System.Windows.Forms.Button()
         Me.T_UrlsLines = New System.Windows.Forms.TextBox()
         Me.L_apptitle = New System.Windows.Forms.Label()
         Me.SuspendLayout()
@@ -41,6 +42,15 @@ Partial Class _AddUrls
         Me.CB_Shorten.TabIndex = 17
         Me.CB_Shorten.Text = "Shorten?"
         Me.CB_Shorten.UseVisualStyleBackColor = True
+        '
+        'B_Start
+        '
+        Me.B_Start.Location = New System.Drawing.Point(92, 118)
+        Me.B_Start.Name = "B_Start"
+        Me.B_Start.Size = New System.Drawing.Size(75, 23)
+        Me.B_Start.TabIndex = 18
+        Me.B_Start.Text = "Start"
+        Me.B_Start.UseVisualStyleBackColor = True
         '
         'T_UrlsLines
         '
@@ -64,6 +74,7 @@ Partial Class _AddUrls
         Me.AllowDrop = True
         Me.ClientSize = New System.Drawing.Size(365, 142)
         Me.Controls.Add(Me.CB_Shorten)
+        Me.Controls.Add(Me.B_Start)
         Me.Controls.Add(Me.T_UrlsLines)
         Me.Controls.Add(Me.L_apptitle)
         Me.DoubleBuffered = True
@@ -79,6 +90,7 @@ Partial Class _AddUrls
     End Sub
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents CB_Shorten As CheckBox
+    Friend WithEvents B_Start As Button
     Friend WithEvents T_UrlsLines As TextBox
     Friend WithEvents L_apptitle As Label
 End Class

@@ -18,19 +18,6 @@ Public Class _AddUrls
         End Using
     End Function
 
-    Private Async Sub _AddUrls_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        If CB_Shorten.Checked Then
-            For Lines As Integer = 0 To T_UrlsLines.Lines.Count - 1
-                ' Lines are re-read each pass so replacements already written back are kept.
-                Dim a = T_UrlsLines.Lines
-                ' Empty lines stay as they are and send no request.
-                If String.IsNullOrEmpty(a(Lines)) Then Continue For
-                a(Lines) = Await POST_Create_ShortLink(a(Lines))
-                T_UrlsLines.Lines = a
-            Next
-        End If
-    End Sub
-
     ''' <summary>
     ''' These classes mirror the response's "data" object and its "url" field. Newtonsoft matches
     ''' the names case-insensitively by default.

@@ -73,20 +73,34 @@ Public Class ShareTests
         Dim form = Open()
         SignIn(form, acc.Email, acc.Password)
         For Each n In {"a.txt", "b.txt"} : Node(form, n).Checked = True : Next
-        Dim lines As String() = Nothing, title As String = Nothing
+        Dim lines As String() = Nothing, shorts As String() = Nothing, title As String = Nothing
         OnDialog(Of _AddUrls)(Sub(dlg)
-                                  lines = dlg.T_UrlsLines.Lines : title = dlg.L_apptitle.Text
-                                  dlg.CB_Shorten.Checked = True
-                                  dlg.Close()
+                                  Try
+                                      lines = dlg.T_UrlsLines.Lines : title = dlg.L_apptitle.Text
+                                      dlg.CB_Shorten.Checked = True
+                                      dlg.B_Start.PerformClick()
+                                      PumpUntil(Function() dlg.T_UrlsLines.Lines(1) <> lines(1))
+                                      shorts = dlg.T_UrlsLines.Lines
+                                  Finally
+                                      dlg.Close()
+                                  End Try
                               End Sub)
         form.ShareAllCheckedItemsToolStripMenuItem.PerformClick()
+        Assert.Empty(Errors)
         Assert.Equal("Public Url", title)
         Assert.Equal(2, lines.Length)
         Assert.StartsWith(Stand.BaseUrl, lines(0))
         Assert.Contains(a.Key, lines(0)) : Assert.Contains(b.Key, lines(1))
+        ' The box shows the short links in place of the long ones; closing sends nothing more to the shortener.
         Dim shortened = Stand.Get(Of ShortLinks)().Links
-        PumpUntil(Function() shortened.ContainsValue(lines(1)))
-        Assert.Contains(lines(0), shortened.Values)
+        Pump(1000)
+        For i = 0 To 1
+            Dim code = shorts(i).Substring((Stand.BaseUrl & "/shortlinks/s/").Length)
+            SyncLock shortened
+                Assert.Equal(lines(i), shortened(code))
+                Assert.DoesNotContain(shorts(i), shortened.Values)
+            End SyncLock
+        Next
     End Sub
 
     <Fact>
