@@ -106,7 +106,8 @@ namespace DeQmaTechThemeBase.TreeView
 {
     /// <summary>
     /// A tree view with hot-tracking colours; a VistaNode can show a PostText after its text. OpeningNode is raised
-    /// before a node expands (and on a double click of a node that has no children yet), NodeExpanded after it expanded.
+    /// before a node expands, NodeExpanded after it expanded; a double click opens a node that has no children yet, as a
+    /// lazy tree does, raising both.
     /// </summary>
     public class VistaTreeView : System.Windows.Forms.TreeView
     {
@@ -159,7 +160,9 @@ namespace DeQmaTechThemeBase.TreeView
         protected override void OnNodeMouseDoubleClick(TreeNodeMouseClickEventArgs e)
         {
             base.OnNodeMouseDoubleClick(e);
-            if (e.Node.Nodes.Count == 0) OpeningNode?.Invoke(this, new VistaTreeEventArgs(e.Node, TreeViewAction.ByMouse));
+            if (e.Node.Nodes.Count > 0) return;
+            OpeningNode?.Invoke(this, new VistaTreeEventArgs(e.Node, TreeViewAction.ByMouse));
+            NodeExpanded?.Invoke(this, new VistaTreeEventArgs(e.Node, TreeViewAction.ByMouse));
         }
 
         protected override void OnNodeMouseHover(TreeNodeMouseHoverEventArgs e)

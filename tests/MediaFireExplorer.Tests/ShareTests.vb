@@ -151,12 +151,12 @@ Public Class ShareTests
         Dim acc = NewAccount()
         Dim pub = acc.AddFolder("Pub", "", "public") : acc.AddFolder("Priv")
         For i = 1 To 1001 : acc.AddFile($"p{i:0000}.txt", New Byte() {1}, "", "public") : Next
-        acc.AddFile("private.txt", New Byte() {1})
+        acc.AddFile("private.txt", New Byte() {1}) : acc.AddFile("in-pub.txt", New Byte() {1}, pub.Key, "public")
         Dim form = Open()
         ReadOnlySettings.opt.LimitResults = 5
         SignIn(form, acc.Email, acc.Password)
         Dim xlsx = Path.Combine(Path.GetTempPath(), $"{Guid.NewGuid():N}.xlsx"), txt = Path.ChangeExtension(xlsx, ".txt")
-        Dim folders As String() = Nothing, more As Integer, after As Integer, url As String = Nothing, folderLink As String = Nothing
+        Dim folders As String() = Nothing, more As Integer, after As Integer, url As String = Nothing, folderLink As String = Nothing, pubFile As String = Nothing
         OnDialog(Of _AccountPublicLinks)(
             Sub(dlg)
                 Try
@@ -175,6 +175,13 @@ Public Class ShareTests
                     folderLink = Clipboard.GetText()
                     OnFileDialog(xlsx) : dlg.B_ExportToExecl.PerformClick()
                     OnFileDialog(txt) : dlg.B_ExportToTxt.PerformClick()
+                    ' A double click on Pub, which has no sub-folders, lists its files.
+                    Dim r = dlg.VistaTreeView1.Nodes(0).Nodes(0).Bounds
+                    For Each m In {"OnMouseDown", "OnMouseUp"}
+                        Raise(dlg.VistaTreeView1, m, New MouseEventArgs(MouseButtons.Left, 2, r.X + 2, r.Y + r.Height \ 2, 0))
+                    Next
+                    PumpUntil(Function() dlg.DataGridView1.Rows.Count = 1)
+                    pubFile = CStr(dlg.DataGridView1.Rows(0).Cells("Col_Name").Value)
                 Finally
                     dlg.Close()
                 End Try
@@ -187,6 +194,7 @@ Public Class ShareTests
         Assert.Equal("private", acc.FindFile("p0001.txt").Privacy)
         Assert.Equal(1000, after)
         Assert.Contains(pub.Key, folderLink)
+        Assert.Equal("in-pub.txt", pubFile)
         Using package As New OfficeOpenXml.ExcelPackage(New FileInfo(xlsx))
             Dim sheet = package.Workbook.Worksheets(1)
             Assert.Equal(1000, sheet.Dimension.Rows)
