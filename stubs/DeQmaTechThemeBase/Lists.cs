@@ -31,6 +31,16 @@ namespace DeQmaTechThemeBase
             get { return SelectedIndex; }
             set { if (value >= -1 && value < Items.Count) SelectedIndex = value; }
         }
+
+        /// <summary>Draws an item (owner-drawn, as the callers set it): its text in FontColour on BaseColour, or white on SqaureColour when selected.</summary>
+        protected override void OnDrawItem(DrawItemEventArgs e)
+        {
+            base.OnDrawItem(e);
+            if (e.Index < 0 || e.Index >= Items.Count) return;
+            bool sel = (e.State & DrawItemState.Selected) != 0;
+            using (var b = new SolidBrush(sel ? SqaureColour : BaseColour)) e.Graphics.FillRectangle(b, e.Bounds);
+            TextRenderer.DrawText(e.Graphics, GetItemText(Items[e.Index]), Font, e.Bounds, sel ? Color.White : FontColour, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.NoPrefix);
+        }
     }
 
     /// <summary>A combo box with line and base colours.</summary>
@@ -203,6 +213,13 @@ namespace DeQmaTechThemeBase.ListView
         readonly List<Embedded> embedded = new List<Embedded>();
 
         public ListViewEmbeddedControls() { View = View.Details; }
+
+        /// <summary>The back colour; setting it takes a text colour that reads on it (white on a dark one).</summary>
+        public override Color BackColor
+        {
+            get { return base.BackColor; }
+            set { base.BackColor = value; ForeColor = value.GetBrightness() < 0.5f ? Color.White : SystemColors.WindowText; }
+        }
 
         /// <summary>Sizes the columns to their contents when the list is laid out.</summary>
         public bool AutoSizeColumns { get; set; }
