@@ -1,4 +1,4 @@
-// Stand-in for the maker's theme library (DeQmaTechThemeBase, also named PrireLorTechThemeBase/PrireLorTheme/PrireLorListView/PrireLor.Controls): form helpers (drag, fade).
+// Stand-in for the maker's theme library (DeQmaTechThemeBase, also named PrireLorTechThemeBase/PrireLorListView): form helpers (drag, fade).
 using System;
 using System.ComponentModel;
 using System.Drawing;

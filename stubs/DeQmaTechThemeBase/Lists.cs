@@ -123,8 +123,6 @@ namespace DeQmaTechThemeBase.TreeView
     {
         public class VistaNode : TreeNode
         {
-            public VistaNode() { }
-            public VistaNode(string text) : base(text) { }
             public string _ID { get; set; } = "";
             public string PostText { get; set; } = "";
             public Color PostTextColor { get; set; } = Color.Gray;

@@ -29,7 +29,6 @@ namespace DeQmaTechThemeBase.ProgressBar
 
         public Color BorderColor { get; set; } = Color.Gray;
         public BorderStyle BorderStyle { get; set; } = BorderStyle.FixedSingle;
-        public int ChangeAtPercent { get; set; } = 50;
         public Color DarkPercentColor { get; set; } = Color.Black;
         public Color LightPercentColor { get; set; } = Color.White;
         public int GlossOpacity { get; set; }
@@ -67,7 +66,7 @@ namespace DeQmaTechThemeBase.ProgressBar
             if (ShowPercent)
             {
                 var flags = TextFormatFlags.VerticalCenter | (TextAlign == Alignment.Left ? TextFormatFlags.Left : TextAlign == Alignment.Right ? TextFormatFlags.Right : TextFormatFlags.HorizontalCenter);
-                TextRenderer.DrawText(g, Percent + "%", Font, r, Percent >= ChangeAtPercent ? LightPercentColor : DarkPercentColor, flags);
+                TextRenderer.DrawText(g, Percent + "%", Font, r, Percent >= 50 ? LightPercentColor : DarkPercentColor, flags);
             }
         }
     }

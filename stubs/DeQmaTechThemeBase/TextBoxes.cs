@@ -36,7 +36,6 @@ namespace DeQmaTechThemeBase
 
         public override Font Font { get { return base.Font; } set { base.Font = value; Box.Font = value; } }
         public override Color ForeColor { get { return base.ForeColor; } set { base.ForeColor = value; Box.ForeColor = value; } }
-        public override Color BackColor { get { return base.BackColor; } set { base.BackColor = value; Box.BackColor = value; } }
 
         public int MaxLength { get { return Box.MaxLength; } set { Box.MaxLength = value; } }
         public bool MultiLine { get { return Box.Multiline; } set { Box.Multiline = value; } }

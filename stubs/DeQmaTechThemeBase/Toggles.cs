@@ -166,25 +166,11 @@ namespace DeQmaTechThemeBase.Toggle
         }
     }
 
-    /// <summary>An on/off switch with texts, fonts, colours and images for each side.</summary>
+    /// <summary>An on/off switch with a text for each side.</summary>
     public class ToggleSwitch : SwitchBase
     {
-        public enum ToggleSwitchStyle { Metro, Android, IOS5, BrushedMetal, OSX, Carbon, Iphone, Fancy, Modern, PlainAndSimpel }
-
-        public ToggleSwitchStyle Style { get; set; }
         public string OnText { get; set; } = "";
         public string OffText { get; set; } = "";
-        public Font OnFont { get; set; }
-        public Font OffFont { get; set; }
-        public Color OnForeColor { get; set; } = Color.White;
-        public Color OffForeColor { get; set; } = Color.Black;
-        public Image OnButtonImage { get; set; }
-        public Image OffButtonImage { get; set; }
-        public Image ButtonImage { get; set; }
-        public Image OnSideImage { get; set; }
-        public Image OffSideImage { get; set; }
-        public int AnimationInterval { get; set; } = 1;
-        public int AnimationStep { get; set; } = 10;
         public bool UseVisualStyleBackColor { get; set; }
         [Browsable(true), EditorBrowsable(EditorBrowsableState.Always)]
         public override bool AutoSize { get { return base.AutoSize; } set { base.AutoSize = value; } }
@@ -192,8 +178,8 @@ namespace DeQmaTechThemeBase.Toggle
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
-            if (Checked) PaintSwitch(e.Graphics, Color.DodgerBlue, Color.DodgerBlue, Color.White, OnForeColor, OnText, OnFont);
-            else PaintSwitch(e.Graphics, Color.Gray, Color.LightGray, Color.White, OffForeColor, OffText, OffFont);
+            if (Checked) PaintSwitch(e.Graphics, Color.DodgerBlue, Color.DodgerBlue, Color.White, Color.White, OnText, Font);
+            else PaintSwitch(e.Graphics, Color.Gray, Color.LightGray, Color.White, Color.Black, OffText, Font);
         }
     }
 
