@@ -1,6 +1,6 @@
 Imports MediaFire_Explorer
 
-''' <summary>Issue 7: signing in and browsing the account from the window.</summary>
+''' <summary>Signing in and browsing the account from the window.</summary>
 Public Class BrowseTests
     Implements IDisposable
 

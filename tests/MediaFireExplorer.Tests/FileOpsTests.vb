@@ -4,7 +4,7 @@ Imports MediaFire_Explorer
 Imports StandInServer
 Imports WinControls.ListView
 
-''' <summary>Issue 8: create, rename, trash, copy, move, update and check items from the window.</summary>
+''' <summary>Create, rename, trash, copy, move, update and check items from the window.</summary>
 Public Class FileOpsTests
     Implements IDisposable
 

@@ -5,7 +5,7 @@ Imports MediaFire_Explorer
 Imports MediafireSDK.Utilitiez
 Imports StandInServer
 
-''' <summary>Issue 11: account summary, recycle bin, search, activity log, options, about and the window's buttons.</summary>
+''' <summary>Account summary, recycle bin, search, activity log, options, about and the window's buttons.</summary>
 Public Class ScreensTests
     Implements IDisposable
 

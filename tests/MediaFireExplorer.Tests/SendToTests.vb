@@ -3,7 +3,7 @@ Imports StandInServer
 Imports Login = CloudsLoginAPI.Model.CustomLogin
 Imports Provider = CloudsLoginAPI.Enums.Provider
 
-''' <summary>Issue 12: sending a file of the account to other services, and remote upload of URLs, from the window.</summary>
+''' <summary>Sending a file of the account to other services, and remote upload of URLs, from the window.</summary>
 Public Class SendToTests
     Implements IDisposable
 

@@ -3,7 +3,7 @@ Imports System.Net.Http
 Imports MediaFire_Explorer
 Imports StandInServer
 
-''' <summary>Issue 10: privacy, share/direct/one-time links, the account's public links and the exports, from the window.</summary>
+''' <summary>Privacy, share/direct/one-time links, the account's public links and the exports, from the window.</summary>
 Public Class ShareTests
     Implements IDisposable
 

@@ -3,7 +3,7 @@ Imports System.IO.Compression
 Imports MediaFire_Explorer
 Imports StandInServer
 
-''' <summary>Issue 9: uploads and downloads from the window.</summary>
+''' <summary>Uploads and downloads from the window.</summary>
 Public Class TransferTests
     Implements IDisposable
 
