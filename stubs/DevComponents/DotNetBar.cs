@@ -1,6 +1,5 @@
-// Stand-in for DevComponents DotNetBar (DevComponents.DotNetBar, .Controls): styles, panels, progress and bar items on Windows Forms bases.
+// Stand-in for DevComponents DotNetBar (DevComponents.DotNetBar, .Controls): styles, panels and progress on Windows Forms bases.
 using System;
-using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
 using System.Drawing.Drawing2D;
@@ -8,37 +7,21 @@ using System.Windows.Forms;
 
 namespace DevComponents.DotNetBar
 {
-    public enum eButtonColor { Orange, OrangeWithBackground, Blue, BlueWithBackground, Magenta, MagentaWithBackground, Office2007WithBackground, BlueOrb }
-    public enum eCheckBoxStyle { CheckBox, RadioButton }
-    public enum eCircularProgressType { Line, Dot, Donut, Spoke, Pie }
-    public enum eColorSchemePart { None, ItemText, PanelBorder, PanelBackground, PanelText }
-    public enum eCornerType { Inherit, Square, Rounded, Diagonal }
-    public enum eDotNetBarStyle { OfficeXP, Office2003, VS2005, Office2007, StyleManagerControlled }
-    public enum eGradientType { Linear, Radial }
-    public enum eOrientation { Horizontal, Vertical }
-    public enum eStyleBorderType { None, Solid, Dash, Dot, DashDot, DashDotDot, Double, Etched }
+    public enum eCheckBoxStyle { RadioButton }
+    public enum eCircularProgressType { Donut }
+    public enum eCornerType { Square, Rounded }
+    public enum eDotNetBarStyle { OfficeXP, Office2007 }
+    public enum eGradientType { Linear }
+    public enum eStyleBorderType { None, Solid }
     public enum eStyleTextAlignment { Near, Center, Far }
-    public enum eTabItemColor { Default, Blue, Yellow, Green, Orange, Red, Purple, Magenta, CadetBlue, Lemon }
 
-    /// <summary>A colour that can also name a part of the colour scheme; converts to and from Color.</summary>
+    /// <summary>A colour of an element style; converts from Color.</summary>
     [TypeConverter(typeof(ExpandableObjectConverter))]
     public class ColorEx
     {
         public Color Color { get; set; } = Color.Empty;
-        public eColorSchemePart ColorSchemePart { get; set; }
         public static implicit operator ColorEx(Color c) { return new ColorEx { Color = c }; }
-        public static implicit operator Color(ColorEx c) { return c == null ? Color.Empty : c.Color; }
-        internal Color Resolve(Color fallback)
-        {
-            if (!Color.IsEmpty) return Color;
-            switch (ColorSchemePart)
-            {
-                case eColorSchemePart.ItemText: case eColorSchemePart.PanelText: return SystemColors.ControlText;
-                case eColorSchemePart.PanelBorder: return SystemColors.ControlDark;
-                case eColorSchemePart.PanelBackground: return SystemColors.Control;
-                default: return fallback;
-            }
-        }
+        internal Color Resolve(Color fallback) { return Color.IsEmpty ? fallback : Color; }
     }
 
     /// <summary>How an element is drawn: colours, borders, corners, font and text alignment.</summary>
@@ -47,9 +30,6 @@ namespace DevComponents.DotNetBar
     {
         public string Name { get; set; } = "";
         public string Class { get; set; } = "";
-        public ColorEx BackColor { get; set; } = new ColorEx();
-        public ColorEx BackColor1 { get; set; } = new ColorEx();
-        public ColorEx BackColor2 { get; set; } = new ColorEx();
         public ColorEx BorderColor { get; set; } = new ColorEx();
         public ColorEx TextColor { get; set; } = new ColorEx();
         public int BackColorGradientAngle { get; set; }
@@ -69,16 +49,8 @@ namespace DevComponents.DotNetBar
         public eStyleTextAlignment TextLineAlignment { get; set; }
         public Font Font { get; set; }
 
-        internal Color Back(Color fallback) { return BackColor.Resolve(BackColor1.Resolve(fallback)); }
-
-        internal void PaintBackground(Graphics g, Rectangle r, Color fallbackBack)
+        internal void PaintBorder(Graphics g, Rectangle r)
         {
-            Color c1 = Back(fallbackBack), c2 = BackColor2.Resolve(c1);
-            if (r.Width <= 0 || r.Height <= 0) return;
-            if (c1 != c2 && c2.A > 0)
-                using (var b = new LinearGradientBrush(r, c1, c2, BackColorGradientAngle)) g.FillRectangle(b, r);
-            else if (c1.A > 0)
-                using (var b = new SolidBrush(c1)) g.FillRectangle(b, r);
             var bc = BorderColor.Resolve(Color.Empty);
             int w = Math.Max(Math.Max(BorderTopWidth, BorderBottomWidth), Math.Max(BorderLeftWidth, BorderRightWidth));
             if (!bc.IsEmpty && w > 0 && (BorderTop | BorderBottom | BorderLeft | BorderRight) != eStyleBorderType.None)
@@ -89,89 +61,6 @@ namespace DevComponents.DotNetBar
         {
             return a == eStyleTextAlignment.Center ? StringAlignment.Center : a == eStyleTextAlignment.Far ? StringAlignment.Far : StringAlignment.Near;
         }
-    }
-
-    /// <summary>Base of the bar items: a component with a name, text, image and sub items.</summary>
-    [ToolboxItem(false)]
-    public class BaseItem : Component
-    {
-        public string Name { get; set; } = "";
-        public virtual string Text { get; set; } = "";
-        public string Tooltip { get; set; } = "";
-        public bool GlobalItem { get; set; }
-        public SubItemsCollection SubItems { get; } = new SubItemsCollection();
-        public event EventHandler Click;
-        public void RaiseClick() { Click?.Invoke(this, EventArgs.Empty); }
-    }
-
-    public class SubItemsCollection : List<BaseItem>
-    {
-        public void AddRange(BaseItem[] items) { base.AddRange(items); }
-    }
-
-    public class LabelItem : BaseItem { }
-
-    public class ButtonItem : BaseItem
-    {
-        public Image Image { get; set; }
-        public Image ImageLarge { get; set; }
-        public bool AutoExpandOnClick { get; set; }
-        public eButtonColor ColorTable { get; set; }
-        public int SubItemsExpandWidth { get; set; }
-    }
-
-    public class ItemContainer : BaseItem
-    {
-        public int ItemSpacing { get; set; }
-        public SingleLineLayout SingleLineLayout { get; } = new SingleLineLayout();
-    }
-
-    [TypeConverter(typeof(ExpandableObjectConverter))]
-    public class SingleLineLayout
-    {
-        public eOrientation LayoutOrientation { get; set; }
-    }
-
-    public class BubbleBarTab : BaseItem
-    {
-        public eTabItemColor PredefinedColor { get; set; }
-    }
-
-    /// <summary>A bar of tabs, each holding buttons; shows the selected tab's buttons and clicks them.</summary>
-    public class BubbleBar : Control
-    {
-        readonly FlowLayoutPanel buttons = new FlowLayoutPanel { Dock = DockStyle.Fill, AutoScroll = true };
-        public BubbleBar()
-        {
-            Controls.Add(buttons);
-            TabItems.Changed += (s, e) => Rebuild();
-        }
-        public bool FadeEffect { get; set; }
-        public ImageList TabItemImages { get; } = new ImageList();
-        public TabItemsCollection TabItems { get; } = new TabItemsCollection();
-
-        void Rebuild()
-        {
-            buttons.Controls.Clear();
-            var tab = TabItems.Count > 0 ? TabItems[0] : null;
-            if (tab == null) return;
-            foreach (var it in tab.SubItems)
-            {
-                var item = it;
-                var b = new Button { Text = item.Text, AutoSize = true };
-                var bi = item as ButtonItem;
-                if (bi != null && bi.Image != null) { b.Image = bi.Image; b.TextImageRelation = TextImageRelation.ImageBeforeText; }
-                b.Click += (s, e) => item.RaiseClick();
-                buttons.Controls.Add(b);
-            }
-        }
-    }
-
-    public class TabItemsCollection : List<BubbleBarTab>
-    {
-        internal event EventHandler Changed;
-        public new void Add(BubbleBarTab t) { base.Add(t); Changed?.Invoke(this, EventArgs.Empty); }
-        public void AddRange(BubbleBarTab[] t) { base.AddRange(t); Changed?.Invoke(this, EventArgs.Empty); }
     }
 }
 
@@ -191,13 +80,10 @@ namespace DevComponents.DotNetBar.Controls
         public ElementStyle StyleMouseDown { get; } = new ElementStyle();
         public ElementStyle StyleMouseOver { get; } = new ElementStyle();
 
-        [Browsable(true), EditorBrowsable(EditorBrowsableState.Always)]
-        public override string Text { get { return base.Text; } set { base.Text = value; Invalidate(); } }
-
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
-            Style.PaintBackground(e.Graphics, ClientRectangle, Color.Transparent);
+            Style.PaintBorder(e.Graphics, ClientRectangle);
             if (!string.IsNullOrEmpty(Text))
                 using (var b = new SolidBrush(Style.TextColor.Resolve(ForeColor)))
                 using (var f = new StringFormat { Alignment = ElementStyle.ToAlign(Style.TextAlignment), LineAlignment = StringAlignment.Near })
@@ -205,7 +91,7 @@ namespace DevComponents.DotNetBar.Controls
         }
     }
 
-    /// <summary>A circular progress control; spins while Visible and IsRunning, or shows Value of Maximum.</summary>
+    /// <summary>A circular progress control; spins while Visible.</summary>
     public class CircularProgress : Control
     {
         readonly Timer timer = new Timer { Interval = 100 };
