@@ -12,7 +12,7 @@ using WinControls.ListView.EventArgClasses;
 
 namespace WinControls.ListView.Enums
 {
-    public enum BorderStyleType { None, FixedSingle, Fixed3D }
+    public enum BorderStyleType { None, Fixed3D }
 }
 
 namespace WinControls.ListView.EventArgClasses
@@ -81,23 +81,13 @@ namespace WinControls.ListView.Collections
             base.ClearItems();
             View?.StructureChanged();
         }
-
-        protected override void SetItem(int index, TreeListNode item)
-        {
-            RemoveItem(index);
-            InsertItem(index, item);
-        }
-
     }
 
     public class TreeListSubItem
     {
-        internal TreeListNode Owner;
-        string text = "";
-        public TreeListSubItem() { }
+        readonly string text;
         public TreeListSubItem(string text) { this.text = text ?? ""; }
-        public string Text { get { return text; } set { text = value ?? ""; Owner?.Changed(); } }
-        public override string ToString() { return text; }
+        public string Text { get { return text; } }
     }
 
     /// <summary>The texts shown in the columns after the first.</summary>
@@ -105,22 +95,15 @@ namespace WinControls.ListView.Collections
     {
         readonly TreeListNode owner;
         internal TreeListSubItemCollection(TreeListNode owner) { this.owner = owner; }
-        protected override void InsertItem(int index, TreeListSubItem item) { item.Owner = owner; base.InsertItem(index, item); owner.Changed(); }
-        protected override void RemoveItem(int index) { base.RemoveItem(index); owner.Changed(); }
-        protected override void ClearItems() { base.ClearItems(); owner.Changed(); }
-        protected override void SetItem(int index, TreeListSubItem item) { item.Owner = owner; base.SetItem(index, item); owner.Changed(); }
+        protected override void InsertItem(int index, TreeListSubItem item) { base.InsertItem(index, item); owner.Changed(); }
         public TreeListSubItem Add(string text) { var s = new TreeListSubItem(text); Add(s); return s; }
     }
 
-    public class ContainerColumnHeaderCollection : IEnumerable<ContainerColumnHeader>
+    public class ContainerColumnHeaderCollection
     {
         readonly System.Windows.Forms.ListView owner;
         internal ContainerColumnHeaderCollection(System.Windows.Forms.ListView owner) { this.owner = owner; }
-        public int Count { get { return owner.Columns.Count; } }
-        public ContainerColumnHeader this[int index] { get { return (ContainerColumnHeader)owner.Columns[index]; } }
         public void AddRange(ContainerColumnHeader[] columns) { owner.Columns.AddRange(columns); }
-        public IEnumerator<ContainerColumnHeader> GetEnumerator() { return owner.Columns.Cast<ContainerColumnHeader>().GetEnumerator(); }
-        System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() { return GetEnumerator(); }
     }
 }
 
@@ -148,8 +131,6 @@ namespace WinControls.ListView
             Nodes = new TreeListNodeCollection(this);
             SubItems = new TreeListSubItemCollection(this);
         }
-
-        public TreeListNode(string text) : this() { this.text = text ?? ""; }
 
         public TreeListNodeCollection Nodes { get; private set; }
         public TreeListSubItemCollection SubItems { get; private set; }
@@ -181,7 +162,7 @@ namespace WinControls.ListView
             {
                 var parts = new List<string>();
                 for (var n = this; n != null; n = n.parent) parts.Insert(0, n.Text);
-                return string.Join(ListView?.PathSeparator ?? "\\", parts);
+                return string.Join("\\", parts);
             }
         }
 
@@ -223,14 +204,12 @@ namespace WinControls.ListView
         }
 
         internal void Changed() { ListView?.NodeChanged(this); }
-
-        public override string ToString() { return Text; }
     }
 
     /// <summary>A Details-view list with the grid, column and border settings of the container list.</summary>
     public class ContainerListView : System.Windows.Forms.ListView
     {
-        public enum GridLineSelections { None, Horizontal, Vertical, Both }
+        public enum GridLineSelections { None, Horizontal, Both }
 
         public ContainerListView()
         {
@@ -255,13 +234,12 @@ namespace WinControls.ListView
             set
             {
                 borderStyle = value;
-                base.BorderStyle = value == BorderStyleType.None ? System.Windows.Forms.BorderStyle.None : value == BorderStyleType.FixedSingle ? System.Windows.Forms.BorderStyle.FixedSingle : System.Windows.Forms.BorderStyle.Fixed3D;
+                base.BorderStyle = value == BorderStyleType.None ? System.Windows.Forms.BorderStyle.None : System.Windows.Forms.BorderStyle.Fixed3D;
             }
         }
 
         public Color GridLineColor { get; set; } = SystemColors.ControlLight;
         public bool ColumnSortColorEnabled { get; set; }
-        public bool SmartScrollbars { get; set; }
         public int RowHeight { get; set; } = 18;
         /// <summary>How a click on a row's check box area checks it (kept for the callers).</summary>
         public ItemActivation CheckBoxSelection { get; set; } = ItemActivation.Standard;
@@ -287,7 +265,6 @@ namespace WinControls.ListView
         }
 
         public TreeListNodeCollection Nodes { get; private set; }
-        public string PathSeparator { get; set; } = "\\";
         public Color RootLineColor { get; set; } = SystemColors.ControlDark;
         public int DefaultImageIndex { get; set; } = -1;
         public int DefaultSelectedImageIndex { get; set; } = -1;
