@@ -14,7 +14,6 @@ namespace DraviRioLib.Widgets.TreeCombos
         public object Tag { get; set; }
         public int ImageIndex { get; set; } = -1;
         public ComboTreeNodeCollection Nodes { get; private set; }
-        public override string ToString() { return Text; }
     }
 
     public class ComboTreeNodeCollection : Collection<ComboTreeNode> { }

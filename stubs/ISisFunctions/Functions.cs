@@ -44,6 +44,5 @@ namespace DraviRioFunctions
     public static class Bytes_To_KbMbGb
     {
         public static string SetBytes(double bytes) { return ISisFunctions.Bytes_To_KbMbGb.SetBytes(bytes); }
-        public static string SetBytes(string bytes) { return ISisFunctions.Bytes_To_KbMbGb.SetBytes(bytes); }
     }
 }

@@ -7,7 +7,7 @@ using System.Windows.Forms;
 
 namespace ISisTransitions
 {
-    public enum ProgressIndicatorStyles { Style1, Style2, Style3 }
+    public enum ProgressIndicatorStyles { Style3 }
 
     public class ProgressIndicator : Control
     {
