@@ -16,7 +16,6 @@ namespace SevenZip
         public DateTime LastAccessTime { get; set; }
         public ulong Size { get; set; }
         public bool IsDirectory { get; set; }
-        public override string ToString() { return FileName; }
     }
 
     public class FileInfoEventArgs : EventArgs
@@ -25,7 +24,7 @@ namespace SevenZip
         public ArchiveFileInfo FileInfo { get; private set; }
     }
 
-    public class SevenZipExtractor : IDisposable
+    public class SevenZipExtractor
     {
         readonly IArchive archive;
         readonly IArchiveEntry[] entries;
@@ -64,7 +63,5 @@ namespace SevenZip
             FileExtractionStarted?.Invoke(this, new FileInfoEventArgs(info));
             if (!info.IsDirectory) entries[index].WriteTo(stream);
         }
-
-        public void Dispose() { archive.Dispose(); }
     }
 }
