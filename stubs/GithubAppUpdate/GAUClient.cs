@@ -28,16 +28,6 @@ namespace GithubAppUpdate.JSON
 
 namespace GithubAppUpdate
 {
-    /// <summary>Download progress as the updater reports it.</summary>
-    public class ReportStatus
-    {
-        public string ProgressPercentage { get; set; }
-        public string BytesTransferred { get; set; }
-        public string TotalBytes { get; set; }
-        public string TextStatus { get; set; }
-        public bool Finished { get; set; }
-    }
-
     public delegate void ReportStatusEventHandler(object ReportClass);
 
     public interface IClient
@@ -55,7 +45,7 @@ namespace GithubAppUpdate
 
         /// <summary>
         /// The progress is reported as the caller's own progress class (a type named ReportStatus in the calling
-        /// assembly) when it has one, so a handler typed with that class receives it; otherwise as this library's.
+        /// assembly), so a handler typed with that class receives it.
         /// </summary>
         public event ReportStatusEventHandler ReportStatus;
 
@@ -136,7 +126,8 @@ namespace GithubAppUpdate
                 { "TextStatus", finished ? "Finished" : "Downloading" },
                 { "Finished", finished },
             };
-            var type = LoadableTypes(caller).FirstOrDefault(t => t.Name == "ReportStatus" && t.GetProperty("ProgressPercentage") != null && t.GetConstructor(Type.EmptyTypes) != null) ?? typeof(ReportStatus);
+            var type = LoadableTypes(caller).FirstOrDefault(t => t.Name == "ReportStatus" && t.GetProperty("ProgressPercentage") != null && t.GetConstructor(Type.EmptyTypes) != null);
+            if (type == null) return;
             var status = Activator.CreateInstance(type);
             foreach (var kv in values)
             {
