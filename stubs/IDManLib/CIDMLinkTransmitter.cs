@@ -5,8 +5,7 @@ namespace IDManLib
 {
     public class SentLink
     {
-        public string Url, Referer, Cookies, PostData, Username, Password, LocalPath, LocalFileName;
-        public long FileSize;
+        public string Url, LocalPath, LocalFileName;
     }
 
     public class CIDMLinkTransmitter
@@ -17,7 +16,7 @@ namespace IDManLib
         public void SendLinkToIDM(string sUrl, string sReferer, string sCookies, string sPostData, string sUsername, string sPassword, string sLocalPath, string sLocalFileName, long lFilesize)
         {
             lock (Sent)
-                Sent.Add(new SentLink { Url = sUrl, Referer = sReferer, Cookies = sCookies, PostData = sPostData, Username = sUsername, Password = sPassword, LocalPath = sLocalPath, LocalFileName = sLocalFileName, FileSize = lFilesize });
+                Sent.Add(new SentLink { Url = sUrl, LocalPath = sLocalPath, LocalFileName = sLocalFileName });
         }
     }
 }
