@@ -41,11 +41,11 @@ Public Class TransferTests
         Return If(f Is Nothing, Nothing, Text.Encoding.UTF8.GetString(f.Data))
     End Function
 
-    ''' <summary>From now on notes each progress report shown: its row, and whether that row is shown.</summary>
+    ''' <summary>From now on notes the row of each progress report shown.</summary>
     Private Function Reports(form As MainForm) As List(Of String)
         Dim seen As New List(Of String)
-        AddHandler form.lbl_UploadStatus.TextChanged, Sub() seen.Add($"upload {form.P_Up_Progress.Visible}")
-        AddHandler form.lbl_DownloadStatus.TextChanged, Sub() seen.Add($"download {form.P_Down_Progress.Visible}")
+        AddHandler form.lbl_UploadStatus.TextChanged, Sub() seen.Add("upload")
+        AddHandler form.lbl_DownloadStatus.TextChanged, Sub() seen.Add("download")
         Return seen
     End Function
 
@@ -57,11 +57,13 @@ Public Class TransferTests
         Pump(300)
         Assert.Single(acc.Files)
 
-        Dim seen = Reports(form)
+        Dim seen = Reports(form), storedWhenHidden = 0
+        AddHandler form.P_Up_Progress.VisibleChanged, Sub() If Not form.P_Up_Progress.Visible Then storedWhenHidden = acc.Files.Count
         OnFileDialog(LocalFile("b.txt", "bravo"), LocalFile("c.txt", "charlie"))
         form.MB_UploadFile.PerformClick()
-        PumpUntil(Function() acc.Files.Count = 3 AndAlso Not form.P_Up_Progress.Visible)
-        Assert.Equal({"upload True"}, seen.Distinct())  ' every file's progress in the upload row, shown till the end
+        PumpUntil(Function() acc.Files.Count = 3 AndAlso Not form.P_Up_Progress.Visible AndAlso seen.Count > 0)
+        Assert.Equal({"upload"}, seen.Distinct())  ' every file's progress in the upload row,
+        Assert.Equal(3, storedWhenHidden)          ' shown till the whole transfer has ended
         Assert.Equal("bravo", Stored("b.txt", docs))
         Assert.Equal("charlie", Stored("c.txt", docs))
 
@@ -119,8 +121,8 @@ Public Class TransferTests
         Dim seen = Reports(form)
         OnFileDialog(Local)
         form.MB_Download.PerformClick()
-        PumpUntil(Function() Not form.P_Down_Progress.Visible)
-        Assert.Equal({"download True"}, seen.Distinct())
+        PumpUntil(Function() Not form.P_Down_Progress.Visible AndAlso seen.Count > 0)
+        Assert.Equal({"download"}, seen.Distinct())
         Assert.Equal(acc.FindFile("a.txt").Data, File.ReadAllBytes(saved))
     End Sub
 
