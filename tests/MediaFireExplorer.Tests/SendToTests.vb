@@ -121,7 +121,7 @@ Public Class SendToTests
                                   d.Close()
                               End Sub)
         f.MB_UploadUrl.PerformClick()
-        PumpUntil(Function() um.Files.Any(Function(x) x.Data.SequenceEqual(Bytes)))
+        PumpUntil(Function() Acc.FindFile("um-" & Name) IsNot Nothing)
         Assert.Equal(Bytes, Acc.FindFile("um-" & Name).Data)
         PumpUntil(Function() f.L_status.Text.StartsWith("UploadMagnet : <"))
     End Sub
