@@ -21,7 +21,7 @@ namespace StandInServer
 {
     public class CloudService : IService
     {
-        public class CloudFile { public string Name; public byte[] Bytes; public string Source; }
+        public class CloudFile { public string Name; public byte[] Bytes; }
 
         static readonly Dictionary<string, List<CloudFile>> Store = new Dictionary<string, List<CloudFile>>(StringComparer.OrdinalIgnoreCase);
         static readonly Dictionary<string, byte[]> Sources = new Dictionary<string, byte[]>();
@@ -45,12 +45,12 @@ namespace StandInServer
 
         static string Id() => "x" + System.Threading.Interlocked.Increment(ref counter);
 
-        static void Keep(string host, string name, byte[] bytes, string source = null)
+        static void Keep(string host, string name, byte[] bytes)
         {
             lock (Store)
             {
                 if (!Store.TryGetValue(host, out var l)) Store[host] = l = new List<CloudFile>();
-                l.Add(new CloudFile { Name = name, Bytes = bytes, Source = source });
+                l.Add(new CloudFile { Name = name, Bytes = bytes });
             }
         }
 
@@ -62,7 +62,7 @@ namespace StandInServer
             public string this[string k] => P.TryGetValue(k, out var v) ? v : null;
             public Part FilePart => Parts.FirstOrDefault(p => p.FileName != null);
         }
-        class Part { public string Name, FileName; public byte[] Data; }
+        class Part { public string FileName; public byte[] Data; }
         class Failed : Exception { public Failed(string m) : base(m) { } }
 
         /// <summary>Fetches a URL from this machine, an https://HOST/PATH one through this service.</summary>
@@ -79,7 +79,7 @@ namespace StandInServer
         {
             var bytes = Fetch(url);
             name = string.IsNullOrEmpty(name) ? System.IO.Path.GetFileName(new Uri(url).AbsolutePath) : name.TrimStart('/');
-            Keep(r.Host, name, bytes, url);
+            Keep(r.Host, name, bytes);
             return name;
         }
 
@@ -262,7 +262,7 @@ namespace StandInServer
                 var data = b.Skip(sep + 4).Take(to - sep - 4).ToArray();
                 var name = Regex.Match(head, "name=\"?([^\";\r\n]+)").Groups[1].Value;
                 var file = Regex.Match(head, "filename\\*?=\"?([^\";\r\n]+)");
-                if (file.Success) r.Parts.Add(new Part { Name = name, FileName = file.Groups[1].Value.Trim('"', '\\'), Data = data });
+                if (file.Success) r.Parts.Add(new Part { FileName = file.Groups[1].Value.Trim('"', '\\'), Data = data });
                 else r.P[name] = Encoding.UTF8.GetString(data);
             }
         }

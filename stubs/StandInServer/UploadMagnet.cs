@@ -26,7 +26,7 @@ namespace StandInServer
             {1079, "ol"}, {1078, "ge"}, {1027, "ss"}, {1000, "df"}, {1067, "sf"},
             {1007, "ul"}, {1030, "so"}, {1085, "as"}, {1091, "dp"}, {1014, "mf"} };
 
-        public class HostLogin { public string Email, Password; public bool Upload, Download, Default; }
+        public class HostLogin { public string Email, Password; public bool Upload, Default; }
         public class Mirror { public int SiteId; public string Site, Link; }
         public class StoredFile { public int Id; public string Filename; public byte[] Data; public List<Mirror> Mirrors = new List<Mirror>(); public string Code => "u" + Id; }
         public class Job
@@ -127,7 +127,7 @@ namespace StandInServer
                         int siteId;
                         if (!int.TryParse(p["site_id"], out siteId) || !Sites.ContainsKey(siteId)) { Http.Send(ctx, 400, "text/plain", "Unknown file host"); break; }
                         if (p["default"] == "1") foreach (var l in user.HostLogins.Values) l.Default = false;
-                        user.HostLogins[siteId] = new HostLogin { Email = p["email"], Password = p["password"], Upload = p["upload"] == "1", Download = p["download"] == "1", Default = p["default"] == "1" };
+                        user.HostLogins[siteId] = new HostLogin { Email = p["email"], Password = p["password"], Upload = p["upload"] == "1", Default = p["default"] == "1" };
                         Http.Json(ctx, 200, new { Success = true });
                         break;
                     case "php/remote_upload.php":
