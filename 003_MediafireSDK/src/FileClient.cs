@@ -144,7 +144,7 @@ namespace MediafireSDK
         /// <returns></returns>
         public async Task<JSON_NoResponse> ReplaceWith(string DestinationFileID)
         {
-            // This reuses update.php too, but the keys are from_quickkey and to_quickkey. The held
+            // This uses update_file.php, and the keys are from_quickkey and to_quickkey. The held
             // FileID is the source whose content is copied, and the argument is the file that
             // receives it.
             AuthDictionary parameters = new AuthDictionary
@@ -152,7 +152,7 @@ namespace MediafireSDK
                 { "from_quickkey", FileID },
                  { "to_quickkey",DestinationFileID }
             };
-            HttpResponseMessage response = await Basic.RequestAsync(HttpMethod.Get, Basic.Build("/file/update.php", parameters));
+            HttpResponseMessage response = await Basic.RequestAsync(HttpMethod.Get, Basic.Build("/file/update_file.php", parameters));
             string result = await response.Content.ReadAsStringAsync();
             if (!Basic.Success(response)) throw Basic.ShowError(result);
             return JsonConvert.DeserializeObject<JSON_NoResponse>(result, Basic.JSONhandler);
@@ -304,9 +304,9 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                // Cancellation is detected by matching the exception text, not the exception type.
+                // Cancellation is detected by the exception type or by matching the exception text.
                 // It is reported as status text and the method returns null instead of throwing.
-                if (ex.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (ex is OperationCanceledException || ex.Message.ToString().ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }

@@ -207,14 +207,11 @@ namespace StandInServer
                         var files = FileArgs(a, p).Select(f => FileJson(a, f, site)).ToList();
                         return new R { { "file_info", files[0] }, { "file_infos", files } };
                     }
+                case "file/update_file.php":
+                    FileArg(a, Arg(p, "to_quickkey")).Data = (byte[])FileArg(a, Arg(p, "from_quickkey")).Data.Clone();
+                    return new R { { "asynchronous", "no" } };
                 case "file/update.php":
                     {
-                        if (Arg(p, "from_quickkey") != "")
-                        {
-                            var from = FileArg(a, Arg(p, "from_quickkey"));
-                            FileArg(a, Arg(p, "to_quickkey")).Data = (byte[])from.Data.Clone();
-                            return new R { { "asynchronous", "no" } };
-                        }
                         var f = FileArg(a, Arg(p, "quick_key"));
                         if (Arg(p, "filename") != "") f.Name = Arg(p, "filename");
                         if (p.ContainsKey("description")) f.Description = Arg(p, "description");

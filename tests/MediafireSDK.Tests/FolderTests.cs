@@ -83,6 +83,8 @@ namespace MediafireSDK.Tests
             Assert.Equal(0, copied.FilesFailedToCopy);
             Assert.Equal(2, account.Files.Count(f => f.FolderKey == dest.Key));
             Assert.Equal(1, (await client.Data.File(b.Key).Copy(dest.Key)).response.FilesFailedToCopy);
+            await client.Data.File(b.Key).ReplaceWith(a.Key);
+            Assert.Equal("bbb", StandIn.Text(a));
 
             await client.Data.File(b.Key).Trash();
             Assert.Equal(b.Key, (await client.RecycleBin.ListFiles()).response.FilesList.Single().FileID);
