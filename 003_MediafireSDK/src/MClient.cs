@@ -52,10 +52,20 @@ namespace MediafireSDK
         {
             while (true)
             {
-                var client = new AccountClient();
-                JSON_RenewToken response = await client.RenewToken(authToken);
-                // The renewed token replaces the shared one, so later requests use it.
-                authToken = response.response.session_token;
+                try
+                {
+                    var client = new AccountClient();
+                    JSON_RenewToken response = await client.RenewToken(authToken);
+                    // The renewed token replaces the shared one, so later requests use it.
+                    if (response?.response?.session_token != null)
+                        authToken = response.response.session_token;
+                    else
+                        System.Diagnostics.Trace.TraceError("Token renewal returned no session token.");
+                }
+                catch (Exception ex)
+                {
+                    System.Diagnostics.Trace.TraceError("Token renewal failed: " + ex);
+                }
                 await Task.Delay(interval);
             }
         }
