@@ -81,7 +81,7 @@ namespace MediafireSDK
             AuthDictionary parameters = new AuthDictionary()
             {
                 {"quick_key" , FileID},
-                { "burn_after_use", DestroyAfterUse ? DestroyAfterUse.ToString() : string.Empty },
+                { "burn_after_use", DestroyAfterUse ? "yes" : "no" },
                 { "duration", UrlValidFor.HasValue ? UrlValidFor.Value.TotalMinutes.ToString() : string.Empty }
             };
             var response = await RequestAsync(HttpMethod.Get, Build("/file/one_time_download.php", parameters));

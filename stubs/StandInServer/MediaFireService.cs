@@ -245,7 +245,7 @@ namespace StandInServer
                     {
                         var f = FileArg(a, Arg(p, "quick_key"));
                         if (a.OneTimeKeysToday >= a.OneTimeKeysLimit) throw new ApiError(403, 142, "The one-time download limit for today is reached");
-                        bool burn = new[] { "1", "true", "yes" }.Contains(Arg(p, "burn_after_use").ToLowerInvariant());
+                        bool burn = Arg(p, "burn_after_use") == "yes";
                         double.TryParse(Arg(p, "duration").Replace(',', '.'), NumberStyles.Float, CultureInfo.InvariantCulture, out double minutes);
                         string url = NewOneTime(site, a, f, burn, minutes > 0 ? TimeSpan.FromMinutes(minutes) : TimeSpan.FromDays(30));
                         return new R { { "one_time_key", url.Split('/')[url.Split('/').Length - 2] }, { "one_time_download", url }, { "file_info", FileJson(a, f, site) } };
