@@ -391,7 +391,7 @@ namespace MediafireSDK
                 // Finished is reported before the error is sorted, so a progress listener always
                 // sees the end of the upload.
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (resx is OperationCanceledException || resx.Message.ToString().ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
                 }
@@ -501,7 +501,7 @@ namespace MediafireSDK
             catch (Exception resx)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (resx is OperationCanceledException || resx.Message.ToString().ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
                 }
@@ -624,7 +624,7 @@ namespace MediafireSDK
             catch (Exception resx)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (resx is OperationCanceledException || resx.Message.ToString().ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
                 }

@@ -4,6 +4,7 @@ using System.IO;
 using System.IO.Compression;
 using System.Linq;
 using System.Net.Http;
+using System.Threading;
 using System.Threading.Tasks;
 using Xunit;
 using static MediafireSDK.Utilitiez;
@@ -87,6 +88,14 @@ namespace MediafireSDK.Tests
             Assert.Equal(file.Data, File.ReadAllBytes(Path.Combine(dir, "large.bin")));
             using (var stream = await client.Data.File(file.Key).DownloadAsStream())
             using (var ms = new MemoryStream()) { stream.CopyTo(ms); Assert.Equal(file.Data, ms.ToArray()); }
+
+            using (var cts = new CancellationTokenSource())
+            {
+                // Cancelled when the last byte is in: the download ends as a cancellation, not as an error.
+                var cancelled = new ProgressLog { OnReport = r => { if (r.ProgressPercentage == 100) cts.Cancel(); } };
+                await client.Data.File(file.Key).Download(dir, "late.bin", cancelled, cts.Token);
+                Assert.False(File.Exists(Path.Combine(dir, "late.bin")));
+            }
 
             file.Trashed = true;
             await Assert.ThrowsAsync<MediafireException>(() => client.Data.File(file.Key).Download(dir, "gone.bin"));
