@@ -179,8 +179,7 @@ namespace MediafireSDK
             // token. It is fetched before any progress is reported, so a failure here throws
             // directly without a Finished report.
             AccountClient aclnt = new AccountClient();
-            JSON_GetActionToken r_ = await aclnt.GetActionToken(ActionTypeEnum.upload);
-            string Action_Token = r_.response.action_token;
+            string Action_Token = (await aclnt.GetActionToken(ActionTypeEnum.upload)).response.action_token;
             // The action token is sent as session_token. mtime is the current UTC time in the
             // local culture's default string format.
             Dictionary<string, object> parameters = new Dictionary<string, object>
@@ -292,7 +291,7 @@ namespace MediafireSDK
                         }
                         else
                         {
-                            ReportCls.Report(new ReportStatus { Finished = true, TextStatus = "The request returned with HTTP status code " + ResPonse.ReasonPhrase + "" });
+                            ReportCls.Report(new ReportStatus { Finished = true, TextStatus = "The request returned with HTTP status code " + ResPonse.ReasonPhrase });
                             // On an HTTP error the server's own message from the parsed body is
                             // thrown. The catch below rewraps it with code 1001, so the HTTP
                             // status code set here does not reach the caller.
@@ -306,7 +305,7 @@ namespace MediafireSDK
                 ReportCls.Report(new ReportStatus { Finished = true });
                 // Cancellation is detected by the exception type or by matching the exception text.
                 // It is reported as status text and the method returns null instead of throwing.
-                if (ex is OperationCanceledException || ex.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
@@ -372,7 +371,7 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
@@ -434,7 +433,7 @@ namespace MediafireSDK
                             // A non-success status is only reported here and does not throw, so
                             // the caller cannot tell it apart from success except through
                             // ReportCls.
-                            ReportCls.Report(new ReportStatus { Finished = true, TextStatus = "Error code: " + ResPonse.ReasonPhrase + "" });
+                            ReportCls.Report(new ReportStatus { Finished = true, TextStatus = "Error code: " + ResPonse.ReasonPhrase });
                         }
                     }
                 }
@@ -442,7 +441,7 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
@@ -487,14 +486,13 @@ namespace MediafireSDK
                         ReportCls.Report(new ReportStatus { Finished = true, TextStatus = $"Error code: {ResPonse.StatusCode}" });
                     }
                     ResPonse.EnsureSuccessStatusCode();
-                    Stream stream_ = await ResPonse.Content.ReadAsStreamAsync();
-                    return stream_;
+                    return await ResPonse.Content.ReadAsStreamAsync();
                 }
             }
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }

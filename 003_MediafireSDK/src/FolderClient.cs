@@ -105,7 +105,7 @@ namespace MediafireSDK
                 // Results mix files and folders in one array, and the "type" field tells them
                 // apart. They are split into two typed lists here because the plain
                 // deserialization below cannot tell which shape each entry has.
-                JToken[] arry = ((JToken)JObject.Parse(result)).SelectToken("response").SelectToken("results").ToArray();
+                JToken[] arry = JObject.Parse(result).SelectToken("response").SelectToken("results").ToArray();
 
                 List<JSON_FileMetadata> fileLst = arry.Where(x => x.Value<string>("type") == "file").Select(x => x.ToObject<JSON_FileMetadata>()).ToList();
                 List<JSON_FolderMetadata> folderLst = arry.Where(x => x.Value<string>("type") == "folder").Select(x => x.ToObject<JSON_FolderMetadata>()).ToList();
@@ -391,7 +391,7 @@ namespace MediafireSDK
                 // Finished is reported before the error is sorted, so a progress listener always
                 // sees the end of the upload.
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx is OperationCanceledException || resx.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (resx is OperationCanceledException || resx.Message.ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
                 }
@@ -501,7 +501,7 @@ namespace MediafireSDK
             catch (Exception resx)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx is OperationCanceledException || resx.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (resx is OperationCanceledException || resx.Message.ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
                 }
@@ -624,7 +624,7 @@ namespace MediafireSDK
             catch (Exception resx)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx is OperationCanceledException || resx.Message.ToString().ToLower().Contains("a task was canceled"))
+                if (resx is OperationCanceledException || resx.Message.ToLower().Contains("a task was canceled"))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
                 }

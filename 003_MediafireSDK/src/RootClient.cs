@@ -48,7 +48,7 @@ namespace MediafireSDK
             {
                 // The results array mixes files and folders, told apart only by "type"; entries of
                 // any other type end up in neither list.
-                var arry = ((JToken)JObject.Parse(result)).SelectToken("response").SelectToken("results").ToArray();
+                var arry = JObject.Parse(result).SelectToken("response").SelectToken("results").ToArray();
 
                 var fileLst = arry
                     .Where(x => x.Value<string>("type") == "file")

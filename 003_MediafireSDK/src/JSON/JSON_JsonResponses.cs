@@ -574,8 +574,7 @@ namespace MediafireSDK.JSON
                     // The first 8 characters of the hash form the path segment, e.g. hash
                     // "abcdef123456" gives "abcdef12".
                     var FileHash = new string(hash.Take(8).ToArray());
-                    string imgUrl = string.Format("http://www.mediafire.com/convkey/{0}/{1}zg.jpg", FileHash, FileID);
-                    return imgUrl;
+                    return string.Format("http://www.mediafire.com/convkey/{0}/{1}zg.jpg", FileHash, FileID);
                 }
                 else
                     return null;
