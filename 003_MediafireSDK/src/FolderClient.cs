@@ -386,16 +386,16 @@ namespace MediafireSDK
                     }
                 }
             }
-            catch (Exception resx)
+            catch (Exception ex)
             {
                 // Finished is reported before the error is sorted, so a progress listener always
                 // sees the end of the upload.
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx is OperationCanceledException || resx.Message.ToLower().Contains("a task was canceled"))
+                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
                 {
-                    ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
+                    ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
-                else { throw new MediafireException(resx.Message, 1001); }
+                else { throw new MediafireException(ex.Message, 1001); }
                 return null;
             }
         }
@@ -498,14 +498,14 @@ namespace MediafireSDK
                     }
                 }
             }
-            catch (Exception resx)
+            catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx is OperationCanceledException || resx.Message.ToLower().Contains("a task was canceled"))
+                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
                 {
-                    ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
+                    ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
-                else { throw new MediafireException(resx.Message, 1001); }
+                else { throw new MediafireException(ex.Message, 1001); }
                 return null;
             }
         }
@@ -558,12 +558,12 @@ namespace MediafireSDK
 
                     // The hash is computed over the source as sent: a path's file (closed before the
                     // upload opens its own stream), a stream (rewound after), the bytes or the text.
-                    using (SHA256 hhs = SHA256.Create())
+                    using (SHA256 hasher = SHA256.Create())
                     {
                         Stream fileStream = TheUpType.Equals(UploadTypes.Stream) ? (Stream)FileToUP : TheUpType.Equals(UploadTypes.FilePath) ? File.OpenRead(FileToUP.ToString())
                             : new MemoryStream(TheUpType.Equals(UploadTypes.BytesArry) ? (byte[])FileToUP : System.Text.Encoding.UTF8.GetBytes(FileToUP.ToString()));
                         long start = fileStream.Position;
-                        var sha = Convert.ToBase64String(hhs.ComputeHash(fileStream));
+                        var sha = Convert.ToBase64String(hasher.ComputeHash(fileStream));
                         if (TheUpType.Equals(UploadTypes.Stream)) fileStream.Position = start; else fileStream.Dispose();
                         localHttpClient.DefaultRequestHeaders.Add("x-filehash", sha);
                         localHttpClient.DefaultRequestHeaders.Add("x-unit-hash", sha);
@@ -621,14 +621,14 @@ namespace MediafireSDK
                     }
                 }
             }
-            catch (Exception resx)
+            catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (resx is OperationCanceledException || resx.Message.ToLower().Contains("a task was canceled"))
+                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
                 {
-                    ReportCls.Report(new ReportStatus { TextStatus = resx.Message });
+                    ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
-                else { throw new MediafireException(resx.Message, 1001); }
+                else { throw new MediafireException(ex.Message, 1001); }
                 return null;
             }
         }

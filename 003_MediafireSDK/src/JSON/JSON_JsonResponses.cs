@@ -345,8 +345,8 @@ namespace MediafireSDK.JSON
         {
             get
             {
-                int IsExists = ResultsList.Where(fld => fld.name.ToLower().Equals(FileNameToCheck.ToLower())).Count();
-                return (IsExists > 0) ? true : false;
+                int matchCount = ResultsList.Where(fld => fld.name.ToLower().Equals(FileNameToCheck.ToLower())).Count();
+                return (matchCount > 0) ? true : false;
             }
         }
     }
@@ -372,8 +372,8 @@ namespace MediafireSDK.JSON
         {
             get
             {
-                int IsExists = ResultsList.Where(fld => fld.name.ToLower().Equals(FolderNameToCheck.ToLower())).Count();
-                return (IsExists > 0) ? true : false;
+                int matchCount = ResultsList.Where(fld => fld.name.ToLower().Equals(FolderNameToCheck.ToLower())).Count();
+                return (matchCount > 0) ? true : false;
             }
         }
     }
