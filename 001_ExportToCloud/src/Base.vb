@@ -76,8 +76,7 @@ Public Class SaruchCls
                 Using httpResponse = Await httpClient.SendAsync(httpRequest, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
                     Dim strResponse = Await httpResponse.Content.ReadAsStringAsync()
                     If httpResponse.StatusCode = HttpStatusCode.OK Then
-                        Dim JSON = JsonConvert.DeserializeObject(Of json.JSON_SaruchGetUploadUrl)(strResponse, JSONhandler)
-                        Return JSON
+                        Return JsonConvert.DeserializeObject(Of json.JSON_SaruchGetUploadUrl)(strResponse, JSONhandler)
                     Else
                         Dim jsError = JsonConvert.DeserializeObject(Of json.JSON_SaruchError)(strResponse, JSONhandler)
                         Throw ExceptionCls.CreateException(jsError._ErrorMessage, jsError._ErrorMessage)

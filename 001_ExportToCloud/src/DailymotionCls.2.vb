@@ -35,21 +35,21 @@ Public Class DailymotionCls
                 request_access_token.RequestUri = New Uri("https://api.dailymotion.com/oauth/token")
                 request_access_token.Content = content
 
-                Using authRequest = Await httpClient.SendAsync(request_access_token,
+                Using authResponse = Await httpClient.SendAsync(request_access_token,
                                                                  Net.Http.HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
 
-                    Dim responseBodyAsText As String = Await authRequest.Content.ReadAsStringAsync().ConfigureAwait(False)
+                    Dim responseBodyAsText As String = Await authResponse.Content.ReadAsStringAsync().ConfigureAwait(False)
                     ' The body is read before the status check so the service's error text is
                     ' there for the exception as well as for success.
                     Dim data As json.JSON_DailymotionGet_Token = JsonConvert.DeserializeObject(Of json.JSON_DailymotionGet_Token)(responseBodyAsText, Base.JSONhandler)
 
-                    If authRequest.StatusCode = HttpStatusCode.OK Then
+                    If authResponse.StatusCode = HttpStatusCode.OK Then
                         If data._error <> "invalid_request" Then
                             Return data
                         End If
                     End If
 
-                    Throw ExceptionCls.CreateException(data._ErrorMessage, authRequest.StatusCode)
+                    Throw ExceptionCls.CreateException(data._ErrorMessage, authResponse.StatusCode)
 
                 End Using
 
@@ -156,12 +156,12 @@ Public Class DailymotionCls
             client.DefaultRequestHeaders.UserAgent.ParseAdd("DailymotionSDK")
             client.DefaultRequestHeaders.ConnectionClose = True
 
-            Dim request_access_token As New HttpRequestMessage
-            request_access_token.Method = HttpMethod.Post
+            Dim request As New HttpRequestMessage
+            request.Method = HttpMethod.Post
             ' All values travel in the query string, and the request has no body.
-            request_access_token.RequestUri = New Uri("https://api.dailymotion.com/me/videos" & utilites.AsQueryString(Parameters))
+            request.RequestUri = New Uri("https://api.dailymotion.com/me/videos" & utilites.AsQueryString(Parameters))
 
-            Dim Response = Await client.SendAsync(request_access_token, Net.Http.HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
+            Dim Response = Await client.SendAsync(request, Net.Http.HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
             Dim responseBodyAsText = Await Response.Content.ReadAsStringAsync()
             Dim data = Newtonsoft.Json.JsonConvert.DeserializeObject(Of json.JSON_DailymotionCompleteUpload)(responseBodyAsText, Base.JSONhandler)
 

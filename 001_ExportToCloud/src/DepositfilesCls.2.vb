@@ -46,14 +46,11 @@ Public Class DepositfilesCls
             Dim uri = New Uri("https://depositfiles.com/api/upload/remote/add" & utilites.AsQueryString(query))
             Using resp = Await Client.GetAsync(uri).ConfigureAwait(False)
                 Dim content As String = Await resp.Content.ReadAsStringAsync()
-                Dim result As String
-
                 ' A 200 response returns the Boolean True without reading the body; any other
                 ' status returns the service's error message as a String, so callers must check
                 ' which type came back.
                 If resp.StatusCode = Net.HttpStatusCode.OK Then Return True
-                result = Newtonsoft.Json.JsonConvert.DeserializeObject(Of json.JSON_DepositfilesError)(content, Base.JSONhandler)._ErrorMessage
-                Return result
+                Return Newtonsoft.Json.JsonConvert.DeserializeObject(Of json.JSON_DepositfilesError)(content, Base.JSONhandler)._ErrorMessage
             End Using
         End Using
     End Function

@@ -36,9 +36,7 @@ Public Class DracoonCls
             Dim ResponseString As String = Await ResponseMessage.Content.ReadAsStringAsync
 
             If ResponseMessage.StatusCode = HttpStatusCode.OK Then
-                Dim Result As json.JSON_DracoonGetToken = JsonConvert.DeserializeObject(Of json.JSON_DracoonGetToken)(ResponseString, Base.JSONhandler)
-
-                Return Result
+                Return JsonConvert.DeserializeObject(Of json.JSON_DracoonGetToken)(ResponseString, Base.JSONhandler)
 
             Else
                 Dim ErrorResult As json.JSON_DracoonError = JsonConvert.DeserializeObject(Of json.JSON_DracoonError)(ResponseString, Base.JSONhandler)
@@ -77,9 +75,7 @@ Public Class DracoonCls
 
             If ResponseMessage.StatusCode = HttpStatusCode.OK Then
 
-                Dim Result As json.JSON_DracoonListRooms = JsonConvert.DeserializeObject(Of json.JSON_DracoonListRooms)(ResponseString, Base.JSONhandler)
-
-                Return Result
+                Return JsonConvert.DeserializeObject(Of json.JSON_DracoonListRooms)(ResponseString, Base.JSONhandler)
 
             Else
                 Dim ErrorResult As json.JSON_DracoonError = JsonConvert.DeserializeObject(Of json.JSON_DracoonError)(ResponseString, Base.JSONhandler)

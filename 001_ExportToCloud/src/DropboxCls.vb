@@ -20,24 +20,22 @@ Public Class DropboxCls
             request.Method = HttpMethod.Post
 
             If String.IsNullOrEmpty(fileName) Then fileName = Path.GetFileName(FileURL)
-            Dim MyCredential = New With {.url = FileURL, .path = "/" & fileName}
-            Dim content As New StringContent(JsonConvert.SerializeObject(MyCredential), System.Text.Encoding.UTF8, "application/json")
+            Dim body = New With {.url = FileURL, .path = "/" & fileName}
+            Dim content As New StringContent(JsonConvert.SerializeObject(body), System.Text.Encoding.UTF8, "application/json")
             request.Content = content
 
             ' The body is fully buffered before this returns, and the continuation may resume off
             ' the UI thread, so callers must marshal before touching controls.
             Using Response As HttpResponseMessage = Await httpClient.SendAsync(request, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
                 Dim responseString As String = Await Response.Content.ReadAsStringAsync
-                Dim result As String = responseString
 
                 If Response.IsSuccessStatusCode Then
                     Return True
                 Else
                     ' A failure body without "error_summary" is not the service's JSON error
                     ' shape, so it is passed back unparsed.
-                    If Not result.Contains("error_summary") Then Return result
-                    Dim ErrMsg As String = JsonConvert.DeserializeObject(Of json.JSON_DropboxERRORS)(result, Base.JSONhandler).ErrorMessage
-                    Return ErrMsg
+                    If Not responseString.Contains("error_summary") Then Return responseString
+                    Return JsonConvert.DeserializeObject(Of json.JSON_DropboxERRORS)(responseString, Base.JSONhandler).ErrorMessage
                 End If
             End Using
         End Using
@@ -48,25 +46,22 @@ Public Class DropboxCls
         Using httpClient As New Base.HttpClient
             httpClient.DefaultRequestHeaders.Authorization = New Headers.AuthenticationHeaderValue("Bearer", Token)
             httpClient.DefaultRequestHeaders.TryAddWithoutValidation("Content-Type", "application/json")
-            Dim ShareCredential = New With {.path = Path}
-            Dim content As HttpContent = New StringContent(JsonConvert.SerializeObject(ShareCredential), System.Text.Encoding.UTF8, "application/json")
+            Dim body = New With {.path = Path}
+            Dim content As HttpContent = New StringContent(JsonConvert.SerializeObject(body), System.Text.Encoding.UTF8, "application/json")
             Dim request As HttpRequestMessage = New HttpRequestMessage
             request.Method = HttpMethod.Post
             request.RequestUri = New Uri("https://api.dropboxapi.com/2/sharing/create_shared_link")
             request.Content = content
-            Dim Post As HttpRequestMessage = request
 
-            Using Response As HttpResponseMessage = Await httpClient.SendAsync(Post, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
+            Using Response As HttpResponseMessage = Await httpClient.SendAsync(request, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
                 Dim responseString As String = Await Response.Content.ReadAsStringAsync
-                Dim result As String = responseString
 
                 If Response.IsSuccessStatusCode Then
-                    Dim reader = JsonConvert.DeserializeObject(Of json.JSON_DropboxShare)(result)
+                    Dim reader = JsonConvert.DeserializeObject(Of json.JSON_DropboxShare)(responseString)
                     Return reader.url
                 Else
-                    If Not result.Contains("error_summary") Then Return result
-                    Dim ErrMsg As String = JsonConvert.DeserializeObject(Of json.JSON_DropboxERRORS)(result, Base.JSONhandler).ErrorMessage
-                    Return ErrMsg
+                    If Not responseString.Contains("error_summary") Then Return responseString
+                    Return JsonConvert.DeserializeObject(Of json.JSON_DropboxERRORS)(responseString, Base.JSONhandler).ErrorMessage
                 End If
             End Using
         End Using

@@ -12,8 +12,7 @@ Public Class ExceptionCls
     ''' </summary>
     Public Shared Function CreateException(errorMesage As String, errorCode As String) As ExportToCloudException
 
-        Dim ex As ExportToCloudException = New ExportToCloudException(errorMesage, errorCode)
-        Return ex
+        Return New ExportToCloudException(errorMesage, errorCode)
 
     End Function
 End Class

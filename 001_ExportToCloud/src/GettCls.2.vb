@@ -20,7 +20,7 @@ Partial Public Class GettCls
         ' renaming them changes the request body.
         Dim Args = New With {.email = username, .password = password, .apikey = client_id}
         Dim JSONArgs As String = JsonConvert.SerializeObject(Args)
-        Dim queryString = New StringContent(JSONArgs, System.Text.Encoding.UTF8, "application/json")
+        Dim content = New StringContent(JSONArgs, System.Text.Encoding.UTF8, "application/json")
 
         Using httpclient As New Base.HttpClient
             Dim response As HttpResponseMessage
@@ -28,8 +28,8 @@ Partial Public Class GettCls
 
             httpclient.DefaultRequestHeaders.Accept.Add(New MediaTypeWithQualityHeaderValue("application/json"))
 
-            Dim _response As New HttpRequestMessage With {.Content = queryString, .RequestUri = New Uri("https://api.ge.tt/1/users/login"), .Method = HttpMethod.Post}
-            response = Await httpclient.SendAsync(_response, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
+            Dim _request As New HttpRequestMessage With {.Content = content, .RequestUri = New Uri("https://api.ge.tt/1/users/login"), .Method = HttpMethod.Post}
+            response = Await httpclient.SendAsync(_request, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
 
             Using response
                 result = Await response.Content.ReadAsStringAsync
@@ -61,13 +61,13 @@ Partial Public Class GettCls
         ' The JSON key is inferred from the parameter name, giving {"filename": ...}. Renaming the
         ' parameter changes the key.
         Dim JSONArgs As String = JsonConvert.SerializeObject(New With {filename})
-        Dim queryString = New StringContent(JSONArgs, System.Text.Encoding.UTF8, "application/json")
+        Dim content = New StringContent(JSONArgs, System.Text.Encoding.UTF8, "application/json")
 
         Using httpclient As New Base.HttpClient
             Dim response As HttpResponseMessage
             Dim result As String
 
-            Dim _request As New HttpRequestMessage With {.Method = HttpMethod.Post, .Content = queryString}
+            Dim _request As New HttpRequestMessage With {.Method = HttpMethod.Post, .Content = content}
             ' The access token travels in the query string, not in a header.
             _request.RequestUri = New Uri($"https://api.ge.tt/1/files/{importShare}/create?accesstoken={accesstoken}")
 
@@ -77,8 +77,7 @@ Partial Public Class GettCls
 
                 ' Both 200 and 201 are accepted, because creating a file may report either status.
                 If response.StatusCode = HttpStatusCode.OK Or response.StatusCode = HttpStatusCode.Created Then
-                    Dim JSONObj = JsonConvert.DeserializeObject(Of json.JSON_GettGetUploadUrl)(result, Base.JSONhandler)
-                    Return JSONObj
+                    Return JsonConvert.DeserializeObject(Of json.JSON_GettGetUploadUrl)(result, Base.JSONhandler)
                 Else
                     Dim _error As json.JSON_GettError = JsonConvert.DeserializeObject(Of json.JSON_GettError)(result, Base.JSONhandler)
                     Throw ExceptionCls.CreateException(_error._ErrorMessage, response.StatusCode)

@@ -17,10 +17,9 @@ Public Class MixDropCls
         Values.Add("email", email_Str)
         Values.Add("key", key_Str)
         Values.Add("url", url)
-        Dim Cont = Values
 
         Using Client As New Base.HttpClient
-            Dim Uri As New Uri("https://api.mixdrop.co/remoteupload" & utilites.AsQueryString(Cont))
+            Dim Uri As New Uri("https://api.mixdrop.co/remoteupload" & utilites.AsQueryString(Values))
             Using Response As HttpResponseMessage = Await Client.GetAsync(Uri).ConfigureAwait(False)
                 JSON_Result = Await Response.Content.ReadAsStringAsync
                 JSON_Met = JsonConvert.DeserializeObject(Of json.JSON_MixDropRemoteUpload)(JSON_Result, JSONhandler)

@@ -206,8 +206,6 @@ Public Class ProvidersClient
     End Function
 
     Async Function StreamangoUpload(ByVal FileToUP As Object, ByVal TheUpType As Enums.SentFileType, Filename As String, Optional ReportCls As IProgress(Of ReportStatus) = Nothing, Optional token As Threading.CancellationToken = Nothing) As Task(Of json.JSON_UploadResult) Implements IProviders.StreamangoUpload
-         ' From this call onward, the Return line is indented one column further than in the
-         ' wrappers above. VB ignores this indentation, and it has no effect on behaviour.
          Return Await ZallelixSDK.StreamangoUpload(FileToUP, TheUpType, Filename, ReportCls, token)
     End Function
 

@@ -24,8 +24,7 @@ Partial Public Class PushBulletCls
             Dim resp As Http.HttpResponseMessage = Await client.SendAsync(req, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
             Dim re As String = Await resp.Content.ReadAsStringAsync
             If resp.StatusCode = HttpStatusCode.OK Then
-                Dim FileInfo As ExportToCloud.json.JSON_PushBulletGetUploaadUrl = JsonConvert.DeserializeObject(Of ExportToCloud.json.JSON_PushBulletGetUploaadUrl)(re, Base.JSONhandler)
-                Return FileInfo
+                Return JsonConvert.DeserializeObject(Of ExportToCloud.json.JSON_PushBulletGetUploaadUrl)(re, Base.JSONhandler)
 
             Else
                 Dim Err As String = Newtonsoft.Json.Linq.JObject.Parse(re).Item("error").Item("message").ToString

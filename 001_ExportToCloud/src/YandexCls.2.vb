@@ -24,8 +24,7 @@ Partial Public Class YandexCls
             Using response = Await client.GetAsync(req).ConfigureAwait(False)
                 Dim res As String = Await response.Content.ReadAsStringAsync()
                 If response.StatusCode = Net.HttpStatusCode.OK Then
-                    Dim uploadLink = JObject.Parse(res)("href").ToString()
-                    Return uploadLink
+                    Return JObject.Parse(res)("href").ToString()
                 Else
                     ' Error bodies must be JSON with a "description" field. Otherwise parsing
                     ' throws instead of the service error.
@@ -95,8 +94,7 @@ Partial Public Class YandexCls
             Using response = Await client.GetAsync(New Uri(resourceUrl)).ConfigureAwait(False)
                 Dim res As String = Await response.Content.ReadAsStringAsync()
                 If response.StatusCode = Net.HttpStatusCode.OK Then
-                    Dim url = JObject.Parse(res)("public_url").ToString()
-                    Return url
+                    Return JObject.Parse(res)("public_url").ToString()
                 Else
                     Return JObject.Parse(res)("description").ToString()
                 End If

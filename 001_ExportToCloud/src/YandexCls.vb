@@ -6,7 +6,6 @@ Public Class YandexCls
     ''' </summary>
     Public Shared Function Get_Token(ClientID As String) As String
         Dim query As Dictionary(Of String, String)
-        Dim tokenUrl As String
         Dim authUrl As String = "https://oauth.yandex.com/authorize"
         query = New Dictionary(Of String, String)
         query.Add("response_type", "token")
@@ -15,8 +14,7 @@ Public Class YandexCls
         query.Add("display", "popup")
         query.Add("force_confirm", "false")
         ' The whole address, including ClientID, is lowercased.
-        tokenUrl = (authUrl & utilites.AsQueryString(query)).ToLower()
-        Return tokenUrl
+        Return (authUrl & utilites.AsQueryString(query)).ToLower()
     End Function
 
 End Class

@@ -27,8 +27,7 @@ Partial Public Class ZohoCls
                 If response.IsSuccessStatusCode Then
                     ' The result is read by position, from the third "response" element. A
                     ' different layout throws.
-                    Dim link = JObject.Parse(res)("response")(2)("result")(0)("permaLink").ToString()
-                    Return link
+                    Return JObject.Parse(res)("response")(2)("result")(0)("permaLink").ToString()
                 Else
                     ' The error text is expected in the second "response" element.
                     Dim ms = JObject.Parse(res)("response")(1)("message").ToString()

@@ -5,14 +5,12 @@ Public Class ZohoCls
     ''' </summary>
     Public Shared Function Get_Token() As String
         Dim query As Dictionary(Of String, String)
-        Dim tokenUrl As String
         Dim authUrl As String = "https://accounts.zoho.com/apiauthtoken/create"
         query = New Dictionary(Of String, String)
         query.Add("SCOPE", "ZohoPC/docsapi")
         query.Add("DISPLAY_NAME", "ZohoDocsSDK")
         ' Both query values are fixed, so every call returns the same address.
-        tokenUrl = authUrl & utilites.AsQueryString(query)
-        Return tokenUrl
+        Return authUrl & utilites.AsQueryString(query)
     End Function
 
 End Class

@@ -22,8 +22,7 @@ Partial Public Class _GetDracoonLoginForm
             Dim itm As New ComboboxItem
             itm.Text = it.name
             itm.ID = CStr(it.id)
-            Dim NewItem = itm
-            CoB_Rooms.Items.Add(NewItem)
+            CoB_Rooms.Items.Add(itm)
 
         Next
         ' Index 0 is out of range on an empty list, so the first room is preselected only when one

@@ -16,7 +16,7 @@ Public Class utilites
         Dim separator = String.Empty
 
         For Each kvp In parameters.Where(Function(P) Not String.IsNullOrEmpty(P.Value))
-            stringBuilder.AppendFormat("{0}{1}={2}", separator, System.Net.WebUtility.UrlEncode(kvp.Key), System.Net.WebUtility.UrlEncode(kvp.Value.ToString()))
+            stringBuilder.AppendFormat("{0}{1}={2}", separator, System.Net.WebUtility.UrlEncode(kvp.Key), System.Net.WebUtility.UrlEncode(kvp.Value))
             ' The separator stays empty until the first kept pair, so the result never starts with
             ' "?&".
             separator = "&"
@@ -31,8 +31,7 @@ Public Class utilites
     Public Shared Function RandomStr10Chr(ByVal length As Integer) As String
         Dim random As New Random()
         ' Each character is drawn on its own from the 36 lowercase letters and digits.
-        Dim Ruslt = New String(Enumerable.Repeat("abcdefghijklmnopqrstuvwxyz0123456789", length).Select(Function(s) s(random.Next(s.Length))).ToArray())
-        Return Ruslt
+        Return New String(Enumerable.Repeat("abcdefghijklmnopqrstuvwxyz0123456789", length).Select(Function(s) s(random.Next(s.Length))).ToArray())
     End Function
 
     ''' <summary>
@@ -40,8 +39,7 @@ Public Class utilites
     ''' later changes to the array show through.
     ''' </summary>
     Public Shared Function BytesToStream(byteArray() As Byte) As Stream
-        Dim stream As Stream = New MemoryStream(byteArray)
-        Return stream
+        Return New MemoryStream(byteArray)
     End Function
 
     ''' <summary>
@@ -180,7 +178,7 @@ Public Class utilites
             End Sub
             ON_TAB.MenuItems.Add(mnu_Browser_2)
             ' The menu appears at the control's bottom edge, 16 pixels left of its right edge.
-            ON_TAB.Show(Contrl, New Point(Contrl.Width - CInt(16), Contrl.Height))
+            ON_TAB.Show(Contrl, New Point(Contrl.Width - 16, Contrl.Height))
         Catch ex As Exception
         End Try
     End Function
@@ -201,8 +199,7 @@ Public Class utilites
                              })
         End Function
         Using httpClient As New HttpClient(progressHandler)
-            Dim Result = Await httpClient.GetStreamAsync(FileUrl)
-            Return Result
+            Return Await httpClient.GetStreamAsync(FileUrl)
         End Using
     End Function
 End Class

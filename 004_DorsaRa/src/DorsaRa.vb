@@ -58,29 +58,29 @@ Public Class GetToken
 
         Dim CookieContainer As CookieContainer
 
-        Using Client As New HttpClientHandler
-            Client.UseCookies = True
+        Using Handler As New HttpClientHandler
+            Handler.UseCookies = True
             ' With redirects off, the body read below is the login response itself, not a page
             ' it points to.
-            Client.AllowAutoRedirect = False
-            Client.CookieContainer = New CookieContainer
+            Handler.AllowAutoRedirect = False
+            Handler.CookieContainer = New CookieContainer
             ' Kept in a local so the same container is returned in the session after the Using
             ' block ends.
-            CookieContainer = Client.CookieContainer
+            CookieContainer = Handler.CookieContainer
 
             Dim UHashRegexStr As String
             Dim UserInfoResponse As String
             Dim UHash As String
-            Dim PostDataStr As Dictionary(Of String, String)
+            Dim PostData As Dictionary(Of String, String)
 
-            PostDataStr = New Dictionary(Of String, String)
-            PostDataStr.Add("xhr", "xhr")
-            PostDataStr.Add("email", Email)
-            PostDataStr.Add("password", Password)
+            PostData = New Dictionary(Of String, String)
+            PostData.Add("xhr", "xhr")
+            PostData.Add("email", Email)
+            PostData.Add("password", Password)
 
-            Dim PostDataEncoded = New FormUrlEncodedContent(PostDataStr)
+            Dim PostDataEncoded = New FormUrlEncodedContent(PostData)
 
-            Using HttpClienRequest = New HttpClient(Client)
+            Using HttpClienRequest = New HttpClient(Handler)
                 Dim Response = HttpClienRequest.PostAsync(SiteBase & "/php/login.php", PostDataEncoded).Result
                 UserInfoResponse = Await Response.Content.ReadAsStringAsync
             End Using
