@@ -426,9 +426,9 @@ namespace WinControls.ListView
             var it = GetItemAt(e.X, e.Y);
             var n = it?.Tag as TreeListNode;
             if (n == null || n.Nodes.Count == 0 || e.Button != MouseButtons.Left) return;
-            var text = it.GetBounds(ItemBoundsPortion.Label);
-            int glyphEnd = text.X + TextRenderer.MeasureText(Prefix(n), Font).Width;
-            if (e.X >= text.X - 2 && e.X <= glyphEnd) { n.Toggle(); UpdateItems(); }
+            var label = it.GetBounds(ItemBoundsPortion.Label);
+            int glyphEnd = label.X + TextRenderer.MeasureText(Prefix(n), Font).Width;
+            if (e.X >= label.X - 2 && e.X <= glyphEnd) { n.Toggle(); UpdateItems(); }
         }
 
         protected override void OnKeyDown(KeyEventArgs e)

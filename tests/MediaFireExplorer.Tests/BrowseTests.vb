@@ -11,7 +11,7 @@ Public Class BrowseTests
     <Fact>
     Public Sub SignInShowsTheAccountRootAndQuota()
         Dim acc = NewAccount()
-        Dim docs = acc.AddFolder("Docs")
+        acc.AddFolder("Docs")
         acc.AddFile("a.txt", New Byte() {1, 2, 3})
         Dim form = Open()
         SignIn(form, acc.Email, acc.Password)

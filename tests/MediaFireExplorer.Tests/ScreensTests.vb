@@ -143,7 +143,7 @@ Public Class ScreensTests
 
     <Fact>
     Public Sub ActivityLogListsSortsAndFiltersTheEntries()
-        Dim unused = Open()
+        Dim form = Open()
         Using db As New LiteDatabase(Application.StartupPath & "\Settings\Log.db")
             db.DropCollection("Logs")
         End Using
@@ -161,7 +161,7 @@ Public Class ScreensTests
                                   filtered = Rows(d.DataGridView1, 2)
                                   d.Close()
                               End Sub)
-        unused.TSB_Log.PerformClick() : Done()
+        form.TSB_Log.PerformClick() : Done()
         Assert.Equal({"b.txt", "a.txt", "c.txt"}, listed)
         Assert.Equal({"c.txt", "b.txt", "a.txt"}, sorted)
         Assert.Equal({"b.txt", "c.txt"}, filtered)
@@ -190,7 +190,7 @@ Public Class ScreensTests
                                End Sub)
         form.TSB_Opations.PerformClick() : Done()
         ' The login linked the MediaFire account and kept the key in the logins store.
-        Assert.Equal(acc.Email, um.HostLogins(1014).Email)
+        Assert.Equal(acc.Email, um.HostLogins(DorsaRa.UPMutilities.FileShareServiceEnum.mediafire).Email)
         Assert.Equal(um.ApiKey, ReadOnlySettings.CLoginAPI.Select.Single.UploadMagnet(CloudsLoginAPI.Enums.SingleWith.Selected, "Selected").ApiKey)
         ' Drag-and-drop upload takes the tree's drag away; the results limit pages the next listing.
         Assert.False(form.TreeListView1.AllowDefaultDragDrop)

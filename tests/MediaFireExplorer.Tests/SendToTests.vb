@@ -107,7 +107,7 @@ Public Class SendToTests
     Public Sub UploadUrlGoesThroughUploadMagnetWithItsApiKeyIntoTheAccount()
         Dim um = Stand.Get(Of UploadMagnetService)().AddUser($"m{Guid.NewGuid():N}@example.com", "pw")
         ' The mediafire host login that Preferences -> RemoteUpload links: the signed-in account.
-        um.HostLogins(1014) = New UploadMagnetService.HostLogin With {.Email = Acc.Email, .Password = Acc.Password, .Upload = True, .Default = True}
+        um.HostLogins(DorsaRa.UPMutilities.FileShareServiceEnum.mediafire) = New UploadMagnetService.HostLogin With {.Email = Acc.Email, .Password = Acc.Password, .Upload = True, .Default = True}
         ' Only this key is selected: one an earlier test kept would be read in its place.
         Logins(Sub(db)
                    db.GetCollection(Of CloudsLoginAPI.Model.UploadMagnet)("UploadMagnet").DeleteAll()

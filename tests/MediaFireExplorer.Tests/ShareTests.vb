@@ -167,7 +167,7 @@ Public Class ShareTests
                     more = dlg.DataGridView1.Rows.Count
                     url = CStr(dlg.DataGridView1.Rows(0).Cells("Col_Url").Value)
                     GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
-                        Invoke(dlg.DataGridView1, {New DataGridViewCellEventArgs(4, 0)})
+                        Invoke(dlg.DataGridView1, {New DataGridViewCellEventArgs(dlg.Col_UnPublic.Index, 0)})
                     PumpUntil(Function() dlg.DataGridView1.Rows.Count = 1000)
                     after = dlg.DataGridView1.Rows.Count
                     dlg.VistaTreeView1.SelectedNode = dlg.VistaTreeView1.Nodes(0).Nodes(0)
