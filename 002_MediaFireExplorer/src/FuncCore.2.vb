@@ -5,8 +5,6 @@ Partial Public Class FuncCore
 
     Public Async Function GetTinyUrl(ByVal Url As String) As Task(Of String)
 
-        Dim TRes As String
-
         Dim wReq As HttpWebRequest
 
         ' The whole link is encoded so its own query and ampersands stay inside the url parameter.
@@ -20,9 +18,7 @@ Partial Public Class FuncCore
             Using rS = New System.IO.StreamReader(wResp.GetResponseStream)
 
                 ' The response body is returned unchanged, without trimming.
-                TRes = Await rS.ReadToEndAsync
-
-                Return TRes
+                Return Await rS.ReadToEndAsync
 
             End Using
 

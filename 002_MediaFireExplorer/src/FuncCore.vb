@@ -10,9 +10,7 @@ Public Class FuncCore
     ''' return type, so callers receive it typed as Object.
     ''' </summary>
     Public Shared Function fontNames()
-        Dim installedFonts As IList(Of String) =
-                FontFamily.Families.[Select](Function(f) f.Name).ToList()
-        Return installedFonts.ToArray()
+        Return FontFamily.Families.Select(Function(f) f.Name).ToArray()
     End Function
 
     ''' <summary>
@@ -26,8 +24,7 @@ Public Class FuncCore
             ' The URL goes into the query string after Uri.EscapeUriString.
             Using request As New HttpRequestMessage(HttpMethod.Get, If(Environment.GetEnvironmentVariable("TINYURL_BASE"), "http://tinyurl.com") & "/api-create.php?url=" & Uri.EscapeUriString(TheUrl))
                 Using response = Await client.SendAsync(request, HttpCompletionOption.ResponseContentRead, token)
-                    Dim content = Await response.Content.ReadAsStringAsync()
-                    Return content
+                    Return Await response.Content.ReadAsStringAsync()
                 End Using
             End Using
         End Using

@@ -152,7 +152,6 @@ Partial Public Class MainForm
                 For Each p As CustomsItemNode In DestinationNode
 
 
-                    Dim Parent As TreeListNode = p.Parent
                     p.Nodes.Clear()
                     If p IsNot Nothing Then
                         Await Me.Get_FoldersFiles(p, 200, 1)
@@ -171,7 +170,6 @@ Partial Public Class MainForm
                 For Each p As CustomsItemNode In DestinationNode
 
 
-                    Dim Parent As TreeListNode = p.Parent
                     p.Nodes.Clear()
 
                     If p IsNot Nothing Then
@@ -436,7 +434,7 @@ Partial Public Class MainForm
         End Using
     End Function
     Private Sub TreeListView1_ItemDrop(sender As Object, e As TreeListViewItemDropEventArgs) Handles TreeListView1.ItemDrop
-        Dim xelD = (From fle In e.Item.Cast(Of CustomsItemNode) Select fle).ToList
+        Dim xelD = e.Item.Cast(Of CustomsItemNode).ToList
         Dim _CIN As CustomsItemNode = e.TargetNode
         ' A drop onto a file is ignored. Only folders accept dropped items.
         If _CIN._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Exit Sub

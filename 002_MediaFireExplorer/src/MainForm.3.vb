@@ -348,7 +348,7 @@ Partial Public Class MainForm
     ''' The checked rows of the tree as nodes.
     ''' </summary>
     Friend Function GetCheckedNodes() As List(Of CustomsItemNode)
-        Return TreeListView1.CheckedItems.Cast(Of Object)().Select(Function(nod) CType(nod, CustomsItemNode)).ToList()
+        Return TreeListView1.CheckedItems.Cast(Of CustomsItemNode)().ToList()
     End Function
 
     ''' <summary>
@@ -373,7 +373,7 @@ Partial Public Class MainForm
 
 
     Private Sub ShareAllCheckedItemsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShareAllCheckedItemsToolStripMenuItem.Click
-        Dim _List As List(Of CustomsItemNode) = TreeListView1.CheckedItems.Cast(Of Object)().Select(Function(nod) CType(nod, CustomsItemNode)).ToList()
+        Dim _List As List(Of CustomsItemNode) = TreeListView1.CheckedItems.Cast(Of CustomsItemNode)().ToList()
         If _List.Count > 0 Then
 
             ProgressIndicator1.Start()
@@ -522,16 +522,14 @@ Partial Public Class MainForm
     ''' </summary>
     Public ReadOnly Property ExpClnt As ExportToCloud.EClient
         Get
-            Dim _Client As ExportToCloud.IClient
             Dim _Proxy As ExportToCloud.ProxyConfig = New ExportToCloud.ProxyConfig With {
                 .ProxyIP = ReadOnlySettings.opt.ProxyIP,
                 .ProxyPort = ReadOnlySettings.opt.ProxyPort,
                 .ProxyUsername = ReadOnlySettings.opt.ProxyUsername,
                 .ProxyPassword = ReadOnlySettings.opt.ProxyPassword,
                 .SetProxy = ReadOnlySettings.opt.SetProxy}
-            _Client = New ExportToCloud.EClient(Application.StartupPath & "\Settings\CLogins.db", _Proxy,
-                                                TimeSpan.FromMinutes(ReadOnlySettings.opt.DownloadingUploadingTimeout), False)
-            Return CType(_Client, ExportToCloud.EClient)
+            Return New ExportToCloud.EClient(Application.StartupPath & "\Settings\CLogins.db", _Proxy,
+                                             TimeSpan.FromMinutes(ReadOnlySettings.opt.DownloadingUploadingTimeout), False)
         End Get
     End Property
 
@@ -660,7 +658,7 @@ Partial Public Class MainForm
             If Not (.ShowDialog <> DialogResult.OK OrElse String.IsNullOrEmpty(.FileName)) Then
 #Disable Warning BC42016
 
-                Dim testing = TreeListView1.CheckedItems.Cast(Of Object)().Select(Function(cmn) CType(cmn, CustomsItemNode))
+                Dim testing = TreeListView1.CheckedItems.Cast(Of CustomsItemNode)()
 #Enable Warning BC42016
                 ' One row is written per checked item, with no header. The columns are path, link,
                 ' direct link, one-time link, share link, size, ID, created date and hash.
@@ -690,7 +688,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub TxtToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles TxtToolStripMenuItem1.Click
-        Dim delimiter As String = ","
         Dim FDSC As New SaveFileDialog
         With FDSC
             .Title = "Save Text File"

@@ -201,12 +201,12 @@ Partial Public Class MainForm
                 ' Privacy changes one item per request. An exception ends the loop, and the items
                 ' already processed stay public.
                 For Each folderId In folderIds
-                    Dim folderResult = Await mdfr.Share.ChangeFolderPrivacy(folderId, PrivacyEnum.public)
+                    Await mdfr.Share.ChangeFolderPrivacy(folderId, PrivacyEnum.public)
                 Next
             End If
             If fileIds.Count > 0 Then
                 For Each fileId In fileIds
-                    Dim fileResult = Await mdfr.Share.ChangeFilePrivacy(fileId, PrivacyEnum.public)
+                    Await mdfr.Share.ChangeFilePrivacy(fileId, PrivacyEnum.public)
                 Next
             End If
             L_status.Text = String.Format("<{0}> Items Shared", folderIds.Count + fileIds.Count)
@@ -228,12 +228,12 @@ Partial Public Class MainForm
                 ' Same per-item loop as sharing. An exception leaves earlier items already
                 ' private.
                 For Each folderId In folderIds
-                    Dim folderResult = Await mdfr.Share.ChangeFolderPrivacy(folderId, PrivacyEnum.private)
+                    Await mdfr.Share.ChangeFolderPrivacy(folderId, PrivacyEnum.private)
                 Next
             End If
             If fileIds.Count > 0 Then
                 For Each fileId In fileIds
-                    Dim fileResult = Await mdfr.Share.ChangeFilePrivacy(fileId, PrivacyEnum.private)
+                    Await mdfr.Share.ChangeFilePrivacy(fileId, PrivacyEnum.private)
                 Next
             End If
             L_status.Text = String.Format("<{0}> Items UnShared", folderIds.Count + fileIds.Count)

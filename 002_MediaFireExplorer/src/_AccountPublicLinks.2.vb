@@ -85,13 +85,12 @@ Partial Public Class _AccountPublicLinks
     End Sub
 
     Private Async Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
-        Dim p As New JSON.JSON_MoveFolder
         Dim row As DataGridViewShareRowEX = DataGridView1.Rows(e.RowIndex)
         ' Only clicks in the Col_UnPublic column change privacy.
         If e.ColumnIndex = DataGridView1.Columns("Col_UnPublic").Index Then
             ProgressIndicator1.Start()
             Try
-                p = Await MainForm.mdfr.Share.ChangeFilePrivacy(row._ID, MediafireSDK.utilitiez.PrivacyEnum.PRIVATE)
+                Await MainForm.mdfr.Share.ChangeFilePrivacy(row._ID, MediafireSDK.utilitiez.PrivacyEnum.PRIVATE)
                 ProgressIndicator1.Stop()
                 ' The row is removed only after the server call returns. If it throws
                 ' MediafireException, the row stays and the message is shown.

@@ -38,7 +38,6 @@ Public Class _AccountPublicLinks
         oSFD.Filter = "Text File (.txt) | *.txt"
         oSFD.Title = "Save Text File"
         oSFD.AddExtension = True
-        Dim delimiter As String = ","
         If oSFD.ShowDialog = DialogResult.OK Then
             If Not String.IsNullOrEmpty(oSFD.FileName) Then
                 Using sw As New System.IO.StreamWriter(oSFD.FileName)

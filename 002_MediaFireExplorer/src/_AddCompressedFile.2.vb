@@ -21,8 +21,7 @@ Partial Public Class _AddCompressedFile
             extr = New SevenZip.SevenZipExtractor(var_Dialog.FileName)
 
 
-            ' Identity projection: every archive entry is passed unchanged to the tree builder.
-            Dim nodeList = extr.ArchiveFileData.[Select](Function(n) n)
+            Dim nodeList = extr.ArchiveFileData
 
             Dim rootNode As New CustomsZipNode
             rootNode.Text = "Home"
@@ -33,13 +32,12 @@ Partial Public Class _AddCompressedFile
             rootNode._FileOrFolder = CustomsZipNode.TyPeEnum.Root
             rootNode._MNode = Nothing
 
-            Dim rootNodeBase = rootNode
-            TreeListView1.Nodes.Add(rootNodeBase)
-            rootNodeBase.ImageIndex = 0
+            TreeListView1.Nodes.Add(rootNode)
+            rootNode.ImageIndex = 0
 
-            Me.BuildTreeviewNodesRecursive(nodeList, rootNodeBase, 0)
+            Me.BuildTreeviewNodesRecursive(nodeList, rootNode, 0)
             ' Expanding after the build shows the root's children at once.
-            rootNodeBase.Expand()
+            rootNode.Expand()
 
         End If
 
@@ -66,7 +64,7 @@ Partial Public Class _AddCompressedFile
                     extr = New SevenZip.SevenZipExtractor(TestPath)
 
 
-                    Dim nodeList = extr.ArchiveFileData.[Select](Function(n) n)
+                    Dim nodeList = extr.ArchiveFileData
 
                     Dim rootNode As New CustomsZipNode
                     rootNode.Text = "Home"
@@ -77,12 +75,11 @@ Partial Public Class _AddCompressedFile
                     rootNode._FileOrFolder = CustomsZipNode.TyPeEnum.Root
                     rootNode._MNode = Nothing
 
-                    Dim rootNodeBase = rootNode
-                    TreeListView1.Nodes.Add(rootNodeBase)
-                    rootNodeBase.ImageIndex = 0
+                    TreeListView1.Nodes.Add(rootNode)
+                    rootNode.ImageIndex = 0
 
-                    Me.BuildTreeviewNodesRecursive(nodeList, rootNodeBase, 0)
-                    rootNodeBase.Expand()
+                    Me.BuildTreeviewNodesRecursive(nodeList, rootNode, 0)
+                    rootNode.Expand()
 
                 Catch ex As Exception
                     MainForm.ThrowError(ex.Message)

@@ -21,7 +21,7 @@ Partial Public Class _AddCompressedFile
                 ' next dropped file.
                 Try
                     extr = New SevenZipExtractor(ArchivePath)
-                    Dim Mass = From MN In extr.ArchiveFileData Select MN
+                    Dim Mass = extr.ArchiveFileData
                     Dim NHome As New CustomsZipNode
                     NHome.Text = "Home"
                     NHome._Name = "Home"
@@ -30,11 +30,10 @@ Partial Public Class _AddCompressedFile
                     NHome._Size_Str = "0"
                     NHome._FileOrFolder = CustomsZipNode.TyPeEnum.Root
                     NHome._MNode = Nothing
-                    Dim ROOT As CustomsZipNode = NHome
-                    TreeListView1.Nodes.Add(ROOT)
-                    ROOT.ImageIndex = 0
-                    BuildTreeviewNodesRecursive(Mass, ROOT, 0)
-                    ROOT.Expand()
+                    TreeListView1.Nodes.Add(NHome)
+                    NHome.ImageIndex = 0
+                    BuildTreeviewNodesRecursive(Mass, NHome, 0)
+                    NHome.Expand()
                 Catch ex As Exception
                     My.Forms.MainForm.ThrowError(ex.Message)
                 End Try

@@ -45,11 +45,9 @@ Public Class _Folders
                 .ImageIndex = 1
             }
 
-            Dim NewNode = d_node
+            parent.Nodes.Add(d_node)
 
-            parent.Nodes.Add(NewNode)
-
-            CopyChildren(NewNode, child)
+            CopyChildren(d_node, child)
         Next
     End Sub
 

@@ -20,12 +20,11 @@ Partial Public Class _Move
         bass.Text = "Home"
         ' Tag holds the folder ID that Get_Folders lists. The root uses GrandRoot's ID.
         bass.Tag = MainForm.GrandRoot._ID
-        Dim first = bass
-        Me.VistaTreeView1.Nodes.Add(first)
+        Me.VistaTreeView1.Nodes.Add(bass)
         ProgressIndicator1.Visible = True
         ProgressIndicator1.Start()
         ' False loads only the direct children. Deeper levels load when a node is selected.
-        Await Me.Get_Folders(first, False)
+        Await Me.Get_Folders(bass, False)
         ProgressIndicator1.Stop()
         ProgressIndicator1.Visible = False
 

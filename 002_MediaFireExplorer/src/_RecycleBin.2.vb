@@ -84,7 +84,7 @@ Public Class _RecycleBin
                     ' holds the item ID.
                     If j Then Row.Cells("Col_ID").Value = utilitiez.StatusJSONEnum.success
                 ElseIf Row.Cells("Col_Type").Value = "Folder" Then
-                    Dim j As JSON_MoveFolder = Await MainForm.mdfr.Data.Folder(Row.Cells("Col_ID").Value).Delete()
+                    Await MainForm.mdfr.Data.Folder(Row.Cells("Col_ID").Value).Delete()
                     Row.Cells("Col_ID").Value = utilitiez.StatusJSONEnum.success
                 End If
             Catch ex As MediafireSDK.MediafireException

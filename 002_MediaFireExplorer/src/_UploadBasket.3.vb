@@ -36,7 +36,6 @@ Public Class _UploadBasket
     Private Async Sub _UploadBasket_DragDrop(ByVal sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop, FlowLayoutPanel1.DragDrop
 
         Dim files() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
-        Dim itmRemove As Integer = -1
         For Each TheUp As String In files
             ' Folders and missing paths are skipped.
             If IO.File.Exists(TheUp) Then
@@ -48,7 +47,7 @@ Public Class _UploadBasket
                 Dim report = New Progress(Of MediafireSDK.ReportStatus)(
                     Sub(ReportClass As MediafireSDK.ReportStatus)
                         UpItm.L_size.Text = String.Format("{0}/{1}", ISisFunctions.Bytes_To_KbMbGb.SetBytes(ReportClass.BytesTransferred), ISisFunctions.Bytes_To_KbMbGb.SetBytes(ReportClass.TotalBytes))
-                        UpItm.ProgressBar1.Value = CInt(ReportClass.ProgressPercentage)
+                        UpItm.ProgressBar1.Value = ReportClass.ProgressPercentage
                         If ReportClass.Finished Then
                             ' The Progress was created on the UI thread, so this callback runs
                             ' there and may dispose the row; a finished upload's row leaves the
@@ -105,7 +104,7 @@ Public Class _UploadBasket
                     Dim report = New Progress(Of MediafireSDK.ReportStatus)(
                         Sub(ReportClass As MediafireSDK.ReportStatus)
                             UpItm.L_size.Text = String.Format("{0}/{1}", ISisFunctions.Bytes_To_KbMbGb.SetBytes(ReportClass.BytesTransferred), ISisFunctions.Bytes_To_KbMbGb.SetBytes(ReportClass.TotalBytes))
-                            UpItm.ProgressBar1.Value = CInt(ReportClass.ProgressPercentage)
+                            UpItm.ProgressBar1.Value = ReportClass.ProgressPercentage
                             If ReportClass.Finished Then
                                 UpItm.Dispose()
                             End If
