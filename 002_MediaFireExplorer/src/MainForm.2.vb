@@ -226,9 +226,9 @@ Partial Public Class MainForm
             .ImageIndex = 0
             ._DownloadsCount = itm.downloads
             ._ViewsCount = itm.views
-            ' A privacy value of 0 marks the item as shared. Any other value is treated as
+            ' A privacy of public marks the item as shared. Any other value is treated as
             ' private.
-            ._Shared = If(itm.privacy = 0, True, False)
+            ._Shared = itm.privacy = Utilitiez.PrivacyEnum.public
             ._SharesDirectLink = itm.links.normal_download
             ._link = itm.links.view
             ._Type = itm.filetype
@@ -263,7 +263,7 @@ Partial Public Class MainForm
             ._Privacy = itm.privacy
             ._FileOrFolder = CustomsItemNode.TyPeEnum.Directory
             .ImageIndex = 1
-            ._Shared = If(itm.privacy = 0, True, False)
+            ._Shared = itm.privacy = Utilitiez.PrivacyEnum.public
         End With
         fK.ForeColor = If(fK._Shared = True, Color.FromArgb(0, 97, 213), Color.Black)
         fK.SubItems.Add(fK._Size_Str)

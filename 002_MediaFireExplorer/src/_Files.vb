@@ -4,7 +4,7 @@ Imports MediafireSDK.Utilitiez
 
 Public Class _Files
     Public Property TheSelectedID As String
-    Public Property ToGet As FilesFilterEnum = 0
+    Public Property ToGet As FilesFilterEnum = FilesFilterEnum.all
     Private Sub _Files_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         TSCBox_Types.Items.AddRange(
            (From x As FilesFilterEnum In [Enum].GetValues(GetType(FilesFilterEnum))

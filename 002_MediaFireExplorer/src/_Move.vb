@@ -17,7 +17,7 @@ Public Class _Move
         Dim node As VistaTreeView.VistaNode = VistaTreeView1.GetNodeAt(e.Location)
         ' Double-clicking empty space gives no node.
         If node Is Nothing Then Exit Sub
-        Await Get_Folders(node, 0)
+        Await Get_Folders(node, False)
         node.Expand()
     End Sub
 End Class
