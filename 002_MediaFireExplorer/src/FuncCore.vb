@@ -62,12 +62,12 @@ Public Class FuncCore
                         }
                 AddHandler IESearchContextmenu.Click, Sub() Process.Start("iexplore", AddressUrl)
                 .MenuItems.Add(IESearchContextmenu)
-                Dim Surfafraxcontextmenu As New MenuItem With {
+                Dim DefaultBrowserContextmenu As New MenuItem With {
                         .Text = "Default Browser"
                         }
                 ' Passing only the URL lets the shell open it with the default handler.
-                AddHandler Surfafraxcontextmenu.Click, Sub() Process.Start(AddressUrl)
-                .MenuItems.Add(Surfafraxcontextmenu)
+                AddHandler DefaultBrowserContextmenu.Click, Sub() Process.Start(AddressUrl)
+                .MenuItems.Add(DefaultBrowserContextmenu)
                 Dim OtherContextMenu As New MenuItem With {
                         .Text = "Others"
                         }

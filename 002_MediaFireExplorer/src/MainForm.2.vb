@@ -131,15 +131,15 @@ Partial Public Class MainForm
         Await RefreshAfterTaskFire(_Node)
     End Sub
     ''' <summary>
-    ''' Clears the node's children before reloading. With LopBool False the node is left
-    ''' empty.
+    ''' Clears the node's children, then lists the node again when Reload is True. With Reload
+    ''' False the node is left empty.
     ''' </summary>
-    Public Async Function RefreshAfterTaskFire(ByVal DestinationNode As CustomsItemNode, Optional ByVal LopBool As Boolean = True) As Task
+    Public Async Function RefreshAfterTaskFire(ByVal DestinationNode As CustomsItemNode, Optional ByVal Reload As Boolean = True) As Task
 
         DestinationNode.Nodes.Clear()
         ' Reloads only the first page, up to 200 items. Items beyond that are not shown again
         ' until more pages are requested.
-        If LopBool Then Await Me.Get_FoldersFiles(DestinationNode, 200, 1)
+        If Reload Then Await Me.Get_FoldersFiles(DestinationNode, 200, 1)
     End Function
     ''' <summary>
     ''' CopyTo and MoveTo both iterate DestinationNode, so it must not be Nothing for those tasks.
@@ -251,8 +251,8 @@ Partial Public Class MainForm
     ''' layout after the date column.
     ''' </summary>
     Public Function MaKeSingleFolderNode(ByVal itm As JSON_FolderMetadata) As CustomsItemNode
-        Dim fK As New CustomsItemNode
-        With fK
+        Dim fld_nod As New CustomsItemNode
+        With fld_nod
             .Text = itm.name
             ._Name = itm.name
             ._Size_Str = ConvSize(itm.total_size)
@@ -265,12 +265,12 @@ Partial Public Class MainForm
             .ImageIndex = 1
             ._Shared = itm.privacy = Utilitiez.PrivacyEnum.public
         End With
-        fK.ForeColor = If(fK._Shared = True, Color.FromArgb(0, 97, 213), Color.Black)
-        fK.SubItems.Add(fK._Size_Str)
-        fK.SubItems.Add(fK._CreatedDate)
-        fK.SubItems.Add(fK._SubFoldersCount)
-        fK.SubItems.Add(fK._SubFilesCount)
-        Return fK
+        fld_nod.ForeColor = If(fld_nod._Shared = True, Color.FromArgb(0, 97, 213), Color.Black)
+        fld_nod.SubItems.Add(fld_nod._Size_Str)
+        fld_nod.SubItems.Add(fld_nod._CreatedDate)
+        fld_nod.SubItems.Add(fld_nod._SubFoldersCount)
+        fld_nod.SubItems.Add(fld_nod._SubFilesCount)
+        Return fld_nod
     End Function
 ' Builds a node from a mixed folder/file entry (JSON_FileFolderMetadata), a type no SDK file holds; nothing calls it.
 #If False Then
@@ -434,41 +434,41 @@ Partial Public Class MainForm
         End Using
     End Function
     Private Sub TreeListView1_ItemDrop(sender As Object, e As TreeListViewItemDropEventArgs) Handles TreeListView1.ItemDrop
-        Dim xelD = e.Item.Cast(Of CustomsItemNode).ToList
-        Dim _CIN As CustomsItemNode = e.TargetNode
+        Dim droppedNodes = e.Item.Cast(Of CustomsItemNode).ToList
+        Dim targetNode As CustomsItemNode = e.TargetNode
         ' A drop onto a file is ignored. Only folders accept dropped items.
-        If _CIN._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Exit Sub
+        If targetNode._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Exit Sub
         ' A new menu is built on every drop and shown at the drop position, offering Copy or Move.
-        Dim coOno As New ColoredContextMenuStrip With {.ShowImageMargin = False, _
-                                                       .ThinklessColor = Color.FromArgb(21, 205, 114), _
-                                                       .TrackingColor = Color.FromArgb(99, 221, 161)}
-        Dim cO As New ToolStripMenuItem With {.Text = "Copy", _
-                                            .BackColor = Color.FromArgb(248, 250, 254), _
-                                            .ForeColor = Color.FromArgb(80, 142, 245)}
-        Dim mV As New ToolStripMenuItem With {.Text = "Move", _
-                                            .BackColor = Color.FromArgb(248, 250, 254), _
-                                            .ForeColor = Color.FromArgb(80, 142, 245)}
-        AddHandler cO.Click, Async Sub(cXc As Object, sasA As EventArgs)
-                                 Try
-                                     For Each n In xelD
-                                         If n._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Await mdfr.Data.File(n._ID).Copy(_CIN._ID) Else Await mdfr.Data.Folder(n._ID).Copy(_CIN._ID)
-                                         L_status.Text = String.Format("<{0}> Copied to: <{1}>", n.Text, _CIN.Text)
-                                         FuncCore.Logging(LoggingTable.LoggingEnum.Copy, L_status.Text)
-                                     Next
-                                     Await RefreshAfterTaskFire(_CIN)
-                                 Catch ex As MediafireException
-                                     ThrowError(ex.Message)
-                                 End Try
-                             End Sub
-        AddHandler mV.Click, Async Sub(cXc As Object, sa As EventArgs)
-                                 ' Each item is confirmed and moved on its own; a refusal or an error stops the rest.
-                                 For Each n In xelD
-                                     If Not Await TreeListView1_BeforeNodeDrop(n, _CIN) Then Exit For
-                                 Next
-                             End Sub
-        coOno.Items.Add(cO)
-        coOno.Items.Add(mV)
-        coOno.Show(Me.TreeListView1, e.MousePosition)
+        Dim dropMenu As New ColoredContextMenuStrip With {.ShowImageMargin = False, _
+                                                          .ThinklessColor = Color.FromArgb(21, 205, 114), _
+                                                          .TrackingColor = Color.FromArgb(99, 221, 161)}
+        Dim copyItem As New ToolStripMenuItem With {.Text = "Copy", _
+                                                  .BackColor = Color.FromArgb(248, 250, 254), _
+                                                  .ForeColor = Color.FromArgb(80, 142, 245)}
+        Dim moveItem As New ToolStripMenuItem With {.Text = "Move", _
+                                                  .BackColor = Color.FromArgb(248, 250, 254), _
+                                                  .ForeColor = Color.FromArgb(80, 142, 245)}
+        AddHandler copyItem.Click, Async Sub()
+                                       Try
+                                           For Each n In droppedNodes
+                                               If n._FileOrFolder = CustomsItemNode.TyPeEnum.File Then Await mdfr.Data.File(n._ID).Copy(targetNode._ID) Else Await mdfr.Data.Folder(n._ID).Copy(targetNode._ID)
+                                               L_status.Text = String.Format("<{0}> Copied to: <{1}>", n.Text, targetNode.Text)
+                                               FuncCore.Logging(LoggingTable.LoggingEnum.Copy, L_status.Text)
+                                           Next
+                                           Await RefreshAfterTaskFire(targetNode)
+                                       Catch ex As MediafireException
+                                           ThrowError(ex.Message)
+                                       End Try
+                                   End Sub
+        AddHandler moveItem.Click, Async Sub()
+                                       ' Each item is confirmed and moved on its own; a refusal or an error stops the rest.
+                                       For Each n In droppedNodes
+                                           If Not Await TreeListView1_BeforeNodeDrop(n, targetNode) Then Exit For
+                                       Next
+                                   End Sub
+        dropMenu.Items.Add(copyItem)
+        dropMenu.Items.Add(moveItem)
+        dropMenu.Show(Me.TreeListView1, e.MousePosition)
 
     End Sub
 #End Region

@@ -380,7 +380,7 @@ Partial Public Class MainForm
 
             ' Checked items without a share link are left out. The status reads "<link1,link2>
             ' Shared".
-            Dim Share_Links As List(Of String) = _List.Where(Function(vas) Not String.IsNullOrEmpty(vas._SharesDirectLink)).Select(Function(cmn) cmn._SharesDirectLink).ToList
+            Dim Share_Links As List(Of String) = _List.Where(Function(n) Not String.IsNullOrEmpty(n._SharesDirectLink)).Select(Function(n) n._SharesDirectLink).ToList
 
             L_status.Text = "<" & String.Join(",", Share_Links) & "> " & "Shared"
 
@@ -418,10 +418,10 @@ Partial Public Class MainForm
             ProgressIndicator1.Start()
             Try
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
-                Dim strinMF As String = links.response.links(0).direct_download
-                If String.IsNullOrEmpty(strinMF) Then Return
+                Dim directLink As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(directLink) Then Return
                 Dim IDMDC As New IDManLib.CIDMLinkTransmitter
-                IDMDC.SendLinkToIDM(sUrl:=strinMF, sReferer:=Nothing, sCookies:=Nothing, sPostData:=Nothing, sUsername:=Nothing,
+                IDMDC.SendLinkToIDM(sUrl:=directLink, sReferer:=Nothing, sCookies:=Nothing, sPostData:=Nothing, sUsername:=Nothing,
                                     sPassword:=Nothing, sLocalPath:=ReadOnlySettings.opt.IDMoutput, sLocalFileName:=_Node._Name, lFilesize:=0)
             Catch ex As Exception
                 ThrowError(ex.Message)
@@ -439,9 +439,9 @@ Partial Public Class MainForm
             ProgressIndicator1.Start()
             Try
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
-                Dim strinMF As String = links.response.links(0).direct_download
-                If String.IsNullOrEmpty(strinMF) Then Return
-                Await ExpClnt.DropBox_Save(strinMF, "/" & _Node.Text)
+                Dim directLink As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(directLink) Then Return
+                Await ExpClnt.DropBox_Save(directLink, "/" & _Node.Text)
                 L_status.Text = "Dropbox : Save from mediafire(URL) Done"
             Catch ex As Exception
                 ThrowError(ex.Message)
@@ -459,9 +459,9 @@ Partial Public Class MainForm
             ProgressIndicator1.Start()
             Try
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
-                Dim strinMF As String = links.response.links(0).direct_download
-                If String.IsNullOrEmpty(strinMF) Then Return
-                If Await ExpClnt.pCloud_Save(strinMF, _Node.Text) Then
+                Dim directLink As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(directLink) Then Return
+                If Await ExpClnt.pCloud_Save(directLink, _Node.Text) Then
                     L_status.Text = "PCloud : Save from mediafire(URL) Done"
                 End If
             Catch ex As Exception
@@ -480,9 +480,9 @@ Partial Public Class MainForm
             ProgressIndicator1.Start()
             Try
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
-                Dim strinMF As String = links.response.links(0).direct_download
-                If String.IsNullOrEmpty(strinMF) Then Return
-                Await ExpClnt.Fembed_Save(strinMF)
+                Dim directLink As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(directLink) Then Return
+                Await ExpClnt.Fembed_Save(directLink)
                 L_status.Text = "Fembed : Save from mediafire(URL) Done"
             Catch ex As Exception
                 ThrowError(ex.Message)
@@ -499,13 +499,13 @@ Partial Public Class MainForm
             ProgressIndicator1.Start()
             Try
                 Dim links = Await mdfr.Share.GetFileLinks(_Node._ID, LinkTypeEnum.direct_download)
-                Dim strinMF As String = links.response.links(0).direct_download
-                If String.IsNullOrEmpty(strinMF) Then Return
-                Dim res As JObject = Await ExpClnt.Mirrored_AddRemote(strinMF)
+                Dim directLink As String = links.response.links(0).direct_download
+                If String.IsNullOrEmpty(directLink) Then Return
+                Dim res As JObject = Await ExpClnt.Mirrored_AddRemote(directLink)
                 If res IsNot Nothing AndAlso res.Item("ticket") IsNot Nothing Then
                     L_status.Text = "mirrored : Save from mediafire(URL) Done"
                     ' A listing by ticket starts only when no entry in InProcess has a "LastList" key.
-                    Dim getChk = CloudsLoginAPI.MirRoredMe.InProcess.Where(Function(cmn) cmn.ContainsKey("LastList"))
+                    Dim getChk = CloudsLoginAPI.MirRoredMe.InProcess.Where(Function(n) n.ContainsKey("LastList"))
                     If getChk Is Nothing OrElse getChk.Count = 0 Then Await CloudsLoginAPI.MirRoredMe.ListUploadStatus_bytickets(CType(res.Item("ticket"), JArray))
                 End If
             Catch ex As Exception
@@ -658,16 +658,16 @@ Partial Public Class MainForm
             If Not (.ShowDialog <> DialogResult.OK OrElse String.IsNullOrEmpty(.FileName)) Then
 #Disable Warning BC42016
 
-                Dim testing = TreeListView1.CheckedItems.Cast(Of CustomsItemNode)()
+                Dim checkedNodes = TreeListView1.CheckedItems.Cast(Of CustomsItemNode)()
 #Enable Warning BC42016
                 ' One row is written per checked item, with no header. The columns are path, link,
                 ' direct link, one-time link, share link, size, ID, created date and hash.
                 ' LoadFromArrays starts at A1.
-                Dim content = testing. _
-                    Select(Function(vas1) New String() {vas1.FullPath, (vas1._link),
-                                                              (vas1._Directlink),
-                                                              (vas1._OneTimeDownloadLink),
-                                                              (vas1._SharesDirectLink), (vas1._Size_Str), (vas1._ID), (vas1._CreatedDate), (vas1._Hash)}).ToList
+                Dim content = checkedNodes. _
+                    Select(Function(n) New String() {n.FullPath, (n._link),
+                                                              (n._Directlink),
+                                                              (n._OneTimeDownloadLink),
+                                                              (n._SharesDirectLink), (n._Size_Str), (n._ID), (n._CreatedDate), (n._Hash)}).ToList
 
 
                 Dim _FileInfo = New FileInfo(.FileName)
@@ -819,7 +819,7 @@ Partial Public Class MainForm
 
         ' Enum.GetValues returns the members sorted by value, so index 0 selects the lowest-valued
         ' filter.
-        CBox_type.Items.AddRange(System.Enum.GetValues(GetType(FilesFilterEnum)).Cast(Of FilesFilterEnum).Select(Function(cmn) cmn.ToString).ToArray)
+        CBox_type.Items.AddRange(System.Enum.GetValues(GetType(FilesFilterEnum)).Cast(Of FilesFilterEnum).Select(Function(n) n.ToString).ToArray)
         CBox_type.SelectedIndex = 0
 
         Dim img As System.Drawing.Image = System.Drawing.Image.FromStream(New System.IO.MemoryStream(Global.System.Convert.FromBase64String(

@@ -44,15 +44,15 @@ System.Windows.Forms.Design.ToolStripItemDesignerAvailability.StatusStrip)>
 Public Class ToolStripCrumbEX
     Inherits ToolStripControlHost
 
-    Private CrumbAbrs As CrumbEX = Nothing
+    Private HostedCrumb As CrumbEX = Nothing
 
     Public Sub New()
         MyBase.New(New CrumbEX)
 
-        ' Must come before the With block, because FullPath reads through CrumbAbrs, which is
+        ' Must come before the With block, because FullPath reads through HostedCrumb, which is
         ' Nothing until here.
-        CrumbAbrs = CType(Control, CrumbEX)
-        With CrumbAbrs
+        HostedCrumb = CType(Control, CrumbEX)
+        With HostedCrumb
             .BackColor = Color.White
             .BackgroundAlpha = 255
             .ForeColor = Color.FromArgb(255, 152, 0)
@@ -61,8 +61,8 @@ Public Class ToolStripCrumbEX
             .PathSeparator = "\"
             .ShowDropDownArrow = False
         End With
-        CrumbAbrs.AutoSize = True
-        CrumbAbrs.Width = 140
+        HostedCrumb.AutoSize = True
+        HostedCrumb.Width = 140
     End Sub
 
     ''' <summary>
@@ -70,10 +70,10 @@ Public Class ToolStripCrumbEX
     ''' </summary>
     Public Overrides Property Text() As String
         Get
-            Return CrumbAbrs.Text
+            Return HostedCrumb.Text
         End Get
         Set(ByVal value As String)
-            CrumbAbrs.Text = value
+            HostedCrumb.Text = value
             UpdateAutoSize()
         End Set
     End Property
@@ -82,10 +82,10 @@ Public Class ToolStripCrumbEX
     <Category("Base")>
     Public Property FullPath() As String
         Get
-            Return CrumbAbrs.FullPath
+            Return HostedCrumb.FullPath
         End Get
         Set(ByVal value As String)
-            CrumbAbrs.FullPath = value
+            HostedCrumb.FullPath = value
         End Set
     End Property
     Protected Sub UpdateAutoSize()

@@ -6,7 +6,7 @@ Imports System.Net.Http
 Imports System.Threading
 
 Public Class _About
-    Dim auth As String = "sampleuser"
+    Dim repoOwner As String = "sampleuser"
     Dim app As String = "MediaFire-Explorer"
     Dim clnt As IClient = New GAUClient()
 
@@ -22,11 +22,11 @@ Public Class _About
         ' Runs the release lookup on a thread-pool thread so the form stays responsive; after the
         ' Await, the code continues on the UI thread.
         Await _Local.StartNew(Sub()
-                                  Dim URL As String = String.Format("https://api.github.com/repos/{0}/{1}/releases/latest", auth, app)
-                                  Dim PharseJ As Task(Of JSON_GetLatest) = clnt.GetMeLatest_GithubV3(URL)
+                                  Dim URL As String = String.Format("https://api.github.com/repos/{0}/{1}/releases/latest", repoOwner, app)
+                                  Dim latestTask As Task(Of JSON_GetLatest) = clnt.GetMeLatest_GithubV3(URL)
                                   ' Blocking on Result here holds only the pool thread, and
                                   ' TheRelease is read only after the Await finishes.
-                                  TheRelease = PharseJ.Result
+                                  TheRelease = latestTask.Result
                               End Sub)
 
         'lets get the right info
@@ -89,7 +89,7 @@ Public Class _About
     End Sub
 
     Private Sub L_Bug_Click(sender As Object, e As EventArgs) Handles L_Bug.Click
-        FuncCore.TokenContextMenu(String.Format("https://github.com/{0}/{1}/issues", auth, app), L_Bug, app)
+        FuncCore.TokenContextMenu(String.Format("https://github.com/{0}/{1}/issues", repoOwner, app), L_Bug, app)
     End Sub
 
     Private Sub L_Author_Click(sender As Object, e As EventArgs) Handles L_Author.Click
@@ -97,6 +97,6 @@ Public Class _About
     End Sub
 
     Private Sub L_Website_Click(sender As Object, e As EventArgs) Handles L_Website.Click
-        FuncCore.TokenContextMenu(String.Format("https://github.com/{0}/{1}", auth, app), L_Website, app)
+        FuncCore.TokenContextMenu(String.Format("https://github.com/{0}/{1}", repoOwner, app), L_Website, app)
     End Sub
 End Class

@@ -49,8 +49,8 @@ Partial Public Class _AccountPublicLinks
         Dim x = Await MainForm.mdfr.Share.ListPublicFiles(Node._ID, MediafireSDK.utilitiez.FilesOrderByEnum.NAME, MediafireSDK.utilitiez.SortEnum.ASC, 1000, Page)
         Dim i As MediafireSDK.JSON.JSON_FileMetadata
         For Each i In x.response.folder_content.FilesList
-            Dim Col = New DataGridViewShareRowEX(i)
-            DataGridView1.Rows.Add(Col)
+            Dim ShareRow = New DataGridViewShareRowEX(i)
+            DataGridView1.Rows.Add(ShareRow)
         Next
         ' The count covers only the files of the node just expanded, not every link in the
         ' account.

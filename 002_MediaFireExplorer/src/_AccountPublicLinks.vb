@@ -22,7 +22,7 @@ Public Class _AccountPublicLinks
         If oSFD.ShowDialog = DialogResult.OK AndAlso Not String.IsNullOrEmpty(oSFD.FileName) Then
             ' Each row becomes a two-item array of name and URL. LoadFromArrays writes one sheet
             ' row per array, starting at A1.
-            Dim data = (From R0W As DataGridViewRow In DataGridView1.Rows Select {CStr(R0W.Cells("Col_Name").Value), CStr(R0W.Cells("Col_Url").Value)}).ToList
+            Dim data = (From Row As DataGridViewRow In DataGridView1.Rows Select {CStr(Row.Cells("Col_Name").Value), CStr(Row.Cells("Col_Url").Value)}).ToList
             Dim newFile As New System.IO.FileInfo(oSFD.FileName)
             Using xlPackage As New OfficeOpenXml.ExcelPackage(newFile)
                 Dim worksheet = xlPackage.Workbook.Worksheets.Add("RemoteUrlUploadQueue_Sheet")
@@ -96,8 +96,8 @@ Public Class _AccountPublicLinks
         ProgressIndicator1.Start()
         ' Every grid row must be a DataGridViewShareRowEX, because the loop variable's type forces
         ' a cast that throws on any other row type.
-        For Each R0W As DataGridViewShareRowEX In DataGridView1.Rows
-            MainForm.mdfr.Share.ChangeFilePrivacy(R0W._ID, PrivacyEnum.private)
+        For Each Row As DataGridViewShareRowEX In DataGridView1.Rows
+            MainForm.mdfr.Share.ChangeFilePrivacy(Row._ID, PrivacyEnum.private)
         Next
         ProgressIndicator1.Stop()
     End Sub
@@ -107,7 +107,7 @@ Public Class _AccountPublicLinks
     ''' Builds a tree node for a folder. The trailing text shows folders/files, so 3 subfolders and
     ''' 12 files show "3/12".
     ''' </summary>
-    Public Function CreteNwN0d(foldContent As MediafireSDK.JSON.JSON_FolderMetadata) As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode
+    Public Function CreateFolderNode(foldContent As MediafireSDK.JSON.JSON_FolderMetadata) As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode
         Dim Nod As New DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode
         Nod.Text = foldContent.name
         Nod._ID = foldContent.FolderID

@@ -51,17 +51,17 @@ Partial Public Class _AddCompressedFile
 
             Dim FilePaths As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
-            Dim TestPath As String
+            Dim ArchivePath As String
 
             ' Each dropped file gets its own root. A file that fails to open is reported, and the
             ' loop carries on with the rest.
-            For Each TestPath In FilePaths
+            For Each ArchivePath In FilePaths
 
                 Try
 
                     ' This runs on DragEnter, so archives are opened as soon as files are dragged
                     ' over the form, before any drop.
-                    extr = New SevenZip.SevenZipExtractor(TestPath)
+                    extr = New SevenZip.SevenZipExtractor(ArchivePath)
 
 
                     Dim nodeList = extr.ArchiveFileData

@@ -21,7 +21,7 @@ Partial Public Class _AddCompressedFile
                 ' next dropped file.
                 Try
                     extr = New SevenZipExtractor(ArchivePath)
-                    Dim Mass = extr.ArchiveFileData
+                    Dim entries = extr.ArchiveFileData
                     Dim NHome As New CustomsZipNode
                     NHome.Text = "Home"
                     NHome._Name = "Home"
@@ -32,7 +32,7 @@ Partial Public Class _AddCompressedFile
                     NHome._MNode = Nothing
                     TreeListView1.Nodes.Add(NHome)
                     NHome.ImageIndex = 0
-                    BuildTreeviewNodesRecursive(Mass, NHome, 0)
+                    BuildTreeviewNodesRecursive(entries, NHome, 0)
                     NHome.Expand()
                 Catch ex As Exception
                     My.Forms.MainForm.ThrowError(ex.Message)

@@ -16,15 +16,15 @@ Partial Public Class _Move
         Me.VistaTreeView1.ImageList = MainForm.TreeListView1.ImageList
 
 
-        Dim bass As New DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode
-        bass.Text = "Home"
+        Dim homeNode As New DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode
+        homeNode.Text = "Home"
         ' Tag holds the folder ID that Get_Folders lists. The root uses GrandRoot's ID.
-        bass.Tag = MainForm.GrandRoot._ID
-        Me.VistaTreeView1.Nodes.Add(bass)
+        homeNode.Tag = MainForm.GrandRoot._ID
+        Me.VistaTreeView1.Nodes.Add(homeNode)
         ProgressIndicator1.Visible = True
         ProgressIndicator1.Start()
         ' False loads only the direct children. Deeper levels load when a node is selected.
-        Await Me.Get_Folders(bass, False)
+        Await Me.Get_Folders(homeNode, False)
         ProgressIndicator1.Stop()
         ProgressIndicator1.Visible = False
 
@@ -57,16 +57,16 @@ Partial Public Class _Move
         End If
     End Sub
 
-    Public Async Function Get_Folders(ByVal boDe As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode, ByVal peBool As Boolean) As Task
+    Public Async Function Get_Folders(ByVal FolderNode As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode, ByVal Recursive As Boolean) As Task
         Try
-            Dim nodeList = Await MainForm.mdfr.Data.Folder(boDe.Tag).ListFolders(Nothing, MediafireSDK.utilitiez.FoldersOrderByEnum.name, MediafireSDK.utilitiez.SortEnum.asc, 1000, 1)
+            Dim nodeList = Await MainForm.mdfr.Data.Folder(FolderNode.Tag).ListFolders(Nothing, MediafireSDK.utilitiez.FoldersOrderByEnum.name, MediafireSDK.utilitiez.SortEnum.asc, 1000, 1)
 
             For Each f In nodeList.response.folder_content.FoldersList
                 Dim nod = MaKeSingleNode(f)
-                boDe.Nodes.Add(nod)
+                FolderNode.Nodes.Add(nod)
                 nod.ImageIndex = 1
                 ' True recurses into every subfolder, one awaited request per folder, in order.
-                If peBool Then
+                If Recursive Then
                     Await Me.Get_Folders(nod, True)
                 End If
             Next
@@ -76,7 +76,7 @@ Partial Public Class _Move
         End Try
 
         ' This still runs after a caught error, showing whatever children were added.
-        boDe.Expand()
+        FolderNode.Expand()
 
     End Function
 

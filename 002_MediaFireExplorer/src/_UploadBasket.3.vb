@@ -36,11 +36,11 @@ Public Class _UploadBasket
     Private Async Sub _UploadBasket_DragDrop(ByVal sender As Object, e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop, FlowLayoutPanel1.DragDrop
 
         Dim files() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
-        For Each TheUp As String In files
+        For Each FilePath As String In files
             ' Folders and missing paths are skipped.
-            If IO.File.Exists(TheUp) Then
+            If IO.File.Exists(FilePath) Then
                 Dim UpItm As New UploadItem With {
-                    ._LocalFilePath = TheUp,
+                    ._LocalFilePath = FilePath,
                     ._UploadToPath = If(String.IsNullOrEmpty(Me.UploadToPath), String.Empty, Me.UploadToPath)}
                 FlowLayoutPanel1.Controls.Add(UpItm)
 
@@ -93,10 +93,10 @@ Public Class _UploadBasket
             ' Saved entries are comma-separated and, unlike dropped files, not checked for
             ' existence.
             ReadOnlySettings.opt.UploadBasketFilesNotFinishedYet.Split(","c).ToList.ForEach(
-                Sub(TheUp As String)
+                Sub(FilePath As String)
 
                     Dim UpItm As New UploadItem With {
-                        ._LocalFilePath = TheUp,
+                        ._LocalFilePath = FilePath,
                         ._UploadToPath = If(String.IsNullOrEmpty(ReadOnlySettings.opt.UploadBasketDestinationUpoadFolder), _
                           String.Empty, ReadOnlySettings.opt.UploadBasketDestinationUpoadFolder)}
                     FlowLayoutPanel1.Controls.Add(UpItm)
