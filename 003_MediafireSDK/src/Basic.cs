@@ -57,6 +57,9 @@ namespace MediafireSDK
 
         public static bool Success(HttpResponseMessage response) => response.IsSuccessStatusCode;
 
+        /// <summary>A cancelled request or transfer, which the clients report as status text instead of throwing.</summary>
+        internal static bool Cancelled(Exception ex) => ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled");
+
         /// <summary>The service's error envelope as an exception; code 1001 when the body is no envelope.</summary>
         public static Exception ShowError(string result)
         {

@@ -305,7 +305,7 @@ namespace MediafireSDK
                 ReportCls.Report(new ReportStatus { Finished = true });
                 // Cancellation is detected by the exception type or by matching the exception text.
                 // It is reported as status text and the method returns null instead of throwing.
-                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
+                if (Basic.Cancelled(ex))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
@@ -371,7 +371,7 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
+                if (Basic.Cancelled(ex))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
@@ -441,7 +441,7 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
+                if (Basic.Cancelled(ex))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
@@ -492,7 +492,7 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
+                if (Basic.Cancelled(ex))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }

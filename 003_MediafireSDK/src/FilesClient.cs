@@ -147,7 +147,7 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
+                if (Basic.Cancelled(ex))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }

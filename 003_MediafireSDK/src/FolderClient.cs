@@ -391,7 +391,7 @@ namespace MediafireSDK
                 // Finished is reported before the error is sorted, so a progress listener always
                 // sees the end of the upload.
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
+                if (Cancelled(ex))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
@@ -501,7 +501,7 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
+                if (Cancelled(ex))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
@@ -624,7 +624,7 @@ namespace MediafireSDK
             catch (Exception ex)
             {
                 ReportCls.Report(new ReportStatus { Finished = true });
-                if (ex is OperationCanceledException || ex.Message.ToLower().Contains("a task was canceled"))
+                if (Cancelled(ex))
                 {
                     ReportCls.Report(new ReportStatus { TextStatus = ex.Message });
                 }
