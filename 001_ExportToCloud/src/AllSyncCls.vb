@@ -12,7 +12,7 @@ Public Class AllSyncCls
     Public Shared Async Function AllSyncUpload(FileToUP As Object, TheUpType As Enums.SentFileType, Filename As String, UserName As String, PassWord As String, Optional ReportCls As IProgress(Of ReportStatus) = Nothing, Optional token As CancellationToken = Nothing) As Task(Of ExportToCloud.json.JSON_UploadResult)
 
 #If DEBUG Then
-        Dim FileForUP As String
+        Dim FileForUP As String = Filename
 #End If
         'Update File Status
         If Not ReportCls Is Nothing Then
