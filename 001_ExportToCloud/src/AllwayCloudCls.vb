@@ -7,6 +7,8 @@ Imports System.Threading
 
 Public Class AllwayCloudCls
 
+    Private UploadRequestResult As json.JSON_AllwayGetUploadRequest
+
 #Region "Check and Get Token Allway"
 
     ''' <summary>
@@ -20,7 +22,9 @@ Public Class AllwayCloudCls
         ' query parameter.
         Dim myurl As String = ServerURL & "ANDROID_LibPhp_login.php?accessType=COMMON&username=" & Uri.EscapeDataString(user) & "&password=" & Uri.EscapeDataString(pass)
         Dim header As System.Object = (New Dictionary(Of String, String)() From {{"agent", AllwayAPP}, {"Accept", "application/json"}})
-        ResultStr = Await makeReportWebRequest_GET(myurl, header, client)
+        Using client
+            ResultStr = Await makeReportWebRequest_GET(myurl, header, client)
+        End Using
         Dim deserializedProduct = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ExportToCloud.json.JSON_AllwayLoginUser)(ResultStr)
 
         If deserializedProduct.SID Is Nothing Then
@@ -32,7 +36,7 @@ Public Class AllwayCloudCls
             ' A session ID alone is not enough: the raw reply text must also contain the USER_ID
             ' key, or Nothing is returned.
             If POSTloginResult.IndexOf("""USER_ID"":") > -1 Then
-                Dim LoginResultString = POSTloginResult.Substring(POSTloginResult.IndexOf("{" & Chr(34) & "USER_ID" & Chr(34) & ":"))
+                Dim LoginResultString = POSTloginResult.Substring(Math.Max(0, POSTloginResult.IndexOf("{" & Chr(34) & "USER_ID" & Chr(34) & ":")))
                 Dim deserializedUser = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ExportToCloud.json.JSON_AllwayLoginUser)(LoginResultString)
             Else
                 Return Nothing
@@ -52,7 +56,9 @@ Public Class AllwayCloudCls
         ' UID and SID are the USER_ID and SESSION_ID from Get_Token. Every call here needs both.
         Dim myurl As String = ServerURL & "ANDROID_LibPhp_storageUploadGenerator.php?accessType=COMMON&fileName=" & Uri.EscapeDataString(FileName) & "&userId=" & Uri.EscapeDataString(UID) & "&sessionId=" & Uri.EscapeDataString(SID)
         Dim header As System.Object = (New Dictionary(Of String, String)() From {{"agent", AllwayAPP}, {"Accept", "application/json"}})
-        ResultStr = Await makeReportWebRequest_GET(myurl, header, client)
+        Using client
+            ResultStr = Await makeReportWebRequest_GET(myurl, header, client)
+        End Using
         Dim deserializedProduct = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ExportToCloud.json.JSON_AllwayGetUploadRequest)(ResultStr)
         Return deserializedProduct
     End Function
@@ -61,11 +67,13 @@ Public Class AllwayCloudCls
     Private Async Function GET_PrepareUpload() As Task
         Dim client As New System.Net.Http.HttpClient
         Dim ResultStr As String
-        Dim myurl As String = FileToUP.KEY
+        Dim myurl As String = UploadRequestResult.KEY
         ' Authorization header takes the form "AWS <POLICY>:<BASE64_POLICY>", both values coming
         ' from the upload request.
-        Dim header As System.Object = (New Dictionary(Of String, String)() From {{"agent", AllwayAPP}, {"Accept", "application/json"}, {"Authorization", "AWS " & FileToUP.POLICY & ":" & FileToUP.BASE64_POLICY & ""}})
-        ResultStr = Await makeReportWebRequest_GET(myurl, header, client)
+        Dim header As System.Object = (New Dictionary(Of String, String)() From {{"agent", AllwayAPP}, {"Accept", "application/json"}, {"Authorization", "AWS " & UploadRequestResult.POLICY & ":" & UploadRequestResult.BASE64_POLICY & ""}})
+        Using client
+            ResultStr = Await makeReportWebRequest_GET(myurl, header, client)
+        End Using
     End Function
 
     'Get Post Complete
@@ -74,13 +82,15 @@ Public Class AllwayCloudCls
         Dim ResultStr As String
         Dim myurl As String = ServerURL & "ANDROID_LibPhp_storagePostUploadComplete.php?accessType=COMMON&operationId=" & Uri.EscapeDataString(operationID) & "&userId=" & Uri.EscapeDataString(UID) & "&sessionId=" & Uri.EscapeDataString(SID)
         Dim header As System.Object = (New Dictionary(Of String, String)() From {{"agent", AllwayAPP}, {"Accept", "application/json"}})
-        ResultStr = Await makeReportWebRequest_GET(myurl, header, client)
+        Using client
+            ResultStr = Await makeReportWebRequest_GET(myurl, header, client)
+        End Using
     End Function
 
     'Main Cloud Function Upload File
     Public Shared Async Function AllwayCloudUpload(FileToUP As Object, TheUpType As Enums.SentFileType, Filename As String, AccessToken As String, SID As String, UID As String, Optional ReportCls As IProgress(Of ReportStatus) = Nothing, Optional token As CancellationToken = Nothing) As Task(Of ExportToCloud.json.JSON_UploadResult)
 #If DEBUG Then
-        Dim FileForUP As String
+        Dim FileForUP As String = Filename
 #End If
         ' The steps must run in this order. The upload request supplies KEY and OPERATION_ID, then
         ' the content is sent, and only then is completion confirmed. An exception or cancellation
@@ -109,6 +119,7 @@ Public Class AllwayCloudCls
         End If
 
         Resultcls = Await Cloudcls.GET_GetUploadRequest(Filename, UID, SID)
+        Cloudcls.UploadRequestResult = Resultcls
         Await Cloudcls.GET_PrepareUpload()
         ' TheFile sends the file named by Filename. Any other type sends Filename through the
         ' string upload instead.
