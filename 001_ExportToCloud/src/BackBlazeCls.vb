@@ -110,6 +110,8 @@ Public Class BackBlazeCls
 
         Dim TheContentResponse As Net.Http.HttpContent = response.Content
         Dim TheResponseString As String = Await TheContentResponse.ReadAsStringAsync()
+        If Not response.IsSuccessStatusCode Then Throw New HttpRequestException(CStr(CInt(response.StatusCode)) & " " & TheResponseString)
+        TheResult = Await TheContentResponse.ReadAsAsync(Of json.JSON_UploadResult)()
 
         Return TheResult
     End Function
