@@ -96,7 +96,7 @@ Public Class SaruchCls
                 httpRequest.RequestUri = New Uri("https://api.saruch.co/remote-uploads")
                 httpRequest.Method = HttpMethod.Post
                 Dim o = New With {
-                    .links = String.Join("\", paths)
+                    .links = String.Join(vbLf, paths)
                 }
                 Dim content = New StringContent(JsonConvert.SerializeObject(o), Encoding.UTF8, "application/json")
                 httpRequest.Content = content

@@ -180,7 +180,7 @@ namespace StandInServer
             Add("api.saruch.co", new Cloud { Error = m => (400, new { message = m }) })
                 .On("POST", "/auth/login", (r, m) => (200, new { access_token = Id() }))
                 .On("POST", "/videos", (r, m) => (200, new { id = Id(), upload_url = Up(r) }))
-                .On("POST", "/remote-uploads", (r, m) => { foreach (var l in r["links"].Split('\\')) Remote(r, l); return (200, new { }); });
+                .On("POST", "/remote-uploads", (r, m) => { foreach (var l in r["links"].Split('\n')) Remote(r, l); return (200, new { }); });
             Add("api.pushbullet.com", new Cloud { Error = m => (400, new { error = new { message = m } }) })
                 .On("POST", "/v2/upload-request", (r, m) => (200, new { file_name = r["file_name"], file_type = r["file_type"], file_url = FileUrl(r, r["file_name"]), upload_url = Up(r, r["file_name"]) }));
             Add("dracoon.team", new Cloud { Error = m => (400, new { code = 400, message = m, debugInfo = "" }), Stored = (r, n) => (201, new { }) })
