@@ -51,11 +51,7 @@ Public Class CloudinaryCls
 
             Dim mpContent = New MultipartFormDataContent()
 
-            ' The file goes as base64 text, so the body is about 4/3 of the file size; 3 bytes
-            ' become 4 characters, and 30 MB becomes about 40 MB.
-            Dim strContent = New StringContent(Convert.ToBase64String(ByteArray))
-
-            Dim fileContent = New StreamContent(strContent.ReadAsStreamAsync().Result)
+            Dim fileContent = New ByteArrayContent(ByteArray)
             fileContent.Headers.ContentDisposition = New ContentDispositionHeaderValue("form-data")
             ' The literal quotes are added by hand around the part name and file name.
             fileContent.Headers.ContentDisposition.Name = Chr(34) & "file" & Chr(34)

@@ -142,7 +142,7 @@ namespace StandInServer
                 .On("POST", "/v1_1/([^/]+)/auto/upload", (r, m) =>
                 {
                     var f = r.FilePart; var name = f.FileName.Trim('"');
-                    Keep(r.Host, name, Convert.FromBase64String(Encoding.ASCII.GetString(f.Data)));
+                    Keep(r.Host, name, f.Data);
                     return (200, new { public_id = name, secure_url = FileUrl(r, name) });
                 });
             Add("api.dailymotion.com", new Cloud
