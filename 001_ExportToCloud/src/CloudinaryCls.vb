@@ -50,6 +50,7 @@ Public Class CloudinaryCls
         Dim Seceret As String = GenerateSignature(storeParameters, APISecret) 'Get seceret
 
         keyValues.Add("signature", Seceret) 'Add to the header
+        Try
         If TheUpType = Enums.SentFileType.InputBox Then
             'Means that we did not input bytes but a url, so cloudinary will upload for us
             keyValues.Add("file", FileToUP)
@@ -61,7 +62,7 @@ Public Class CloudinaryCls
             If TheUpType = Enums.SentFileType.FileStream Then
                 ' FileMode.Open throws if the path does not exist. The stream stays open until the
                 ' response has been read below.
-                TheStreamOfFile = New FileStream(CStr(FileToUP), System.IO.FileMode.Open)
+                TheStreamOfFile = New FileStream(CStr(FileToUP), System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
                 TheStream = Await HttpClientWrapper.HttpClient_UploadFileAsync(Of ProgressableStreamContent)(URL, keyValues, ReportCls, Enums.SentFileType.FileStream, theFileStream:=TheStreamOfFile)
             Else
                 TheStream = Await HttpClientWrapper.HttpClient_UploadFileAsync(Of ProgressableStreamContent)(URL, keyValues, ReportCls, Enums.SentFileType.InMemory, objectToUP:=CType(FileToUP, Byte()))
@@ -104,6 +105,9 @@ Public Class CloudinaryCls
         TheResult.LinkUrl = McData?.secure_url
 
         Return TheResult
+        Finally
+            If Not TheStreamOfFile Is Nothing Then TheStreamOfFile.Close()
+        End Try
     End Function
 
 
