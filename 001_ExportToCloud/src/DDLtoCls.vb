@@ -127,7 +127,7 @@ Public Class DDLtoCls
         Dim Result As String = Nothing
 
         Dim NVC As New List(Of KeyValuePair(Of String, String))
-        NVC.Add(New KeyValuePair(Of String, String)("link", WebUtility.UrlEncode(FileUrl)))
+        NVC.Add(New KeyValuePair(Of String, String)("link", FileUrl))
         NVC.Add(New KeyValuePair(Of String, String)("key", APIKey))
 
         Using client = New HttpClient(New CloudHClientHandler With {.RemoveSpace = True}) With {.Timeout = TimeSpan.FromHours(4)}
