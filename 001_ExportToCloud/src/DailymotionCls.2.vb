@@ -164,6 +164,7 @@ Public Class DailymotionCls
             Dim Response = Await client.SendAsync(request, Net.Http.HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
             Dim responseBodyAsText = Await Response.Content.ReadAsStringAsync()
             Dim data = Newtonsoft.Json.JsonConvert.DeserializeObject(Of json.JSON_DailymotionCompleteUpload)(responseBodyAsText, Base.JSONhandler)
+            If data Is Nothing Then data = New json.JSON_DailymotionCompleteUpload
 
             If Response.IsSuccessStatusCode = True Then
                 data.Success = True
