@@ -109,11 +109,15 @@ Public Class DailymotionCls
         If Not token = Nothing Then token.ThrowIfCancellationRequested()
 
         'Only Http works OK
-        Dim http As New HttpClient()
-        ' The token is passed on here as well, so cancelling during the post aborts the transfer.
-        Dim response = Await http.PostAsync(UploadUrl, TheStream, token)
-        Dim TheContentResponse As Net.Http.HttpContent = response.Content
-        Dim TheResponseString As String = Await TheContentResponse.ReadAsStringAsync()
+        Dim TheResponseString As String = Nothing
+        Using http As New HttpClient()
+            ' The token is passed on here as well, so cancelling during the post aborts the transfer.
+            Using response = Await http.PostAsync(UploadUrl, TheStream, token)
+                response.EnsureSuccessStatusCode()
+                Dim TheContentResponse As Net.Http.HttpContent = response.Content
+                TheResponseString = Await TheContentResponse.ReadAsStringAsync()
+            End Using
+        End Using
 
 
         ' Deserializing an empty body yields Nothing, and the completion step is then skipped.
