@@ -1,6 +1,6 @@
 Imports System.Net.Http, System.IO, System.Threading, System.Text.RegularExpressions, Newtonsoft
 
-Public Class DepositfilesCls
+Partial Public Class DepositfilesCls
     ''' <summary>
     ''' Returns the session token that GetUploadUrl and RemoteUpload expect.
     ''' </summary>
