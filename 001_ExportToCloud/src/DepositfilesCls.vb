@@ -113,7 +113,7 @@ Public Class DepositfilesCls
         Dim RemoteData As JSON_DepositfilesStatusCode
 
         ' The boundary includes the current time, so it differs between requests.
-        Using content = New MultipartFormDataContent("Upload----" + DateTime.Now.ToString(CultureInfo.InvariantCulture))
+        Using content = New MultipartFormDataContent("Upload----" + DateTime.Now.Ticks.ToString(CultureInfo.InvariantCulture))
             Dim boundary = content.Headers.ContentType.Parameters.First(Function(o) o.Name = "boundary")
             ' MultipartFormDataContent stores the boundary parameter in quotes. They are stripped
             ' so the header carries the bare value, which matches the unquoted boundary written in
@@ -189,7 +189,7 @@ Public Class DepositfilesCls
     Private Shared Async Function DepositfilesRemoteUpload(FileUrl As String, AccessToken As String) As Task(Of Object)
 
         Dim NVC As New List(Of KeyValuePair(Of String, String))
-        NVC.Add(New KeyValuePair(Of String, String)("url", WebUtility.UrlEncode(FileUrl)))
+        NVC.Add(New KeyValuePair(Of String, String)("url", FileUrl))
         NVC.Add(New KeyValuePair(Of String, String)("token", AccessToken))
 
 
@@ -204,6 +204,7 @@ Public Class DepositfilesCls
                 Try
                     respo = Await client.PostAsync("https://dfiles.eu/api/v2/file/remote_upload", contentpost)
                 Catch ex As Exception
+                    Return New JSON_UploadResult With {.ErrorMsg = "Unable to upload file: " & ex.Message, .ErrorCode = -1}
                 End Try
 
                 If respo Is Nothing OrElse respo.Content Is Nothing Then Return Nothing
