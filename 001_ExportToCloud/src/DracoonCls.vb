@@ -20,7 +20,7 @@ Public Class DracoonCls
         Using httpClient As New Base.HttpClient
             Dim RequestMessage = New HttpRequestMessage With {
                                     .Method = HttpMethod.Post,
-                                    .RequestUri = New Uri("https://dracoon.team/api/v4/auth/login"),
+                                    .RequestUri = New Uri(URL.TrimEnd("/"c) & "/api/v4/auth/login"),
                                     .Content = New StringContent(JsonConvert.SerializeObject(New With {
                                                                                     .authType = "sql",
                                                                                     .login = User,
@@ -69,7 +69,7 @@ Public Class DracoonCls
             httpClient.DefaultRequestHeaders.Accept.Add(New Headers.MediaTypeWithQualityHeaderValue("application/json"))
             ' Token is the session token returned by GetToken.
             httpClient.DefaultRequestHeaders.Add("X-Sds-Auth-Token", Token)
-            Dim ResponseMessage = Await httpClient.GetAsync(New Uri("https://dracoon.team/api/v4/nodes" & utilites.AsQueryString(Request_parameters))).ConfigureAwait(False)
+            Dim ResponseMessage = Await httpClient.GetAsync(New Uri(URL.TrimEnd("/"c) & "/api/v4/nodes" & utilites.AsQueryString(Request_parameters))).ConfigureAwait(False)
 
             Dim ResponseString As String = Await ResponseMessage.Content.ReadAsStringAsync
 
@@ -94,7 +94,7 @@ Public Class DracoonCls
             httpClient.DefaultRequestHeaders.Add("X-Sds-Auth-Token", Auth_token)
             Dim Request = New HttpRequestMessage With {
                 .Method = HttpMethod.Post,
-                .RequestUri = New Uri("https://dracoon.team/api/v4/nodes/files/uploads"),
+                .RequestUri = New Uri(URL.TrimEnd("/"c) & "/api/v4/nodes/files/uploads"),
                 .Content = New StringContent(JsonConvert.SerializeObject(New With {
                                                                             .parentId = RootNodeId,
                                                                             .name = Datei_Name,
@@ -136,7 +136,7 @@ Public Class DracoonCls
             httpClient.DefaultRequestHeaders.Add("X-Sds-Auth-Token", Auth_token)
             Dim Request = New HttpRequestMessage With {
                 .Method = HttpMethod.Post,
-                .RequestUri = New Uri("https://dracoon.team/api/v4/shares/downloads"),
+                .RequestUri = New Uri(URL.TrimEnd("/"c) & "/api/v4/shares/downloads"),
                 .Content = New StringContent(
                     JsonConvert.SerializeObject(
                         New With {

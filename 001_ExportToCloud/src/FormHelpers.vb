@@ -20,7 +20,7 @@ Partial Public Class BackBlazeCls
 End Class
 
 Partial Public Class DracoonCls
-    ''' <summary>The service address the URL parameters name (the calls use their own).</summary>
+    ''' <summary>The service address that the calls are given.</summary>
     Private Const ServiceUrl As String = "https://dracoon.team"
 
     Shared Function Get_Token(User As String, Password As String) As Task(Of json.JSON_DracoonGetToken)
