@@ -65,7 +65,7 @@ Public Class KoofrCls
                         ' POST.
                         Using Result = Await httpClient.GetAsync(LoginUrl, token)
 
-                            Dim LoginData As New StringContent(String.Format("email={0}&password={1}", {UserName, PassWord}), Text.Encoding.UTF8, "application/x-www-form-urlencoded")
+                            Dim LoginData As New StringContent(String.Format("email={0}&password={1}", {Uri.EscapeDataString(UserName), Uri.EscapeDataString(PassWord)}), Text.Encoding.UTF8, "application/x-www-form-urlencoded")
                             Using LoginResult = Await httpClient.PostAsync(LoginUrl, LoginData, token)
 
                                 If LoginResult.IsSuccessStatusCode Then
@@ -100,15 +100,15 @@ Public Class KoofrCls
                                             Dim TimeStamp As String = Now.ToString.Replace(":", "%3A").Replace("+", "%2B").Replace(" ", "+")
 
                                             ' The web signature goes in X-Koofr-Password, not
-                                            ' the account password. In the filename only spaces
-                                            ' are replaced, and "content=" is left open for the
+                                            ' the account password. The email and filename are
+                                            ' escaped, and "content=" is left open for the
                                             ' POST response.
                                             Dim UploadUrl As String = String.Format("https://{0}/content/upload?X-Koofr-Email={1}&X-Koofr-Password={2}&_={3}&path=/&filename={4}&info={5}&content=",
                                                                       FinalData.BaseUrl,
-                                                                      UserName,
+                                                                      Uri.EscapeDataString(UserName),
                                                                       FinalData.WebSign,
                                                                       TimeStamp,
-                                                                      File_Data.FileName.Replace(" ", "+"),
+                                                                      Uri.EscapeDataString(File_Data.FileName),
                                                                       FinalData.Info)
 
                                             ' The body returned by the multipart POST is
