@@ -56,7 +56,7 @@ Partial Public Class MediafireCls
                 {"session_token", SessionToken},
                 {"type", "upload"},
                 {"lifespan", 24},
-                {"signature", MediafireCls.Signature(password, email)},
+                {"signature", MediafireCls.Signature(email, password)},
                 {"response_format", "json"}
         }
 
@@ -137,10 +137,10 @@ Partial Public Class MediafireCls
                     Else
                         folderInfo = JsonConvert.DeserializeObject(Of json.JSON_MediafireCreateFolder)(resultContent, JSONhandler)
                     End If
-                    ' Once DestinationFolder leaves "/", every later segment takes this branch and
-                    ' the accumulated path is used. Creation is attempted only while it is still
-                    ' "/" and the status is not 401.
-                    If Not (DestinationFolder = "/") Or (responseMsg.StatusCode = Net.HttpStatusCode.Unauthorized) Then
+                    ' A folder that already exists, or a 401, takes this branch and the accumulated
+                    ' path is used. Otherwise the folder is created under the current destination,
+                    ' which then becomes the accumulated path.
+                    If (responseMsg.StatusCode = Net.HttpStatusCode.OK) Or (responseMsg.StatusCode = Net.HttpStatusCode.Unauthorized) Then
                         DestinationFolder = t_DestinationFolder
                     Else
                         ' Up to five CreateFolder calls, each allowing two server-error retries
@@ -150,10 +150,9 @@ Partial Public Class MediafireCls
                         For stepCount As Integer = 1 To retryCount
                             Select Case Await MediafireCls.CreateFolder(sessionToken, DestinationFolder, _e, 2)
                                 Case True
+                                    DestinationFolder = t_DestinationFolder
                                     Exit For
-                                Case False
-
-                                Case Nothing
+                                Case Else
                                     If retryCount = stepCount Then
                                         ChangeStepTo(s2.UploadFailed)
                                     End If
