@@ -27,8 +27,8 @@ Public Class MediafireCls
             ' application_id here must equal AppID in Signature, or the service rejects the
             ' signature.
             Dim requestUri As String = String.Format("https://www.mediafire.com/api/1.1/user/get_session_token.php?email={0}&password={1}&application_id=YOUR_APP_ID&signature={2}",
-                                                     Email,
-                                                     Password,
+                                                     Uri.EscapeDataString(Email),
+                                                     Uri.EscapeDataString(Password),
                                                      Signature(Email, Password))
 
             Dim jsonData As String = Await httpClient.GetStringAsync(requestUri)
@@ -156,7 +156,7 @@ Public Class MediafireCls
                     Dim requestUri2 = String.Format("https://www.mediafire.com/api/1.4/upload/simple.php?session_token={0}&action_token={1}&filename={2}",
                                 AccessToken,
                                 ActionToken.response.action_token,
-                                Filename)
+                                Uri.EscapeDataString(Filename))
 
 
                     ' The response JSON must contain response.doupload.key. If any level is
@@ -197,14 +197,14 @@ Public Class MediafireCls
         Dim res As String
         Using httpClient = HttpClientMultiPartFormDataRequest(GenerateNewhttpHandler)
 
-            Dim requestUri3 = String.Format("http://www.mediafire.com/api/1.4/upload/poll_upload.php?query=" + UploadKey + "&session_token={0}&response_format=json", AccessToken)
+            Dim requestUri3 = String.Format("https://www.mediafire.com/api/1.4/upload/poll_upload.php?query=" + UploadKey + "&session_token={0}&response_format=json", AccessToken)
             Dim jsonData3 As String = Await httpClient.GetStringAsync(requestUri3)
             res = JsonConvert.DeserializeObject(Of json.JSON_MediafireCompleteUpload)(jsonData3).FileUrl
             ' Polls again with no delay and no limit until FileUrl is non-null, which only
             ' happens once status is 99.
             While res Is Nothing
 
-                requestUri3 = String.Format("http://www.mediafire.com/api/1.4/upload/poll_upload.php?query=" + UploadKey + "&session_token={0}&response_format=json", AccessToken)
+                requestUri3 = String.Format("https://www.mediafire.com/api/1.4/upload/poll_upload.php?query=" + UploadKey + "&session_token={0}&response_format=json", AccessToken)
                 jsonData3 = Await httpClient.GetStringAsync(requestUri3)
                 res = JsonConvert.DeserializeObject(Of json.JSON_MediafireCompleteUpload)(jsonData3).FileUrl
 
