@@ -127,11 +127,11 @@ Public Class MirroredCls
         Dim JD As String = JsonConvert.SerializeObject(jsonData)
 
 
-        Using httpClient = HttpClientRequest(GenerateNewhttpHandler, UploadUrl.Results.remote_upload_url & "&url=" & FileUrl & "&servers=" & JD)
+        Using httpClient = HttpClientRequest(GenerateNewhttpHandler, UploadUrl.Results.remote_upload_url & "&url=" & Uri.EscapeDataString(FileUrl) & "&servers=" & Uri.EscapeDataString(JD))
 
             ' The base URL passed when building the client has no access_token. The token is
             ' added only on this GET.
-            Dim jsonrES As String = Await httpClient.GetStringAsync(UploadUrl.Results.remote_upload_url & "&url=" & FileUrl.Trim & "&servers=" & JD & "&access_token=" & AccessToken)
+            Dim jsonrES As String = Await httpClient.GetStringAsync(UploadUrl.Results.remote_upload_url & "&url=" & Uri.EscapeDataString(FileUrl.Trim) & "&servers=" & Uri.EscapeDataString(JD) & "&access_token=" & AccessToken)
 
             Dim Deserialize_Result As json.JSON_MirroredGetUploadUrl = JsonConvert.DeserializeObject(Of json.JSON_MirroredGetUploadUrl)(jsonrES)
 
