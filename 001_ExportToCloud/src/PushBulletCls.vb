@@ -16,12 +16,12 @@ Partial Public Class PushBulletCls
         Using client As New Base.HttpClient
             ' The token is a default header, so it goes on every request this client sends.
             client.DefaultRequestHeaders.Add("Access-Token", token)
-            Dim req As New Net.Http.HttpRequestMessage
+            Using req As New Net.Http.HttpRequestMessage
             req.Method = HttpMethod.Post
             req.RequestUri = New Uri("https://api.pushbullet.com/v2/upload-request")
             Dim c As New Net.Http.StringContent(JsonConvert.SerializeObject(New With {.file_name = filename, .file_type = fileMime}), Encoding.UTF8, "application/json")
             req.Content = c
-            Dim resp As Http.HttpResponseMessage = Await client.SendAsync(req, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
+            Using resp As Http.HttpResponseMessage = Await client.SendAsync(req, HttpCompletionOption.ResponseContentRead).ConfigureAwait(False)
             Dim re As String = Await resp.Content.ReadAsStringAsync
             If resp.StatusCode = HttpStatusCode.OK Then
                 Return JsonConvert.DeserializeObject(Of ExportToCloud.json.JSON_PushBulletGetUploaadUrl)(re, Base.JSONhandler)
@@ -30,6 +30,8 @@ Partial Public Class PushBulletCls
                 Dim Err As String = Newtonsoft.Json.Linq.JObject.Parse(re).Item("error").Item("message").ToString
                 Throw ExceptionCls.CreateException(Err, resp.StatusCode)
             End If
+            End Using
+            End Using
         End Using
     End Function
 
