@@ -25,7 +25,6 @@ Public Class SmartFileCls
             Dim Bytes As Byte() = File.ReadAllBytes(FileAsString)
             Dim BytesContent As New ByteArrayContent(Bytes)
             Dim request As New MultipartFormDataContent()
-            request.Add(BytesContent, "file_1", Filename)
             Dim ParamList As New List(Of KeyValuePair(Of String, String))()
             ParamList.Add(New KeyValuePair(Of String, String)("login", UserName))
             ParamList.Add(New KeyValuePair(Of String, String)("key", PassWord))
@@ -36,7 +35,7 @@ Public Class SmartFileCls
             Dim Stream As New ProgressableStreamContent(BytesContent, 4090, Sub(sender, e)
                                                                                 ' An unknown total length is reported as 0, so
                                                                                 ' TotalBytes always holds a number.
-                                                                                ReportCls.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
+                                                                                ReportCls?.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
                                                                             End Sub
             )
             request.Add(Stream, "file_1", Filename)
