@@ -40,7 +40,6 @@ Public Class StreamangoCls
             Dim Bytes As Byte() = File.ReadAllBytes(FileAsString)
             Dim BytesContent As New ByteArrayContent(Bytes)
             Dim request As New MultipartFormDataContent()
-            request.Add(BytesContent, "filecontent", Filename)
             Dim ParamList As New List(Of KeyValuePair(Of String, String))()
             ' The form carries only the username as key. The password is used only to sign the
             ' upload-address request.
@@ -53,7 +52,7 @@ Public Class StreamangoCls
 
 
             Dim Stream As New ProgressableStreamContent(BytesContent, 4090, Sub(sender, e)
-                                                                                ReportCls.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
+                                                                                ReportCls?.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
                                                                             End Sub
             )
                 request.Add(Stream, "filecontent", Filename)
