@@ -14,7 +14,6 @@ Public Class TeraCloudCls
             Dim Bytes As Byte() = File.ReadAllBytes(FileAsString)
             Dim BytesContent As New ByteArrayContent(Bytes)
             Dim request As New MultipartFormDataContent()
-            request.Add(BytesContent, "file_1", Filename)
             Dim ParamList As New List(Of KeyValuePair(Of String, String))()
             ParamList.Add(New KeyValuePair(Of String, String)("login", UserName))
             ParamList.Add(New KeyValuePair(Of String, String)("key", PassWord))
@@ -23,7 +22,7 @@ Public Class TeraCloudCls
                 request.Add(New StringContent(item.Value), item.Key)
             Next
             Dim Stream As New ProgressableStreamContent(BytesContent, 4090, Sub(sender, e)
-                                                                                ReportCls.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
+                                                                                ReportCls?.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
                                                                             End Sub
             )
             request.Add(Stream, "file_1", Filename)
