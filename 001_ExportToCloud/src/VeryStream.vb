@@ -43,7 +43,6 @@ Public Class VeryStreamCls
             Dim Bytes As Byte() = File.ReadAllBytes(FileAsString)
             Dim BytesContent As New ByteArrayContent(Bytes)
             Dim request As New MultipartFormDataContent()
-            request.Add(BytesContent, "file_1", Filename)
             Dim ParamList As New List(Of KeyValuePair(Of String, String))()
             ParamList.Add(New KeyValuePair(Of String, String)("login", APIID))
             ParamList.Add(New KeyValuePair(Of String, String)("key", APIKey))
@@ -52,7 +51,7 @@ Public Class VeryStreamCls
             Next
             Dim Stream As New ProgressableStreamContent(BytesContent, 4090, Sub(sender, e)
                                                                                 ' An unknown total length is reported as 0.
-                                                                                ReportCls.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
+                                                                                ReportCls?.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
                                                                             End Sub
             )
             request.Add(Stream, "file_1", Filename)
