@@ -8,7 +8,7 @@ Imports ExportToCloud.json
 ''' Wraps the VeryStream file API. Both calls post login and key as a form-encoded body and take a
 ''' JSON status of 200 as success.
 ''' </summary>
-Public Class VeryStreamCls
+Partial Public Class VeryStreamCls
     Private Const URL_UPLOAD_GET As String = "https://api.verystream.com/file/ul"
     Private Const URL_REMOTEUPLOAD As String = "https://api.verystream.com/remotedl/add"
 
