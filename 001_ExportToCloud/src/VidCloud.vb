@@ -43,7 +43,6 @@ Public Class VidCloudCls
             Dim Bytes As Byte() = File.ReadAllBytes(FileAsString)
             Dim BytesContent As New ByteArrayContent(Bytes)
             Dim request As New MultipartFormDataContent()
-            request.Add(BytesContent, "file_1", Filename)
             Dim ParamList As New List(Of KeyValuePair(Of String, String))()
             ParamList.Add(New KeyValuePair(Of String, String)("login", APILogin))
             ParamList.Add(New KeyValuePair(Of String, String)("key", APIKey))
@@ -53,7 +52,7 @@ Public Class VidCloudCls
             Dim Stream As New ProgressableStreamContent(BytesContent, 4090, Sub(sender, e)
                                                                                 ' An unknown total length is reported as 0, so
                                                                                 ' TotalBytes always holds a number.
-                                                                                ReportCls.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
+                                                                                ReportCls?.Report(New ReportStatus With {.ProgressPercentage = e.ProgressPercentage, .BytesTransferred = e.BytesTransferred, .TotalBytes = If(e.TotalBytes Is Nothing, 0, e.TotalBytes), .TextStatus = "Uploading..."})
                                                                             End Sub
             )
             request.Add(Stream, "file_1", Filename)
