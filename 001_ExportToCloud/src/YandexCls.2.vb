@@ -15,7 +15,7 @@ Partial Public Class YandexCls
         ' The path is always rooted, so "a.txt" becomes "/a.txt".
         query.Add("path", "/" + w)
         query.Add("fields", "name")
-        query.Add("overwrite", CStr(False))
+        query.Add("overwrite", CStr(overwrite))
         Using client = New Base.HttpClient()
             client.DefaultRequestHeaders.Add("Authorization", "OAuth " & ud)
             Dim req = New Uri("https://cloud-api.yandex.net/v1/disk/resources/upload" + utilites.AsQueryString(query))
