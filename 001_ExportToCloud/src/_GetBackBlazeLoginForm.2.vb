@@ -6,22 +6,30 @@ Partial Public Class _GetBackBlazeLoginForm
         Else
             Me.B_ShowBuckets.Text = "Please Wait..."
         End If
-        Dim T = Await ExportToCloud.BackBlazeCls.Get_Token(Me.T_user.Text, Me.T_pass.Text)
-        Me.AccessToken = T.authorizationToken
-        Me.ApiBaseUrl = T.apiUrl
-        Dim Buckets = Await BackBlazeCls.GET_ListBuckets(T.accountId, T.apiUrl, T.authorizationToken)
-        ' The box shows bucket names, while the value is the bucket ID.
-        Me.CoB_Buckets.DisplayMember = "Text"
-        Me.CoB_Buckets.ValueMember = "ID"
-        ' Items are never cleared, so each click appends the buckets again.
-        For Each item In Buckets.BucketsList
-            Dim cmboxitm As New ComboboxItem
-            cmboxitm.Text = item.bucketName
-            cmboxitm.ID = item.bucketId
-            Me.CoB_Buckets.Items.Add(cmboxitm)
-        Next
-        Me.CoB_Buckets.SelectedIndex = 0
-        Me.B_ShowBuckets.Text = "Show Buckets"
-        Me.CoB_Buckets.Enabled = True
+        Try
+            Dim T = Await ExportToCloud.BackBlazeCls.Get_Token(Me.T_user.Text, Me.T_pass.Text)
+            Me.AccessToken = T.authorizationToken
+            Me.ApiBaseUrl = T.apiUrl
+            Dim Buckets = Await BackBlazeCls.GET_ListBuckets(T.accountId, T.apiUrl, T.authorizationToken)
+            ' The box shows bucket names, while the value is the bucket ID.
+            Me.CoB_Buckets.DisplayMember = "Text"
+            Me.CoB_Buckets.ValueMember = "ID"
+            ' Items are cleared first, so each click shows the current buckets once.
+            Me.CoB_Buckets.Items.Clear()
+            For Each item In Buckets.BucketsList
+                Dim cmboxitm As New ComboboxItem
+                cmboxitm.Text = item.bucketName
+                cmboxitm.ID = item.bucketId
+                Me.CoB_Buckets.Items.Add(cmboxitm)
+            Next
+            If Me.CoB_Buckets.Items.Count > 0 Then
+                Me.CoB_Buckets.SelectedIndex = 0
+            End If
+            Me.B_ShowBuckets.Text = "Show Buckets"
+            Me.CoB_Buckets.Enabled = True
+        Catch ex As System.Exception
+            Me.B_ShowBuckets.Text = "Show Buckets"
+            System.Windows.Forms.MessageBox.Show(ex.Message)
+        End Try
     End Sub
 End Class
