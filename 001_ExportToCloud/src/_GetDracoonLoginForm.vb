@@ -16,6 +16,7 @@ Partial Public Class _GetDracoonLoginForm
         Me.AccessToken = tk.token
         Dim RoomsList = Await DracoonCls.GET_ListRooms(Me.AccessToken)
 
+        CoB_Rooms.Items.Clear()
         CoB_Rooms.DisplayMember = "Text"
         CoB_Rooms.ValueMember = "ID"
         For Each it In RoomsList.RoomsList
