@@ -1,5 +1,6 @@
 Namespace json
 Public Class JSON_DailymotionError
+    <Newtonsoft.Json.JsonProperty("error")>
     Property _error As Dailymotion_Error
 End Class
 Public Class Dailymotion_Error
