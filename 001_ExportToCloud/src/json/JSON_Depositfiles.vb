@@ -34,7 +34,7 @@ Public Class JSON_DepositfilesStatusCode
     Property status_code As String
     ReadOnly Property Success As Boolean
         Get
-            Return If(status_code.Equals(0), False, True)
+            Return If("0".Equals(status_code), False, True)
         End Get
     End Property
 End Class
