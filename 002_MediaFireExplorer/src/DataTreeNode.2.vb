@@ -59,6 +59,7 @@ Partial Public Class DataTreeNode
             ' Clearing first makes a reload replace the children, including any placeholder nodes,
             ' instead of adding to them.
             Me.Nodes.Clear()
+            Me.LoadMoreButton.Tag = 1
             ' Folders and files are both requested with the page number kept in
             ' LoadMoreButton.Tag.
             Dim foldersList As JSON_ListFolder = Await MainForm.mdfr.Data.Folder("").ListFolders(Limit:=1000, Page:=Me.LoadMoreButton.Tag)
@@ -172,6 +173,7 @@ Partial Public Class DataTreeNode
 
         Catch ex As MediafireException
             Me.StatusCell.Text = $"<font color=""Red"">({ex.Message})</font>"
+            Exit Function
         End Try
         Me.StatusCell.Text = "<font color=""MediumSeaGreen"">(Uploaded Successfully, Refreshing...)</font>"
         ' The refresh waits five seconds after the upload call returns.
