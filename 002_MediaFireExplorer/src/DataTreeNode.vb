@@ -319,7 +319,7 @@ Public Class DataTreeNode
                                     PopulateTempList(d.DMeta, eFileType.Folders)
                                 End Sub)
 
-            End Function)
+            End Function).Unwrap()
 
         'Set MainForm Status
         Status.Image = My.Resources.monitorfolder_16
