@@ -205,6 +205,7 @@ Partial Public Class ItemTreeNode
     Private Async Sub SentToIDMD_Click(sender As Object, e As EventArgs)
         Dim IDMDC As New CIDMLinkTransmitter
 
+        Try
         Dim Res = Await MainForm.mdfr.Share.GetFileLinks(
             MFID:=Me.FMeta.FileID,
             LinkType:=LinkTypeEnum.DirectAudioVideo
@@ -222,6 +223,10 @@ Partial Public Class ItemTreeNode
             sLocalPath:=Nothing,
             sLocalFileName:=Me.FMeta.name,
             lFilesize:=0)
+
+        Catch ex As MediafireException
+            Me.StatusCell.Text = $"<font color=""Red"">({ex.Message})</font>"
+        End Try
 
     End Sub
 
@@ -475,17 +480,17 @@ Partial Public Class ItemTreeNode
                 Dim FFG As JSON_CreateNewFolder = Await MainForm.mdfr.Data.Folder(Me.DMeta.FolderID).Create(CreatedFolderName, True)
 
                 Await Me.POST_UploadFolder(F.SelectedPath, FFG.response.FolderID)
+                Me.StatusCell.Text = "<font color=""MediumSeaGreen"">(Uploaded Successfully, Refreshing...)</font>"
+
+                ' After five seconds, InvokeDoubleClick raises this node's double-click as if the user
+                ' had done it.
+                Await Task.Delay(TimeSpan.FromSeconds(5))
+                Me.InvokeDoubleClick()
             End If
 
         Catch ex As MediafireException
             Me.StatusCell.Text = $"<font color=""Red"">({ex.Message})</font>"
         End Try
-        Me.StatusCell.Text = "<font color=""MediumSeaGreen"">(Uploaded Successfully, Refreshing...)</font>"
-
-        ' After five seconds, InvokeDoubleClick raises this node's double-click as if the user
-        ' had done it.
-        Await Task.Delay(TimeSpan.FromSeconds(5))
-        Me.InvokeDoubleClick()
     End Sub
 
     ''' <summary>
@@ -496,6 +501,7 @@ Partial Public Class ItemTreeNode
     Public Async Function GetFilesFolders() As Task
         Try
             Me.Nodes.Clear()
+            Me.LoadMoreButton.Tag = 1
 
             ' Folders are fetched with a fixed limit of 1000 per chunk, while files use the
             ' LimitResults setting, so the two page sizes can differ.
