@@ -326,7 +326,9 @@ Public Class ItemTreeNode
                                 Using cts As New CancellationTokenSource
                                     ' DownCancel is the item in this node's progress bar menu;
                                     ' clicking it cancels this transfer's token.
-                                    AddHandler DownCancel.Click, Sub(sender As Object, arg As EventArgs) cts.Cancel()
+                                    Dim onCancel As EventHandler = Sub(sender As Object, arg As EventArgs) cts.Cancel()
+                                    AddHandler DownCancel.Click, onCancel
+                                    Try
                                     Await POST_DownloadFile(New TaskbarProgress(Sub(r As ReportStatus)
                                                                                     Dim bar As SegmentProgressBar = CType(Me.Cells(3).HostedControl, SegmentProgressBar)
                                                                                     ' Status reads "{TextStatus}   -
@@ -337,6 +339,9 @@ Public Class ItemTreeNode
                                                                                     ' ProgressPercentage.
                                                                                     bar.Value = r.ProgressPercentage
                                                                                 End Sub, AddressOf BracketsInfo, cts), FMeta.name, FMeta.links.normal_download, False, cts.Token)
+                                    Finally
+                                        RemoveHandler DownCancel.Click, onCancel
+                                    End Try
                                 End Using
                             End Sub
         Return x
@@ -348,7 +353,9 @@ Public Class ItemTreeNode
                                 ' My.Settings.FileFilters.
                                 Using cts As New CancellationTokenSource, ofd As New OpenFileDialog With {.Filter = "All files (*.*)|*.*", .CheckFileExists = True, .CheckPathExists = True, .Multiselect = False, .ValidateNames = True, .Title = "Select File"}
                                     If ofd.ShowDialog = Windows.Forms.DialogResult.OK Then
-                                        AddHandler DownCancel.Click, Sub(sender As Object, arg As EventArgs) cts.Cancel()
+                                        Dim onCancel As EventHandler = Sub(sender As Object, arg As EventArgs) cts.Cancel()
+                                        AddHandler DownCancel.Click, onCancel
+                                        Try
                                         Dim p_res = Await POST_FileUpdate(FMeta.quickkey, New TaskbarProgress(Sub(r As ReportStatus)
                                                                                                                   Dim bar As SegmentProgressBar = CType(Me.Cells(3).HostedControl, SegmentProgressBar)
                                                                                                                   StatusCell.Text = $"{r.TextStatus}   -   {ConvSize(r.BytesTransferred)}/{ConvSize(r.TotalBytes)}  "
@@ -358,6 +365,9 @@ Public Class ItemTreeNode
                                         If p_res Then
                                             Me.RefreshParent()
                                         End If
+                                        Finally
+                                            RemoveHandler DownCancel.Click, onCancel
+                                        End Try
                                     End If
                                 End Using
                             End Sub
@@ -414,7 +424,7 @@ Public Class ItemTreeNode
                                 ' The package is looked up by the file hash. Without a
                                 ' package_upload nothing else runs and no session is opened.
                                 Dim p = Await GetUrlData(Of ChoosePackage)($"https://www.mirrorcreator.com/api.php?type=choose&package={FMeta.hash}")
-                                If p.package_upload IsNot Nothing Then
+                                If p IsNot Nothing AndAlso p.package_upload IsNot Nothing Then
                                     Dim session = FormsCollection.OLH.Add()
                                     Dim pack = p.package_upload
                                     pack.name = FMeta.filename
@@ -625,8 +635,8 @@ Public Class ItemTreeNode
     End Function
 
     ''' <summary>
-    ''' Fetches this folder's contents through a new session and appends folders, then files, as
-    ''' children. It runs on every double-click, including those replayed by RefreshParent.
+    ''' Fetches this folder's contents through a new session and puts folders, then files, in
+    ''' place of its children. It runs on every double-click, including those replayed by RefreshParent.
     ''' </summary>
     Async Function GetFilesFolders() As Task
         Dim NewSession = FormsCollection.OLH.Add()
@@ -641,6 +651,7 @@ Public Class ItemTreeNode
             Dim jfo As New List(Of ItemTreeNode)
             hd.DirContents.Folders.ForEach(Sub(xx) jfo.Add(New ItemTreeNode(xx))) 'add folders to filetreenode list together with class parsers
             ' Folders are added before files so they are listed first under this node.
+            Me.Nodes.Clear()
             Me.Nodes.AddRange(jfo.ToArray())
             Await hd.DirContents.Files.ForEachAsync(folderlocalpath:=If(hd.Path, Nothing), ItemParent:=Me) 'Create All the files
         End If
