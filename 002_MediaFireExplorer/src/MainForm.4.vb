@@ -71,7 +71,7 @@ Partial Public Class MainForm
                             ' reports.
                             Dim ParNod As CustomsItemNode = ReturnedNode(Tnod.Nodes, FileX.parent_folderkey)
                             Dim FileNod = tv_AddFiles(New CustomsItemNode With {.ParentNode = ParNod, .Tag = CustomsItemNode.Converter(FileX)})
-                            FileNod._Cloud = Tnod._Cloud
+                            If FileNod IsNot Nothing Then FileNod._Cloud = Tnod._Cloud
                             ' The node is added through Invoke so that the tree is changed on the
                             ' thread that owns the form.
                             If FileNod IsNot Nothing Then Me.Invoke(Sub() ParNod.Nodes.Add(FileNod))
@@ -101,7 +101,7 @@ Partial Public Class MainForm
                         For Each FolderX In Folders
                             Dim ParNod As CustomsItemNode = ReturnedNode(Tnod.Nodes, FolderX.parent_folderkey)
                             Dim FolderNod = tv_AddFolders(New CustomsItemNode With {.ParentNode = ParNod, .Tag = CustomsItemNode.Converter(FolderX)})
-                            FolderNod._Cloud = Tnod._Cloud
+                            If FolderNod IsNot Nothing Then FolderNod._Cloud = Tnod._Cloud
                             If FolderNod IsNot Nothing Then
                                 ' Adding through Invoke keeps tree changes on the form's thread,
                                 ' as in the file pass.
@@ -163,7 +163,7 @@ Partial Public Class MainForm
                         For Each FileX In Files
                             Dim ParNod As CustomsItemNode = ReturnedNode(Tnod.Nodes, FileX.parent_folderkey)
                             Dim FileNod = tv_AddFiles(New CustomsItemNode With {.ParentNode = ParNod, .Tag = CustomsItemNode.Converter(FileX)})
-                            FileNod._Cloud = Tnod._Cloud
+                            If FileNod IsNot Nothing Then FileNod._Cloud = Tnod._Cloud
                             If FileNod IsNot Nothing Then Me.Invoke(Sub() ParNod.Nodes.Add(FileNod))
 
                         Next
@@ -191,7 +191,7 @@ Partial Public Class MainForm
                         For Each FolderX In Folders
                             Dim ParNod As CustomsItemNode = ReturnedNode(Tnod.Nodes, FolderX.parent_folderkey)
                             Dim FolderNod = tv_AddFolders(New CustomsItemNode With {.ParentNode = ParNod, .Tag = CustomsItemNode.Converter(FolderX)})
-                            FolderNod._Cloud = Tnod._Cloud
+                            If FolderNod IsNot Nothing Then FolderNod._Cloud = Tnod._Cloud
                             If FolderNod IsNot Nothing Then
                                 Me.Invoke(Sub()
                                               ParNod.Nodes.Add(FolderNod)
