@@ -19,7 +19,7 @@ Module NotepadHelper
     ''' message leaves that part as Notepad opened it.
     ''' </summary>
     Sub ShowMessage(Optional message As String = Nothing, Optional title As String = Nothing)
-        Dim p As Process = Process.Start(New ProcessStartInfo("notepad.exe"))
+        Using p As Process = Process.Start(New ProcessStartInfo("notepad.exe"))
         If p IsNot Nothing Then
             ' The window handles are read only after this wait, once the main window exists.
             p.WaitForInputIdle() ' give process time to create main window
@@ -33,6 +33,7 @@ Module NotepadHelper
                 SendMessage(c, &HC, 0, message)
             End If
         End If
+        End Using
 
     End Sub
 
