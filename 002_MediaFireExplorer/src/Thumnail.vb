@@ -59,6 +59,9 @@ Public Class Thumnail
 #Disable Warning BC42016 ' Conversion de type "Object" en type "Rectangle".
                     thumbGraph.DrawImage(Image:=Original, rect:=imageRectangle)
 #Enable Warning BC42016 ' Conversion de type "Object" en type "Rectangle".
+                    thumbGraph.Dispose()
+                    Original.Dispose()
+                    Dim FullImg As Bitmap = thumbImg
 
                     ' The output size follows the header rather than W and H: 57x36 if
                     ' HeadersFolders lists it, otherwise 33x33.
@@ -66,9 +69,11 @@ Public Class Thumnail
                         ' The abort callback always returns False, so thumbnail generation is
                         ' never cancelled.
                         thumbImg = thumbImg.GetThumbnailImage(57, 36, New Image.GetThumbnailImageAbort(Function() False), IntPtr.Zero)
+                        FullImg.Dispose()
                         Return thumbImg
                     Else
                         thumbImg = thumbImg.GetThumnail(33, 33)
+                        If thumbImg IsNot FullImg Then FullImg.Dispose()
                         Return thumbImg
                     End If
 
@@ -93,12 +98,17 @@ Public Class Thumnail
 #Disable Warning BC42016 ' Conversion de type "Object" en type "Rectangle".
                             thumbGraph.DrawImage(Image:=Original, rect:=imageRectangle)
 #Enable Warning BC42016 ' Conversion de type "Object" en type "Rectangle".
+                            thumbGraph.Dispose()
+                            Original.Dispose()
+                            Dim FullImg As Bitmap = thumbImg
 
                             If MediafireSDK.C_Header(Of FileHeader).HeadersFolders.Contains(FileHeader) Then
                             thumbImg = thumbImg.GetThumbnailImage(57, 36, New Image.GetThumbnailImageAbort(Function() False), IntPtr.Zero)
+                            FullImg.Dispose()
                             Return thumbImg
                         Else
                             thumbImg = thumbImg.GetThumnail(33, 33)
+                            If thumbImg IsNot FullImg Then FullImg.Dispose()
                             Return thumbImg
                         End If
                     Else
@@ -114,7 +124,9 @@ Public Class Thumnail
                             gif = gif.GetThumnail(W, H)
                             Return gif
                         Else
-                            Return img.GetThumnail(W, H)
+                            Dim Reduced As Image = img.GetThumnail(W, H)
+                            If Reduced IsNot img Then img.Dispose()
+                            Return Reduced
                         End If
 
                     End If
@@ -123,16 +135,20 @@ Public Class Thumnail
 
 
 
-            ElseIf FileExt = C_Extensiones(Of Extension).tga OrElse FileExt = C_Extensiones(Of Extension).cr2 AndAlso TipoIMG = C_Header(Of FileHeader)._TIFFa18 Then
+            ElseIf FileExt = C_Extensiones(Of Extension).tga OrElse FileExt = C_Extensiones(Of Extension).cr2 AndAlso FileHeader = C_Header(Of FileHeader)._TIFFa18 Then
 
                 Dim Thumbnail As Image = General.LoadTgaFile(FileFullPath)
 
-                Return Thumbnail.GetThumnail(W, H)
+                Dim Reduced As Image = Thumbnail.GetThumnail(W, H)
+                If Reduced IsNot Thumbnail Then Thumbnail.Dispose()
+                Return Reduced
 
             ElseIf Regex.IsMatch(FileExt, C_Extensiones(Of Extension).psd) AndAlso FileHeader = C_Header(Of FileHeader).Photoshop Then
 
                 Dim PSD_Thumb As Bitmap = PSD.FromFile(FileFullPath)
-                Return PSD_Thumb.GetThumnail(W, H)
+                Dim Reduced As Image = PSD_Thumb.GetThumnail(W, H)
+                If Reduced IsNot PSD_Thumb Then PSD_Thumb.Dispose()
+                Return Reduced
 
             End If
 
