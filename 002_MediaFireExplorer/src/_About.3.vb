@@ -38,9 +38,9 @@ Public Class _About
                 Exit Sub
             Else
                 'need to inform the user
-                L_GetLatestVersion.Visible = True
+                L_GetLatestVersion.Visible = TheRelease.assets.Any
                 'lets put the url to a property
-                L_GetLatestVersion.Tag = TheRelease.assets.FirstOrDefault.browser_download_url.ToString
+                If TheRelease.assets.FirstOrDefault IsNot Nothing Then L_GetLatestVersion.Tag = TheRelease.assets.FirstOrDefault.browser_download_url.ToString
             End If
 
         End If
