@@ -80,6 +80,7 @@ Partial Public Class _AccountPublicLinks
     Private Async Sub VistaTreeView1_OpeningNode(sender As Object, e As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaTreeEventArgs) Handles VistaTreeView1.OpeningNode
         Dim n As DeQmaTechThemeBase.TreeView.VistaTreeView.VistaNode = e.Node
         ProgressIndicator1.Start()
+        n.Nodes.Clear()
         Await GetFolders(n)
         ProgressIndicator1.Stop()
     End Sub
@@ -97,6 +98,7 @@ Partial Public Class _AccountPublicLinks
                 DataGridView1.Rows.RemoveAt(row.Index)
                 B_LinksCount.Text = DataGridView1.Rows.Count
             Catch ex As MediafireSDK.MediafireException
+                ProgressIndicator1.Stop()
                 MainForm.ThrowError(ex.Message)
             End Try
         End If
