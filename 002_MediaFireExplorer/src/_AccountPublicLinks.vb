@@ -3,6 +3,7 @@ Imports MediafireSDK.utilitiez
 
 Public Class _AccountPublicLinks
     Public Property TheMoreCursor As String
+    Private LastContextMenu As ColoredContextMenuStrip
     Private Async Sub _GetAccountSharedLinks_Load(sender As Object, e As EventArgs) Handles MyBase.Load
     End Sub
     Private Async Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellClick
@@ -11,18 +12,19 @@ Public Class _AccountPublicLinks
     Private Sub B_ExportToExecl_Click(sender As Object, e As EventArgs) Handles B_ExportToExecl.Click
         ProgressIndicator1.Start()
         Dim oSFD As New DeQma.FileFolderDialogs.VistaSaveFileDialog
-        oSFD.Filter = "Excel 2003|*.xls|Excel 2007+|*.xlsx"
+        oSFD.Filter = "Excel 2007+|*.xlsx"
         oSFD.Title = "Save Excel File"
         oSFD.AddExtension = True
         oSFD.FilterIndex = 0
         oSFD.SupportMultiDottedExtensions = False
-        oSFD.DefaultExt = ".xls"
+        oSFD.DefaultExt = ".xlsx"
         ' A cancelled dialog or an empty file name writes nothing, but the indicator is still
         ' stopped below.
         If oSFD.ShowDialog = DialogResult.OK AndAlso Not String.IsNullOrEmpty(oSFD.FileName) Then
             ' Each row becomes a two-item array of name and URL. LoadFromArrays writes one sheet
             ' row per array, starting at A1.
             Dim data = (From Row As DataGridViewRow In DataGridView1.Rows Select {CStr(Row.Cells("Col_Name").Value), CStr(Row.Cells("Col_Url").Value)}).ToList
+            If System.IO.File.Exists(oSFD.FileName) Then System.IO.File.Delete(oSFD.FileName)
             Dim newFile As New System.IO.FileInfo(oSFD.FileName)
             Using xlPackage As New OfficeOpenXml.ExcelPackage(newFile)
                 Dim worksheet = xlPackage.Workbook.Worksheets.Add("RemoteUrlUploadQueue_Sheet")
@@ -44,7 +46,7 @@ Public Class _AccountPublicLinks
                     Dim ItemsCount As Integer = 0
                     For Each ROW As DataGridViewRow In DataGridView1.Rows
                         ' Writes one line per grid row as name, then URL, separated by a comma.
-                        sw.WriteLine("{0},{1}", ROW.Cells("Col_Name").Value, ROW.Cells("Col_Url").Value)
+                        sw.WriteLine("{0},{1}", CsvField(ROW.Cells("Col_Name").Value), CsvField(ROW.Cells("Col_Url").Value))
                         ItemsCount += 1
                         ' Updated on every row, so the final text reads "n/n" once all rows are
                         ' written.
@@ -57,19 +59,28 @@ Public Class _AccountPublicLinks
     Private Sub DataGridView1_CellMouseMove(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseMove
         ' Index 4 is Col_UnPublic, the fifth column added to the grid, so reordering the columns
         ' means changing this number.
-        If DataGridView1.Columns(e.ColumnIndex).Index = 4 Then
+        If e.ColumnIndex = 4 Then
             DataGridView1.Cursor = Cursors.Hand
         Else
             DataGridView1.Cursor = Cursors.Default
         End If
     End Sub
+    Friend Shared Function CsvField(value As Object) As String
+        Dim s As String = If(value Is Nothing, String.Empty, value.ToString())
+        If s.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & s.Replace("""", """""") & """"
+        End If
+        Return s
+    End Function
     Private Sub DataGridView1_CellMouseLeave(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellMouseLeave
         DataGridView1.Cursor = Cursors.Default
     End Sub
     Private Sub DataGridView1_MouseClick(sender As Object, e As MouseEventArgs) Handles DataGridView1.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If DataGridView1.SelectedRows.Count > 0 Then
+                If LastContextMenu IsNot Nothing Then LastContextMenu.Dispose()
                 Dim MyContextMenu As New ColoredContextMenuStrip
+                LastContextMenu = MyContextMenu
                 MyContextMenu.ShowImageMargin = False
                 MyContextMenu.ThinklessColor = Color.FromArgb(21, 205, 114)
                 MyContextMenu.TrackingColor = Color.FromArgb(99, 221, 161)
