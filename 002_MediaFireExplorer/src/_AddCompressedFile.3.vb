@@ -58,8 +58,8 @@ Public Class _AddCompressedFile
             ._Path = itm.FileName
 
 
-            ._CreatedDate = itm.LastWriteTime
-            ._ModifiedDate = itm.LastAccessTime
+            ._CreatedDate = itm.CreationTime
+            ._ModifiedDate = itm.LastWriteTime
 
             ._FileOrFolder = If(itm.IsDirectory, CustomsZipNode.TyPeEnum.Directory, CustomsZipNode.TyPeEnum.File)
             ._MNode = itm
@@ -73,13 +73,15 @@ Public Class _AddCompressedFile
 
     Private Sub B_GetAllChecked_Click(sender As Object, e As EventArgs) Handles B_GetAllChecked.Click
         If TreeListView1.CheckedItems.Count > 0 Then
+            RemoveHandler extr.FileExtractionStarted, AddressOf Extr_FileExtractionStarted
+            AddHandler extr.FileExtractionStarted, AddressOf Extr_FileExtractionStarted
             For Each node As CustomsZipNode In TreeListView1.CheckedItems
                 ' Checking a folder extracts nothing. Only files that are checked themselves are
                 ' returned.
                 If Not node._FileOrFolder = CustomsZipNode.TyPeEnum.File Then Continue For ' Skip non files
                 Dim extractedstr As MemoryStream = New MemoryStream
                 extr.ExtractFile(node._MNode.Index, extractedstr)
-                AddHandler extr.FileExtractionStarted, Sub(x, y) StatusLabel.Text = String.Format("file[{0}] [{1}] successfully extracted", y.FileInfo.FileName, DraviRioFunctions.Bytes_To_KbMbGb.SetBytes(y.FileInfo.Size))
+
                 ' Only the bare file name is kept, so same-named files from different folders give
                 ' duplicate names.
                 ExtractedStreams.Add(New ExtractStream With {.ByteArr = extractedstr.ToArray(), .ByteArrName = node._Name})
@@ -88,6 +90,10 @@ Public Class _AddCompressedFile
             ' empty list.
             DialogResult = Windows.Forms.DialogResult.OK
         End If
+    End Sub
+
+    Private Sub Extr_FileExtractionStarted(sender As Object, y As FileInfoEventArgs)
+        StatusLabel.Text = String.Format("file[{0}] [{1}] successfully extracted", y.FileInfo.FileName, DraviRioFunctions.Bytes_To_KbMbGb.SetBytes(y.FileInfo.Size))
     End Sub
 
 #End Region

@@ -12,6 +12,7 @@ namespace SevenZip
     {
         public int Index { get; set; }
         public string FileName { get; set; }
+        public DateTime CreationTime { get; set; }
         public DateTime LastWriteTime { get; set; }
         public DateTime LastAccessTime { get; set; }
         public ulong Size { get; set; }
@@ -49,6 +50,7 @@ namespace SevenZip
                         FileName = (e.Key ?? "").Replace('\\', '/').TrimEnd('/').Replace('/', Path.DirectorySeparatorChar),
                         IsDirectory = e.IsDirectory,
                         Size = (ulong)Math.Max(0, e.Size),
+                        CreationTime = e.CreatedTime ?? DateTime.MinValue,
                         LastWriteTime = e.LastModifiedTime ?? DateTime.MinValue,
                         LastAccessTime = e.LastAccessedTime ?? DateTime.MinValue,
                     }).ToList().AsReadOnly();
