@@ -21,7 +21,7 @@ Partial Public Class _Files
                 LoadMoreButton1.Enabled = True
                 ' Tag holds the next page number, starting at 1. It goes back to 1 once no more
                 ' files remain.
-                LoadMoreButton1.Tag += 1
+                LoadMoreButton1.Tag = 2
             Else
                 LoadMoreButton1.Enabled = False
                 LoadMoreButton1.Tag = 1
