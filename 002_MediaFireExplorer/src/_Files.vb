@@ -29,6 +29,6 @@ Public Class _Files
         Me.DialogResult = DialogResult.OK
     End Sub
     Private Sub TreeviewFilesAdv1_AfterCheck(sender As Object, e As DevComponents.AdvTree.AdvTreeCellEventArgs) Handles TreeviewFilesAdv1.AfterCheck
-        B_OK.Enabled = e.Cell.Checked
+        B_OK.Enabled = e.Cell.Checked OrElse TreeviewFilesAdv1.CheckedNodes.Count > 0
     End Sub
 End Class
