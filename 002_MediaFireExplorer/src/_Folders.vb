@@ -7,7 +7,7 @@ Partial Public Class _Folders
             Dim JSON_ListFolder As JSON.JSON_ListFolder = Await MainForm.mdfr.Data.Folder(DMeta.FolderID).ListFolders(FF, FoldersOrderByEnum.None, SortEnum.asc, ReadOnlySettings.opt.LimitResults, CInt(LoadMoreButton.Tag))
             ' Nodes are cleared only after the request returns, so a MediafireException leaves the
             ' current children in place.
-            Me.Nodes.Clear()
+            If CInt(LoadMoreButton.Tag) <= 1 Then Me.Nodes.Clear()
             For Each dfol As JSON.JSON_Folder_basic In JSON_ListFolder.response.folder_content.FoldersList
                 Me.Nodes.Add(New ItemTreeNode(dfol, True))
             Next
