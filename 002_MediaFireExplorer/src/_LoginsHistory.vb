@@ -35,7 +35,7 @@ Public Class _LoginsHistory
         Handles DataGridView1.CellMouseMove
         ' Index 5 is Col_ok, the sixth column added in the designer. Only that clickable column
         ' shows a hand cursor.
-        If DataGridView1.Columns(e.ColumnIndex).Index = 5 Then
+        If e.ColumnIndex = 5 Then
             DataGridView1.Cursor = Cursors.Hand
         Else
             DataGridView1.Cursor = Cursors.Default
