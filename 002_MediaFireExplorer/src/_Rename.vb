@@ -12,7 +12,7 @@ Public Class _Rename
         ' KeyData includes modifier keys, so only a bare Enter confirms; Shift+Enter or Ctrl+Enter
         ' are ignored.
         If e.KeyData = Keys.Enter Then
-            If Not T_FileName.Text Is Nothing Then
+            If Not String.IsNullOrEmpty(T_FileName.Text) Then
                 ' Setting DialogResult closes the modal dialog, the same as clicking OK.
                 Me.DialogResult = DialogResult.OK
             End If
