@@ -28,6 +28,12 @@ Partial Public Class _opations
                                                                     MainForm.mf_user,
                                                                     MainForm.mf_pass, True, False, True)
 
+                If Not ge Then
+                    MsgBox("The file-hosting login could not be registered.")
+                    Me.ProgressIndicator1.Stop()
+                    Return
+                End If
+
                 Dim xinfo As DorsaRa.JSON.JSON_UserInfo = Await client.UserInfo
 
                 T_UploadMagnet_apikey.Text = xinfo.APIKey
