@@ -40,12 +40,11 @@ Namespace JSON
         ''' Daily Traffic from user account (in MB)
         ''' </summary>
         ''' <returns></returns>
-        Public ReadOnly Property TotalTraffic As Integer
+        Public ReadOnly Property TotalTraffic As Long
             Get
-                ' Takes the text after the first "o". For "0o5368709120" that is 5368709120, and
-                ' any value above Integer.MaxValue (2147483647) makes CInt throw
-                ' OverflowException. A value without "o" throws IndexOutOfRangeException.
-                Return CInt(Text.RegularExpressions.Regex.Match(DailyTrafficUsed.Split("o"c)(1), "\d+").Value)
+                ' Takes the text after the first "o". For "0o5368709120" that is 5368709120, which a Long holds.
+                ' A value without "o" throws IndexOutOfRangeException.
+                Return CLng(Text.RegularExpressions.Regex.Match(DailyTrafficUsed.Split("o"c)(1), "\d+").Value)
             End Get
         End Property
 
