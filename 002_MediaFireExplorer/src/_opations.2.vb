@@ -12,7 +12,11 @@ Partial Class _opations
             Dim session As DorsaRa.GetToken.loginSession = Await DorsaRa.GetToken.GetToken(T_UploadMagnet_user.Text, T_UploadMagnet_pass.Text)
             Dim client As New DorsaRa.XClient(session)
             ' Links the hosting login held by MainForm before user info supplies the API key.
-            Await client.SetFileShareLogins(DorsaRa.UPMutilities.FileShareServiceEnum.MediaFire, MainForm.mf_user, MainForm.mf_pass, True, False, True)
+            If Not Await client.SetFileShareLogins(DorsaRa.UPMutilities.FileShareServiceEnum.MediaFire, MainForm.mf_user, MainForm.mf_pass, True, False, True) Then
+                MsgBox("The file-hosting login could not be registered.")
+                ProgressIndicator1.Stop()
+                Return
+            End If
             Dim info As DorsaRa.JSON.JSON_UserInfo = Await client.UserInfo()
 
             T_UploadMagnet_apikey.Text = info.APIKey
