@@ -648,12 +648,12 @@ Partial Public Class MainForm
 
         Dim FDSC As New VistaSaveFileDialog
         With FDSC
-            .Filter = "Excel 2003|*.xls|Excel 2007+|*.xlsx"
+            .Filter = "Excel 2007+|*.xlsx"
             .Title = "Save Excel File"
             .AddExtension = True
             .FilterIndex = 0
             .SupportMultiDottedExtensions = False
-            .DefaultExt = ".xls"
+            .DefaultExt = ".xlsx"
 
             If Not (.ShowDialog <> DialogResult.OK OrElse String.IsNullOrEmpty(.FileName)) Then
 #Disable Warning BC42016
@@ -670,6 +670,7 @@ Partial Public Class MainForm
                                                               (n._SharesDirectLink), (n._Size_Str), (n._ID), (n._CreatedDate), (n._Hash)}).ToList
 
 
+                If File.Exists(.FileName) Then File.Delete(.FileName)
                 Dim _FileInfo = New FileInfo(.FileName)
 
                 ' ExcelPackage writes the Open XML workbook format whatever extension was chosen.
@@ -699,12 +700,12 @@ Partial Public Class MainForm
             Using OBJtextwrite As New StreamWriter(.FileName)
                 Dim count As Integer = 0
                 For Each _Node As CustomsItemNode In TreeListView1.CheckedItems
-                    ' Fields are written unquoted, so a comma inside a name or date adds columns
-                    ' to that row.
+                    ' A field with a comma, quote or line break is quoted, so each row keeps
+                    ' three columns.
                     OBJtextwrite.WriteLine("{0},{1},{2}",
-                                                  (_Node.Text),
-                                                  (_Node._Size_Str),
-                                                  (_Node._CreatedDate))
+                                                  _AccountPublicLinks.CsvField(_Node.Text),
+                                                  _AccountPublicLinks.CsvField(_Node._Size_Str),
+                                                  _AccountPublicLinks.CsvField(_Node._CreatedDate))
 
 
                     count += 1

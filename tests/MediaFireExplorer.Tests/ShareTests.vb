@@ -126,24 +126,28 @@ Public Class ShareTests
     <Fact>
     Public Sub CheckedListIsExportedToExcelAndToText()
         Dim acc = NewAccount()
-        Dim a = acc.AddFile("a.txt", New Byte() {1}) : acc.AddFile("b.txt", New Byte() {2, 3}) : acc.AddFile("c.txt", New Byte() {4})
+        Dim a = acc.AddFile("a.txt", New Byte() {1}) : acc.AddFile("b.txt", New Byte() {2, 3}) : acc.AddFile("c.txt", New Byte() {4}) : acc.AddFile("x,y.txt", New Byte() {5})
         Dim form = Open()
         SignIn(form, acc.Email, acc.Password)
-        For Each n In {"a.txt", "b.txt"} : Node(form, n).Checked = True : Next
+        For Each n In {"a.txt", "b.txt", "x,y.txt"} : Node(form, n).Checked = True : Next
         Dim xlsx = Path.Combine(Path.GetTempPath(), $"{Guid.NewGuid():N}.xlsx"), txt = Path.ChangeExtension(xlsx, ".txt")
-        OnFileDialog(xlsx)
-        form.ExcelToolStripMenuItem1.PerformClick()
+        ' The second export goes over the first one's file.
+        For i = 1 To 2
+            OnFileDialog(xlsx)
+            form.ExcelToolStripMenuItem1.PerformClick()
+        Next
         Using package As New OfficeOpenXml.ExcelPackage(New FileInfo(xlsx))
             Dim sheet = package.Workbook.Worksheets(1)
-            Assert.Equal(2, sheet.Dimension.Rows)
+            Assert.Equal(3, sheet.Dimension.Rows)
             Assert.Equal(Node(form, "a.txt").FullPath, sheet.Cells(1, 1).Text)
             Assert.Contains(a.Key, sheet.Cells(1, 5).Text)
             Assert.Equal(Node(form, "b.txt")._ID, sheet.Cells(2, 7).Text)
         End Using
         OnFileDialog(txt)
         form.TxtToolStripMenuItem1.PerformClick()
-        Assert.Equal({"a.txt", "b.txt"}, File.ReadAllLines(txt).Select(Function(l) l.Split(","c)(0)).ToArray())
+        Assert.Equal({"a.txt", "b.txt", """x"}, File.ReadAllLines(txt).Select(Function(l) l.Split(","c)(0)).ToArray())
         Assert.Equal($"b.txt,{Node(form, "b.txt")._Size_Str},{Node(form, "b.txt")._CreatedDate}", File.ReadAllLines(txt)(1))
+        Assert.StartsWith("""x,y.txt"",", File.ReadAllLines(txt)(2))
     End Sub
 
     <Fact>
