@@ -57,9 +57,7 @@ Public Class _AccountPublicLinks
         End If
     End Sub
     Private Sub DataGridView1_CellMouseMove(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseMove
-        ' Index 4 is Col_UnPublic, the fifth column added to the grid, so reordering the columns
-        ' means changing this number.
-        If e.ColumnIndex = 4 Then
+        If e.ColumnIndex = Col_UnPublic.Index Then
             DataGridView1.Cursor = Cursors.Hand
         Else
             DataGridView1.Cursor = Cursors.Default

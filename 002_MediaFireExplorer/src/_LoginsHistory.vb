@@ -33,9 +33,8 @@ Public Class _LoginsHistory
     End Sub
     Private Sub DataGridView1_CellMouseMove(sender As Object, e As DataGridViewCellMouseEventArgs) _
         Handles DataGridView1.CellMouseMove
-        ' Index 5 is Col_ok, the sixth column added in the designer. Only that clickable column
-        ' shows a hand cursor.
-        If e.ColumnIndex = 5 Then
+        ' Only the clickable column shows a hand cursor.
+        If e.ColumnIndex = Col_ok.Index Then
             DataGridView1.Cursor = Cursors.Hand
         Else
             DataGridView1.Cursor = Cursors.Default

@@ -34,9 +34,8 @@ Public Class _RecycleBin
                 Exit Sub
             Case Else
                 Select Case True
-                    ' Index 4 is Col_PermanentlyDelete, the fifth column added to the grid.
-                    ' Reordering columns breaks this check and the ID lookup.
-                    Case e.ColumnIndex = 4 'last column of the grid was clicked, delete
+                    ' Reordering columns breaks the ID lookup.
+                    Case e.ColumnIndex = Col_PermanentlyDelete.Index 'last column of the grid was clicked, delete
                         ' Cells(3) is Col_ID. With MultiSelect off and full-row selection, the
                         ' selected row is the clicked one. The delete runs only while the current
                         ' cell is in edit mode.
@@ -47,7 +46,7 @@ Public Class _RecycleBin
     End Sub
 
     Private Sub DataGridView1_CellMouseMove(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DataGridView1.CellMouseMove
-        If e.ColumnIndex = 4 Then
+        If e.ColumnIndex = Col_PermanentlyDelete.Index Then
             DataGridView1.Cursor = Cursors.Hand
         Else
             DataGridView1.Cursor = Cursors.Default
