@@ -85,6 +85,15 @@ Public Class FuncCore
         Return Nothing
     End Function
 
+    ''' <summary>One field of a comma-separated line: quoted when it holds a comma, quote or line break.</summary>
+    Public Shared Function CsvField(value As Object) As String
+        Dim s As String = If(value Is Nothing, String.Empty, value.ToString())
+        If s.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & s.Replace("""", """""") & """"
+        End If
+        Return s
+    End Function
+
     Public Shared Function ConvSize(Size As String) As String
         Return ISisFunctions.Bytes_To_KbMbGb.SetBytes(Size)
     End Function

@@ -703,9 +703,9 @@ Partial Public Class MainForm
                     ' A field with a comma, quote or line break is quoted, so each row keeps
                     ' three columns.
                     OBJtextwrite.WriteLine("{0},{1},{2}",
-                                                  _AccountPublicLinks.CsvField(_Node.Text),
-                                                  _AccountPublicLinks.CsvField(_Node._Size_Str),
-                                                  _AccountPublicLinks.CsvField(_Node._CreatedDate))
+                                                  FuncCore.CsvField(_Node.Text),
+                                                  FuncCore.CsvField(_Node._Size_Str),
+                                                  FuncCore.CsvField(_Node._CreatedDate))
 
 
                     count += 1

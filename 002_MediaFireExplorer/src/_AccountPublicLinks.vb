@@ -46,7 +46,7 @@ Public Class _AccountPublicLinks
                     Dim ItemsCount As Integer = 0
                     For Each ROW As DataGridViewRow In DataGridView1.Rows
                         ' Writes one line per grid row as name, then URL, separated by a comma.
-                        sw.WriteLine("{0},{1}", CsvField(ROW.Cells("Col_Name").Value), CsvField(ROW.Cells("Col_Url").Value))
+                        sw.WriteLine("{0},{1}", FuncCore.CsvField(ROW.Cells("Col_Name").Value), FuncCore.CsvField(ROW.Cells("Col_Url").Value))
                         ItemsCount += 1
                         ' Updated on every row, so the final text reads "n/n" once all rows are
                         ' written.
@@ -63,13 +63,6 @@ Public Class _AccountPublicLinks
             DataGridView1.Cursor = Cursors.Default
         End If
     End Sub
-    Friend Shared Function CsvField(value As Object) As String
-        Dim s As String = If(value Is Nothing, String.Empty, value.ToString())
-        If s.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
-            Return """" & s.Replace("""", """""") & """"
-        End If
-        Return s
-    End Function
     Private Sub DataGridView1_CellMouseLeave(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellMouseLeave
         DataGridView1.Cursor = Cursors.Default
     End Sub
