@@ -38,9 +38,10 @@ Public Class _About
                 Exit Sub
             Else
                 'need to inform the user
-                L_GetLatestVersion.Visible = TheRelease.assets.Any
+                Dim asset = TheRelease.assets.FirstOrDefault
+                L_GetLatestVersion.Visible = asset IsNot Nothing
                 'lets put the url to a property
-                If TheRelease.assets.FirstOrDefault IsNot Nothing Then L_GetLatestVersion.Tag = TheRelease.assets.FirstOrDefault.browser_download_url.ToString
+                If asset IsNot Nothing Then L_GetLatestVersion.Tag = asset.browser_download_url.ToString
             End If
 
         End If
