@@ -111,7 +111,7 @@ Public Class BackBlazeCls
         Dim TheContentResponse As Net.Http.HttpContent = response.Content
         Dim TheResponseString As String = Await TheContentResponse.ReadAsStringAsync()
         If Not response.IsSuccessStatusCode Then Throw New HttpRequestException(CStr(CInt(response.StatusCode)) & " " & TheResponseString)
-        TheResult = Await TheContentResponse.ReadAsAsync(Of json.JSON_UploadResult)()
+        TheResult = Newtonsoft.Json.JsonConvert.DeserializeObject(Of json.JSON_UploadResult)(TheResponseString)
 
         Return TheResult
     End Function
