@@ -281,22 +281,27 @@ Partial Public Class MainForm
     Private Async Sub TSMI_AccountSummary_Click(sender As Object, e As EventArgs)
         Dim AccountSummaryF As New _AccountSummary()
         ProgressIndicator1.Start()
-        Dim uinfo = Await mdfr.Account.UserInfo()
-        Dim quota = Await mdfr.Account.SpaceQuota()
-        Dim store_res = Await mdfr.Data.Folder(String.Empty).Metadata()
-        ' Rows are filled by fixed index 0 to 9, so the row order in the summary form must match
-        ' these indexes.
-        AccountSummaryF.ListViewEmbeddedControls1.Items(0).SubItems(1).Text = uinfo.response.user_info.first_name
-        AccountSummaryF.ListViewEmbeddedControls1.Items(1).SubItems(1).Text = uinfo.response.user_info.last_name
-        AccountSummaryF.ListViewEmbeddedControls1.Items(2).SubItems(1).Text = uinfo.response.user_info.email
-        ' Rows 3, 5 and 6 get embedded progress bars instead of text.
-        AccountSummaryF.ListViewEmbeddedControls1.AddEmbeddedControl(AccountSummaryF.CreateSegmentProgressBar(quota.response.storage_used, quota.response.storage_limit & quota.response.storage_bonus, uinfo.response.user_info.StorageOverQuota), 1, 3)
-        AccountSummaryF.ListViewEmbeddedControls1.Items(4).SubItems(1).Text = FuncCore.ConvSize(quota.response.bandwidth_used)
-        AccountSummaryF.ListViewEmbeddedControls1.AddEmbeddedControl(AccountSummaryF.CreateSegmentProgressBar(quota.response.streaming_bandwidth_today, quota.response.streaming_bandwidth_limit, False), 1, 5)
-        AccountSummaryF.ListViewEmbeddedControls1.AddEmbeddedControl(AccountSummaryF.CreateSegmentProgressBar(quota.response.one_time_keys_today, quota.response.one_time_keys_limit, False), 1, 6)
-        AccountSummaryF.ListViewEmbeddedControls1.Items(7).SubItems(1).Text = CStr(store_res.response.folder_info.total_files)
-        AccountSummaryF.ListViewEmbeddedControls1.Items(8).SubItems(1).Text = CStr(store_res.response.folder_info.total_folders)
-        AccountSummaryF.ListViewEmbeddedControls1.Items(9).SubItems(1).Text = quota.response.storage_bonus
+        Try
+            Dim uinfo = Await mdfr.Account.UserInfo()
+            Dim quota = Await mdfr.Account.SpaceQuota()
+            Dim store_res = Await mdfr.Data.Folder(String.Empty).Metadata()
+            ' Rows are filled by fixed index 0 to 9, so the row order in the summary form must match
+            ' these indexes.
+            AccountSummaryF.ListViewEmbeddedControls1.Items(0).SubItems(1).Text = uinfo.response.user_info.first_name
+            AccountSummaryF.ListViewEmbeddedControls1.Items(1).SubItems(1).Text = uinfo.response.user_info.last_name
+            AccountSummaryF.ListViewEmbeddedControls1.Items(2).SubItems(1).Text = uinfo.response.user_info.email
+            ' Rows 3, 5 and 6 get embedded progress bars instead of text.
+            AccountSummaryF.ListViewEmbeddedControls1.AddEmbeddedControl(AccountSummaryF.CreateSegmentProgressBar(quota.response.storage_used, Val(quota.response.storage_limit) + Val(quota.response.storage_bonus), uinfo.response.user_info.StorageOverQuota), 1, 3)
+            AccountSummaryF.ListViewEmbeddedControls1.Items(4).SubItems(1).Text = FuncCore.ConvSize(quota.response.bandwidth_used)
+            AccountSummaryF.ListViewEmbeddedControls1.AddEmbeddedControl(AccountSummaryF.CreateSegmentProgressBar(quota.response.streaming_bandwidth_today, quota.response.streaming_bandwidth_limit, False), 1, 5)
+            AccountSummaryF.ListViewEmbeddedControls1.AddEmbeddedControl(AccountSummaryF.CreateSegmentProgressBar(quota.response.one_time_keys_today, quota.response.one_time_keys_limit, False), 1, 6)
+            AccountSummaryF.ListViewEmbeddedControls1.Items(7).SubItems(1).Text = CStr(store_res.response.folder_info.total_files)
+            AccountSummaryF.ListViewEmbeddedControls1.Items(8).SubItems(1).Text = CStr(store_res.response.folder_info.total_folders)
+            AccountSummaryF.ListViewEmbeddedControls1.Items(9).SubItems(1).Text = quota.response.storage_bonus
+        Catch ex As MediafireException
+            ThrowError(ex.Message)
+            Return
+        End Try
         ProgressIndicator1.Stop()
         If AccountSummaryF.ShowDialog() = DialogResult.OK Then
         End If

@@ -77,6 +77,11 @@ Public Class ScreensTests
         Assert.Equal({"1", "1", CStr(1L << 30)}, texts.Skip(7).ToArray())
         ' The bar's total is the limit (11 GB here) plus the bonus, added as numbers.
         Assert.Equal("3 Bytes / 12 GB", bar)
+        ' With an expired session the summary shows the service's message.
+        MediafireSDK.Basic.authToken = "expired"
+        InDialog(Of _AccountSummary)(Sub(d) PumpUntil(Function() Messages.Count > 0))
+        form.L_UsageResult.PerformClick() : Done()
+        Assert.Contains("expired", Assert.Single(Messages))
     End Sub
 
     <Fact>
