@@ -12,6 +12,10 @@ Public Class _AddUrls
         Using client = New HttpClient()
             Using resp As HttpResponseMessage = Await client.GetAsync(pageUrl)
                 Dim JsonResponse = Await resp.Content.ReadAsStringAsync
+                ' An error reply (a status_code other than 200) has an empty "data" array and its reason in
+                ' status_txt; the reason is shown and the line keeps its long link.
+                Dim Reply = Newtonsoft.Json.Linq.JObject.Parse(JsonResponse)
+                If Reply.Value(Of Integer)("status_code") <> 200 Then MsgBox(Reply.Value(Of String)("status_txt")) : Return longUrl
                 Dim objtext = Newtonsoft.Json.JsonConvert.DeserializeObject(Of JSONbitly)(JsonResponse)
                 Return objtext.Data.Url
             End Using

@@ -77,9 +77,11 @@ Public Class ShareTests
         OnDialog(Of _AddUrls)(Sub(dlg)
                                   Try
                                       lines = dlg.T_UrlsLines.Lines : title = dlg.L_apptitle.Text
+                                      ' A line the shortener refuses shows its reason and stays as it is.
+                                      dlg.T_UrlsLines.Lines = lines.Concat({"not a link"}).ToArray()
                                       dlg.CB_Shorten.Checked = True
                                       dlg.B_Start.PerformClick()
-                                      PumpUntil(Function() dlg.T_UrlsLines.Lines(1) <> lines(1))
+                                      PumpUntil(Function() Messages.Count > 0)
                                       shorts = dlg.T_UrlsLines.Lines
                                   Finally
                                       dlg.Close()
@@ -89,6 +91,8 @@ Public Class ShareTests
         Assert.Empty(Errors)
         Assert.Equal("Public Url", title)
         Assert.Equal(2, lines.Length)
+        Assert.Equal("INVALID_URI", Assert.Single(Messages))
+        Assert.Equal("not a link", shorts(2))
         Assert.StartsWith(Stand.BaseUrl, lines(0))
         Assert.Contains(a.Key, lines(0)) : Assert.Contains(b.Key, lines(1))
         ' The box shows the short links in place of the long ones; closing sends nothing more to the shortener.
