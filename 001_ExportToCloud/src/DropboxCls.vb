@@ -20,7 +20,7 @@ Public Class DropboxCls
             request.Method = HttpMethod.Post
 
             If String.IsNullOrEmpty(fileName) Then fileName = Path.GetFileName(FileURL)
-            Dim body = New With {.url = FileURL, .path = "/" & fileName}
+            Dim body = New With {.url = FileURL, .path = SavetoPath.TrimEnd("/"c) & "/" & fileName}
             Dim content As New StringContent(JsonConvert.SerializeObject(body), System.Text.Encoding.UTF8, "application/json")
             request.Content = content
 

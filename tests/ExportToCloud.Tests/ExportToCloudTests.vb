@@ -93,6 +93,13 @@ Public Class ExportToCloudTests
     End Function
 
     <Fact>
+    Public Async Function DropboxSaveUrl_SavesIntoTheGivenFolder() As Task
+        Dim bytes = NewBytes(), name = Guid.NewGuid.ToString("N") & ".bin"
+        Assert.Equal(True, Await DropboxCls.SaveUrl(CloudService.Serve(name, bytes), "/Docs", name, "token"))
+        Assert.Contains(CloudService.Files("api.dropboxapi.com"), Function(f) f.Name = "Docs/" & name AndAlso f.Bytes.SequenceEqual(bytes))
+    End Function
+
+    <Fact>
     Public Async Function ACloudsErrorReply_ThrowsExportToCloudException() As Task
         Dim missing = CloudService.Root & "/files/missing.bin"
         Dim ex = Await Assert.ThrowsAsync(Of ExportToCloudException)(Function() Client.Providers.MirroredUpload(missing, SentFileType.Url, "missing.bin"))
