@@ -47,13 +47,16 @@ Public Class FilteredItemTreeNode
 
     Public Property Kind As KindEnum
 
+    Private LoadMoreItem As ToolStripMenuItem
+
     ''' <summary> Load More Results ToolStripItem
     ''' </summary>
     Public ReadOnly Property B_LoadMore() As ToolStripMenuItem
         Get
-            ' Each read builds a new item with its own Click handler, so the constructor reads it
-            ' once to give each folder menu exactly one item.
-            Dim LoadMoreItem As ToolStripMenuItem = New ToolStripMenuItem With {
+            ' The first read builds the node's item; later reads get the same one, so its Tag (the
+            ' next page) and Enabled state last from one listing to the next.
+            If LoadMoreItem IsNot Nothing Then Return LoadMoreItem
+            LoadMoreItem = New ToolStripMenuItem With {
                 .Text = "Load More Results",
                 .Tag = 1,
                 .Image = My.Resources.pulldown_16,
