@@ -166,19 +166,20 @@ Partial Public Class MediafireCls
 
         Dim pollCount As Integer = 0
 DoUpload:
-        ' Each pass through DoUpload requests a fresh upload ticket and builds a new UploadClass.
+        ' DoUpload requests an upload ticket and builds the UploadClass; polling does not come back here.
         Dim util As New UploadClass(pathOfFileSystem, Await MediafireCls.GetUploadTicket(sessionToken, json_ActToken.response.action_token, DestinationFolder), sessionToken)
         Dim result As String = Await util.DoUpload()
-        ' Passes with pollCount 0 to 4 poll for the link and upload again while the result is
-        ' Nothing. That allows at most six uploads. On the sixth, the step becomes UploadFailed
-        ' and the upload's own result is returned unpolled.
+DoPoll:
+        ' Passes with pollCount 0 to 4 poll for the link, and poll again 5 seconds later while
+        ' the result is Nothing. That allows at most five polls of the one upload. After the
+        ' fifth, the step becomes UploadFailed and Nothing is returned.
         Select Case pollCount
             Case 5
                 ChangeStepTo(s2.UploadFailed)
             Case 0 To 4
                 pollCount = pollCount + 1
                 result = Await PollUpload(sessionToken, util.key)
-                If result = Nothing Then GoTo DoUpload
+                If result = Nothing Then Await Task.Delay(TimeSpan.FromSeconds(5)) : GoTo DoPoll
             Case Else
         End Select
         ' Reached only if no earlier call threw, and it runs whatever the polling returned.

@@ -200,10 +200,13 @@ Public Class MediafireCls
             Dim requestUri3 = String.Format("https://www.mediafire.com/api/1.4/upload/poll_upload.php?query=" + UploadKey + "&session_token={0}&response_format=json", AccessToken)
             Dim jsonData3 As String = Await httpClient.GetStringAsync(requestUri3)
             res = JsonConvert.DeserializeObject(Of json.JSON_MediafireCompleteUpload)(jsonData3).FileUrl
-            ' Polls again with no delay and no limit until FileUrl is non-null, which only
-            ' happens once status is 99.
-            While res Is Nothing
+            ' Polls again every 5 seconds until FileUrl is non-null, which only happens once
+            ' status is 99. After 60 more polls (5 minutes) it gives up and returns Nothing.
+            Dim polls As Integer = 0
+            While res Is Nothing AndAlso polls < 60
 
+                polls += 1
+                Await Task.Delay(TimeSpan.FromSeconds(5))
                 requestUri3 = String.Format("https://www.mediafire.com/api/1.4/upload/poll_upload.php?query=" + UploadKey + "&session_token={0}&response_format=json", AccessToken)
                 jsonData3 = Await httpClient.GetStringAsync(requestUri3)
                 res = JsonConvert.DeserializeObject(Of json.JSON_MediafireCompleteUpload)(jsonData3).FileUrl
