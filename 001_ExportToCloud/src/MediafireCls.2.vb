@@ -165,8 +165,7 @@ Partial Public Class MediafireCls
         Next
 
         Dim pollCount As Integer = 0
-DoUpload:
-        ' DoUpload requests an upload ticket and builds the UploadClass; polling does not come back here.
+        ' One upload ticket and one upload; the polling below does not upload again.
         Dim util As New UploadClass(pathOfFileSystem, Await MediafireCls.GetUploadTicket(sessionToken, json_ActToken.response.action_token, DestinationFolder), sessionToken)
         Dim result As String = Await util.DoUpload()
 DoPoll:

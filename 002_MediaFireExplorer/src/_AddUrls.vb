@@ -16,7 +16,7 @@ Public Class _AddUrls
                 ' status_txt; the reason is shown and the line keeps its long link.
                 Dim Reply = Newtonsoft.Json.Linq.JObject.Parse(JsonResponse)
                 If Reply.Value(Of Integer)("status_code") <> 200 Then MsgBox(Reply.Value(Of String)("status_txt")) : Return longUrl
-                Dim objtext = Newtonsoft.Json.JsonConvert.DeserializeObject(Of JSONbitly)(JsonResponse)
+                Dim objtext = Reply.ToObject(Of JSONbitly)()
                 Return objtext.Data.Url
             End Using
         End Using
